@@ -1,0 +1,27 @@
+Imports PI.Entity.Transactions
+
+Namespace PI.Business
+    Public Class BLObject
+        ''' Adds the object (establishment) to an entity of the client, or updates it when establishmentId is set; its code is unique within the client.
+        Public Function SaveObjectForTransactions(userId As Integer, clientId As Integer, verticalId As Integer, languageId As Integer, establishment As Establishment) As ServiceResult
+            If DataHelper.Scalar("SELECT entityId FROM Entity WHERE entityId = ? AND clientId = ?", establishment.entityId, clientId) Is Nothing Then
+                Return New ServiceResult With {.status = False, .message = "Entity not found"}
+            End If
+            If Convert.ToInt64(DataHelper.Scalar("SELECT count(*) FROM Establishment WHERE clientId = ? AND establishmentCode = ? AND establishmentId <> ?", clientId, establishment.establishmentCode, establishment.establishmentId)) > 0 Then
+                Return New ServiceResult With {.status = False, .message = "Object code already exists"}
+            End If
+            If establishment.establishmentId = 0 Then
+                establishment.establishmentId = DataHelper.Scalar("INSERT INTO Establishment (clientId, verticalId, entityId, establishmentCode, establishmentName, address, createdBy) VALUES (?, ?, ?, ?, ?, ?, ?); SELECT last_insert_rowid()",
+                                                                  clientId, verticalId, establishment.entityId, establishment.establishmentCode, establishment.establishmentName, establishment.address, userId)
+            ElseIf DataHelper.Execute("UPDATE Establishment SET entityId = ?, establishmentCode = ?, establishmentName = ?, address = ? WHERE establishmentId = ? AND clientId = ?",
+                                      establishment.entityId, establishment.establishmentCode, establishment.establishmentName, establishment.address, establishment.establishmentId, clientId) = 0 Then
+                Return New ServiceResult With {.status = False, .message = "Object not found"}
+            End If
+            Return New ServiceResult With {.status = True, .message = "Object saved", .id = establishment.establishmentId}
+        End Function
+
+        Public Function GetObjectDetailsByIdForTransactions(establishmentId As Long, clientId As Integer) As Establishment
+            Return DataHelper.QueryFirst(Of Establishment)("SELECT * FROM Establishment WHERE establishmentId = ? AND clientId = ?", establishmentId, clientId)
+        End Function
+    End Class
+End Namespace

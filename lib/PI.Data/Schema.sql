@@ -1,0 +1,28 @@
+-- Applied to a new, empty database. Seed: what a first login needs (see README).
+CREATE TABLE Client (clientId INTEGER PRIMARY KEY, clientName TEXT NOT NULL, imageURL TEXT);
+CREATE TABLE Vertical (verticalId INTEGER PRIMARY KEY, verticalName TEXT NOT NULL);
+CREATE TABLE Language (languageId INTEGER PRIMARY KEY, languageName TEXT NOT NULL, CultureInfo TEXT NOT NULL);
+CREATE TABLE Users (UserId INTEGER PRIMARY KEY, UserName TEXT NOT NULL UNIQUE, Password TEXT NOT NULL, clientId INTEGER, verticalId INTEGER, languageId INTEGER, IsAdmin INTEGER NOT NULL DEFAULT 0);
+CREATE TABLE ServiceToken (Token TEXT PRIMARY KEY, UserName TEXT, IpAddress TEXT, CreatedDate DATETIME, UpdatedDate DATETIME);
+CREATE TABLE PILanguage (CultureInfo TEXT, ResourceKey TEXT, ResourceValue TEXT, PRIMARY KEY (CultureInfo, ResourceKey));
+CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIME, deviceType INTEGER, action TEXT, description TEXT);
+
+CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER);
+CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT);
+CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
+    inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC);
+
+CREATE TABLE ChecklistExecution (ID INTEGER PRIMARY KEY, ID_CH_tblAgendamentor INTEGER REFERENCES Schedule, ID_Project INTEGER, ID_ProjectService INTEGER);
+CREATE TABLE ChecklistExecutionDetails (ID INTEGER PRIMARY KEY, ID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution);
+CREATE TABLE CheckListExeImages (dbID INTEGER PRIMARY KEY, dbID_PI_ChecklistExecutionDetails INTEGER REFERENCES ChecklistExecutionDetails, dbImageName TEXT,
+    dbObservationText TEXT, dbLongitude TEXT, dbLattitude TEXT);
+
+CREATE TABLE Feedback (feedbackId INTEGER PRIMARY KEY, agendamentorGuid TEXT UNIQUE, publicGuid TEXT, scheduleId INTEGER REFERENCES Schedule, userId INTEGER, createdDate DATETIME);
+CREATE TABLE FeedbackAnswer (feedbackAnswerId INTEGER PRIMARY KEY, agendamentorGuid TEXT REFERENCES Feedback (agendamentorGuid), questionId INTEGER, answerId INTEGER,
+    userId INTEGER, checklistId INTEGER, freeTextValue TEXT, createdDate DATETIME);
+
+INSERT INTO Client (clientId, clientName) VALUES (1, 'Default client');
+INSERT INTO Vertical (verticalId, verticalName) VALUES (1, 'Default vertical');
+INSERT INTO Language (languageId, languageName, CultureInfo) VALUES (1, 'English', 'en-US');
+INSERT INTO Users (UserId, UserName, Password, clientId, verticalId, languageId, IsAdmin) VALUES (1, 'admin', 'admin', 1, 1, 1, 1);

@@ -1,0 +1,75 @@
+Namespace TELTATRA.Business
+    ''' Files kept under the FileFolder setting, one subfolder a file type.
+    Public Class BLFile
+        Public Enum FileType
+            None = -1
+            Inspection
+        End Enum
+
+        Public Shared Function GetFilePath(fileName As String, fileType As Integer) As String
+            Dim folder = BaseBusiness.GetSetting("FileFolder")
+            If fileType <> BLFile.FileType.None Then folder = Path.Combine(folder, CType(fileType, FileType).ToString())
+            Directory.CreateDirectory(folder)
+            Return Path.Combine(folder, fileName)
+        End Function
+
+        ''' Returns 0 once the file is written.
+        Public Function UploadFile(fileBytes As Byte(), fileName As String, fileType As Integer) As Integer
+            File.WriteAllBytes(GetFilePath(fileName, fileType), fileBytes)
+            Return 0
+        End Function
+
+        Public Function DownloadFile(fileName As String, fileType As FileType, filesProperty As List(Of BLFileProperty)) As Byte()
+            Dim filePath = GetFilePath(fileName, fileType)
+            Return If(File.Exists(filePath), File.ReadAllBytes(filePath), Nothing)
+        End Function
+
+        ''' The files of the list that the server lacks or holds with another size.
+        Public Function CompareFileToSynchronize(fileDetail As List(Of BLFileProperty)) As List(Of BLFileProperty)
+            Return fileDetail.Where(Function(f) Not File.Exists(GetFilePath(f.FileName, f.FileType)) OrElse
+                                        New FileInfo(GetFilePath(f.FileName, f.FileType)).Length <> f.FileSize).ToList()
+        End Function
+
+        ''' Writes the files; one that exists is kept unless IsOverWrite, and named in strMsg.
+        Public Function SynchronizeFile(fileInfo As List(Of BLFileInfo), IsOverWrite As Boolean, ByRef strMsg As String) As Boolean
+            Dim skipped As New List(Of String)
+            For Each info In fileInfo
+                If Not IsOverWrite AndAlso File.Exists(GetFilePath(info.FileName, info.FileType)) Then
+                    skipped.Add(info.FileName)
+                Else
+                    UploadFile(info.FileBytes, info.FileName, info.FileType)
+                End If
+            Next
+            strMsg = If(skipped.Count = 0, String.Empty, "Already exists: " & String.Join(", ", skipped))
+            Return skipped.Count = 0
+        End Function
+
+        Public Function GetCheckListExecutionImage(p_AgendamentorId As Integer, p_ProjectId As Integer, p_ProjectServiceId As Integer) As List(Of BLCheckListExeImages)
+            Return DataHelper.Query(Of BLCheckListExeImages)(
+                "SELECT i.* FROM CheckListExeImages i JOIN ChecklistExecutionDetails d ON d.ID = i.dbID_PI_ChecklistExecutionDetails " &
+                "JOIN ChecklistExecution e ON e.ID = d.ID_PI_ChecklistExecution WHERE e.ID_CH_tblAgendamentor = ? AND e.ID_Project = ? AND e.ID_ProjectService = ? ORDER BY i.dbID",
+                p_AgendamentorId, p_ProjectId, p_ProjectServiceId)
+        End Function
+    End Class
+
+    Public Class BLFileProperty
+        Public Property FileName As String
+        Public Property FileType As BLFile.FileType
+        Public Property FileSize As Long
+    End Class
+
+    Public Class BLFileInfo
+        Public Property FileName As String
+        Public Property FileType As BLFile.FileType
+        Public Property FileBytes As Byte()
+    End Class
+
+    Public Class BLCheckListExeImages
+        Public Property dbID As Long
+        Public Property dbID_PI_ChecklistExecutionDetails As Long
+        Public Property dbImageName As String
+        Public Property dbObservationText As String
+        Public Property dbLongitude As String
+        Public Property dbLattitude As String
+    End Class
+End Namespace

@@ -1,0 +1,37 @@
+#!/usr/bin/env bash
+# Starts the services: builds, then fastcgi-mono-server4 behind nginx on 127.0.0.1:$PORT (default 8080).
+# Ctrl-C (or SIGTERM) stops both.
+set -e
+web=$(cd "$(dirname "$0")" && pwd)
+port=${PORT:-8080}
+dotnet build "$web/../src" -nologo -v q
+run=$(mktemp -d)
+mkdir -p /tmp/teltatra-mail
+cat > "$run/nginx.conf" <<CONF
+user root;
+daemon off;
+pid $run/nginx.pid;
+error_log stderr;
+events {}
+http {
+  access_log off;
+  client_max_body_size 200m;
+  server {
+    listen 127.0.0.1:$port;
+    root $web;
+    location / {
+      include /etc/nginx/fastcgi_params;
+      fastcgi_param PATH_INFO "";
+      fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name;
+      fastcgi_pass unix:$run/fastcgi.sock;
+    }
+  }
+}
+CONF
+MONO_IOMAP=all fastcgi-mono-server4 --applications=/:"$web" --socket=unix --filename="$run/fastcgi.sock" > "$run/fastcgi.log" 2>&1 &
+fastcgi=$!
+nginx -c "$run/nginx.conf" -p "$run" &
+nginx=$!
+trap 'kill $nginx $fastcgi 2>/dev/null; wait; rm -rf "$run"; exit 0' INT TERM
+echo "Services at http://127.0.0.1:$port/ (Transactions.svc, Feedback.svc, FileTransfer.svc)"
+wait
