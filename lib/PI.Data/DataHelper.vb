@@ -11,11 +11,13 @@ Namespace PI.Data
             Dim connection As New SqliteConnection(ConfigurationManager.ConnectionStrings("PI").ConnectionString)
             connection.Open()
             SyncLock SchemaLock
-                If Convert.ToInt64(Run(connection, "SELECT count(*) FROM sqlite_master", {}).ExecuteScalar()) = 0 Then
-                    Using reader As New StreamReader(GetType(DataHelper).Assembly.GetManifestResourceStream("Schema.sql"))
-                        Run(connection, reader.ReadToEnd(), {}).ExecuteNonQuery()
-                    End Using
-                End If
+                Using check = Run(connection, "SELECT count(*) FROM sqlite_master", {})
+                    If Convert.ToInt64(check.ExecuteScalar()) = 0 Then
+                        Using reader As New StreamReader(GetType(DataHelper).Assembly.GetManifestResourceStream("Schema.sql"))
+                            Run(connection, reader.ReadToEnd(), {}).ExecuteNonQuery()
+                        End Using
+                    End If
+                End Using
             End SyncLock
             Return connection
         End Function
@@ -29,15 +31,15 @@ Namespace PI.Data
         End Function
 
         Public Shared Function Execute(sql As String, ParamArray values As Object()) As Integer
-            Using connection = Open()
-                Return Run(connection, sql, values).ExecuteNonQuery()
+            Using connection = Open(), command = Run(connection, sql, values)
+                Return command.ExecuteNonQuery()
             End Using
         End Function
 
         ''' The first column of the first row; an INSERT followed by "SELECT last_insert_rowid()" gives the new id.
         Public Shared Function Scalar(sql As String, ParamArray values As Object()) As Object
-            Using connection = Open()
-                Dim result = Run(connection, sql, values).ExecuteScalar()
+            Using connection = Open(), command = Run(connection, sql, values)
+                Dim result = command.ExecuteScalar()
                 Return If(result Is DBNull.Value, Nothing, result)
             End Using
         End Function
