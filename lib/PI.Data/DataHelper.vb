@@ -46,7 +46,7 @@ Namespace PI.Data
 
         Public Shared Function Query(Of T As New)(sql As String, ParamArray values As Object()) As List(Of T)
             Dim rows As New List(Of T)
-            Using connection = Open(), reader = Run(connection, sql, values).ExecuteReader()
+            Using connection = Open(), command = Run(connection, sql, values), reader = command.ExecuteReader()
                 While reader.Read()
                     Dim row As New T()
                     For i = 0 To reader.FieldCount - 1
