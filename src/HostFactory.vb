@@ -10,6 +10,7 @@ Imports System.Web.Hosting
 Public Class HostFactory
     Inherits ServiceHostFactory
 
+    ' Mono's ServiceHostFactory leaves this overload unimplemented; the .svc file's Service names the class.
     Public Overrides Function CreateServiceHost(constructorString As String, baseAddresses As Uri()) As ServiceHostBase
         Return Configure(New ServiceHost(GetType(HostFactory).Assembly.GetType(constructorString, True), baseAddresses))
     End Function
