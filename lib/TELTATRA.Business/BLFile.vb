@@ -26,8 +26,10 @@ Namespace TELTATRA.Business
 
         ''' The files of the list that the server lacks or holds with another size.
         Public Function CompareFileToSynchronize(fileDetail As List(Of BLFileProperty)) As List(Of BLFileProperty)
-            Return fileDetail.Where(Function(f) Not File.Exists(GetFilePath(f.FileName, f.FileType)) OrElse
-                                        New FileInfo(GetFilePath(f.FileName, f.FileType)).Length <> f.FileSize).ToList()
+            Return fileDetail.Where(Function(f)
+                                        Dim serverFile As New FileInfo(GetFilePath(f.FileName, f.FileType))
+                                        Return Not serverFile.Exists OrElse serverFile.Length <> f.FileSize
+                                    End Function).ToList()
         End Function
 
         ''' Writes the files; one that exists is kept unless IsOverWrite, and named in strMsg.
