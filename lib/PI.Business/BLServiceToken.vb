@@ -9,8 +9,9 @@ Namespace PI.Business
         End Function
 
         Public Function SaveFeedbackServiceToken(userName As String, token As String, ipAddress As String) As Boolean
+            Dim now = BaseBusiness.GetCurrentDateTime()
             Return DataHelper.Execute("INSERT INTO ServiceToken (Token, UserName, IpAddress, CreatedDate, UpdatedDate) VALUES (?, ?, ?, ?, ?)",
-                                      token, userName, ipAddress, BaseBusiness.GetCurrentDateTime(), BaseBusiness.GetCurrentDateTime()) = 1
+                                      token, userName, ipAddress, now, now) = 1
         End Function
 
         Public Function CheckServiceTokenAvailableOrNot(token As String) As Boolean
