@@ -1,5 +1,6 @@
 Imports System.Configuration
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
 Namespace PI.Data
@@ -65,5 +66,58 @@ Namespace PI.Data
         Public Shared Function QueryFirst(Of T As New)(sql As String, ParamArray values As Object()) As T
             Return Query(Of T)(sql, values).FirstOrDefault()
         End Function
+
+        ''' Page pageIndex (from 1) of pageSize rows of the query, in the order sorting names ("Column" or "Column DESC")
+        ''' or else the query's own; recordCount gets the number of all its rows.
+        Public Shared Function Page(Of T As New)(sql As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, sorting As String, ParamArray values As Object()) As List(Of T)
+            recordCount = Convert.ToInt32(Scalar("SELECT count(*) FROM (" & sql & ")", values))
+            If sorting IsNot Nothing AndAlso Regex.IsMatch(sorting, "^\w+( (?i:asc|desc))?$") Then sql = "SELECT * FROM (" & sql & ") ORDER BY " & sorting
+            Return Query(Of T)(sql & " LIMIT ? OFFSET ?", values.Concat({pageSize, (Math.Max(pageIndex, 1) - 1) * pageSize}).ToArray())
+        End Function
+
+        ''' The LIKE pattern of the texts that contain the filter (every text where the filter is empty).
+        Public Shared Function Contains(filter As String) As String
+            Return "%" & filter & "%"
+        End Function
+
+        ''' Inserts the item: each property that names a column of the table, the key left to SQLite while it is 0; returns the key.
+        Public Shared Function Insert(table As String, item As Object) As Long
+            Dim key = KeyColumn(table)
+            Dim names = Columns(table, item).Where(Function(c) c <> key OrElse Convert.ToInt64(PropertyValue(item, c)) <> 0).ToList()
+            Return Convert.ToInt64(Scalar("INSERT INTO " & table & " (" & String.Join(", ", names) & ") VALUES (" & String.Join(", ", names.Select(Function(c) "?")) & "); SELECT last_insert_rowid()",
+                                          names.Select(Function(c) PropertyValue(item, c)).ToArray()))
+        End Function
+
+        ''' Updates the row with the item's key: each property that names a column of the table; returns the rows changed.
+        Public Shared Function Update(table As String, item As Object) As Integer
+            Dim key = KeyColumn(table)
+            Dim names = Columns(table, item).Where(Function(c) c <> key).ToList()
+            Return Execute("UPDATE " & table & " SET " & String.Join(", ", names.Select(Function(c) c & " = ?")) & " WHERE " & key & " = ?",
+                           names.Select(Function(c) PropertyValue(item, c)).Concat({PropertyValue(item, key)}).ToArray())
+        End Function
+
+        ''' Inserts the item while its key is 0, else updates its row; returns the key, or 0 where no row has it.
+        Public Shared Function Save(table As String, item As Object) As Long
+            Dim id = Convert.ToInt64(PropertyValue(item, KeyColumn(table)))
+            If id = 0 Then Return Insert(table, item)
+            Return If(Update(table, item) = 0, 0, id)
+        End Function
+
+        Private Shared Function PropertyValue(item As Object, name As String) As Object
+            Return item.GetType().GetProperty(name, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase).GetValue(item)
+        End Function
+
+        Private Shared Function Columns(table As String, item As Object) As IEnumerable(Of String)
+            Return Query(Of TableColumn)("SELECT name FROM pragma_table_info(?)", table).Select(Function(c) c.name).
+                Where(Function(c) item.GetType().GetProperty(c, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase) IsNot Nothing)
+        End Function
+
+        Private Shared Function KeyColumn(table As String) As String
+            Return Convert.ToString(Scalar("SELECT name FROM pragma_table_info(?) WHERE pk = 1", table))
+        End Function
+
+        Private Class TableColumn
+            Public Property name As String
+        End Class
     End Class
 End Namespace
