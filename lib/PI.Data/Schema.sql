@@ -22,6 +22,10 @@ CREATE TABLE Feedback (feedbackId INTEGER PRIMARY KEY, agendamentorGuid TEXT UNI
 CREATE TABLE FeedbackAnswer (feedbackAnswerId INTEGER PRIMARY KEY, agendamentorGuid TEXT REFERENCES Feedback (agendamentorGuid), questionId INTEGER, answerId INTEGER,
     userId INTEGER, checklistId INTEGER, freeTextValue TEXT, createdDate DATETIME);
 
+-- Configuration (request types ... entity types)
+
+-- Configuration (document numbers ... entity popups)
+
 INSERT INTO Client (clientId, clientName) VALUES (1, 'Default client');
 INSERT INTO Vertical (verticalId, verticalName) VALUES (1, 'Default vertical');
 INSERT INTO Language (languageId, languageName, CultureInfo) VALUES (1, 'English', 'en-US');
