@@ -13,8 +13,14 @@ CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, check
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC);
 
-CREATE TABLE ChecklistExecution (ID INTEGER PRIMARY KEY, ID_CH_tblAgendamentor INTEGER REFERENCES Schedule, ID_Project INTEGER, ID_ProjectService INTEGER);
-CREATE TABLE ChecklistExecutionDetails (ID INTEGER PRIMARY KEY, ID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution);
+CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER);
+CREATE TABLE CheckListConfiqObser (ID INTEGER PRIMARY KEY, ID_PI_ChecklistConfiguration INTEGER REFERENCES CheckListConfig, ColumnName TEXT, SortOrder INTEGER);
+CREATE TABLE RiskFactor (RiskFactorId INTEGER PRIMARY KEY, Code INTEGER, Description TEXT);
+CREATE TABLE RiskScale (RiskScaleId INTEGER PRIMARY KEY, RiskFactorId INTEGER REFERENCES RiskFactor, ScaleId INTEGER, ScaleValue TEXT);
+CREATE TABLE ChecklistExecution (ID INTEGER PRIMARY KEY, ID_CH_tblAgendamentor INTEGER REFERENCES Schedule, ID_Project INTEGER, ID_ProjectService INTEGER,
+    ID_PI_Checklist INTEGER, StartDate DATETIME, EndDate DATETIME);
+CREATE TABLE ChecklistExecutionDetails (ID INTEGER PRIMARY KEY, ID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, ID_PI_ChecklistConfiguration INTEGER,
+    Scale INTEGER, Observations TEXT, ID_PI_tblMastRiskFactor INTEGER, CorrectiveAction TEXT, ID_PI_FormulaResultsHeader INTEGER, NonConfirmation TEXT, UserID INTEGER);
 CREATE TABLE CheckListExeImages (dbID INTEGER PRIMARY KEY, dbID_PI_ChecklistExecutionDetails INTEGER REFERENCES ChecklistExecutionDetails, dbImageName TEXT,
     dbObservationText TEXT, dbLongitude TEXT, dbLattitude TEXT);
 
