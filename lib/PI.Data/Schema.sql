@@ -7,11 +7,11 @@ CREATE TABLE ServiceToken (Token TEXT PRIMARY KEY, UserName TEXT, IpAddress TEXT
 CREATE TABLE PILanguage (CultureInfo TEXT, ResourceKey TEXT, ResourceValue TEXT, PRIMARY KEY (CultureInfo, ResourceKey));
 CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIME, deviceType INTEGER, action TEXT, description TEXT);
 
-CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER);
+CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER);
 CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER);
 CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
-    inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC);
+    inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER);
 
 CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER);
 CREATE TABLE CheckListConfiqObser (ID INTEGER PRIMARY KEY, ID_PI_ChecklistConfiguration INTEGER REFERENCES CheckListConfig, ColumnName TEXT, SortOrder INTEGER);
@@ -29,8 +29,34 @@ CREATE TABLE FeedbackAnswer (feedbackAnswerId INTEGER PRIMARY KEY, agendamentorG
     userId INTEGER, checklistId INTEGER, freeTextValue TEXT, createdDate DATETIME);
 
 -- Configuration (request types ... entity types)
+CREATE TABLE RequestType (RequestTypeId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE Currency (CurrencyId INTEGER PRIMARY KEY, Code TEXT, Description TEXT);
+CREATE TABLE EcnomicActivities (EcnomicActivitiesId INTEGER PRIMARY KEY, Code TEXT, Description TEXT);
+CREATE TABLE EACReferenceValue (EACReferenceValueId INTEGER PRIMARY KEY, EcnomicActivitiesId INTEGER, Description TEXT, ReferenceValue NUMERIC);
+CREATE TABLE EquipmentType (EquipmentTypeId INTEGER PRIMARY KEY, Code TEXT, Description TEXT);
+CREATE TABLE Equipment (EquipmentId INTEGER PRIMARY KEY, EquipmentTypeId INTEGER, Code TEXT, Description TEXT);
+CREATE TABLE EquipmentHistory (EquipmentHistoryId INTEGER PRIMARY KEY, EquipmentId INTEGER, HistoryDate DATETIME, Description TEXT);
+CREATE TABLE PassCutoffConfiguration (PassCutoffConfigurationId INTEGER PRIMARY KEY, ClientId INTEGER, id_product INTEGER, Description TEXT, Cutoff NUMERIC);
+CREATE TABLE Natureza (NaturezaId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE EntityType (EntityTypeId INTEGER PRIMARY KEY, EntityType TEXT, Description TEXT);
 
 -- Configuration (document numbers ... entity popups)
+CREATE TABLE DocNoManager (DocNoManagerId INTEGER PRIMARY KEY, DocumentType TEXT, Year INTEGER, ProductId INTEGER, Prefix TEXT, NumberFormat TEXT, LastNumber INTEGER);
+CREATE TABLE Title (TitleId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE GasType (GasTypeId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE ParseText (ParseTextId INTEGER PRIMARY KEY, PlaceHolderText TEXT, Description TEXT, SortNo INTEGER);
+CREATE TABLE ParseTextStyle (ParseTextStyleId INTEGER PRIMARY KEY, ParseTextId INTEGER, InspectionTypeId INTEGER, Style TEXT);
+CREATE TABLE Country (CountryId INTEGER PRIMARY KEY, CountryName TEXT);
+CREATE TABLE PostalCode (PostalCodeId INTEGER PRIMARY KEY, CountryId INTEGER, Code TEXT, Locality TEXT);
+CREATE TABLE AddressRepostories (AddressRepostoriesId INTEGER PRIMARY KEY, PostalCodeId INTEGER, Address TEXT);
+CREATE TABLE EmailType (EmailTypeId INTEGER PRIMARY KEY, Code TEXT);
+CREATE TABLE EmailTemplate (EmailTemplateId INTEGER PRIMARY KEY, EmailTypeId INTEGER, Description TEXT, Subject TEXT, Body TEXT, ProductId INTEGER, CheckListId INTEGER,
+    TechnicianId INTEGER DEFAULT 0, IsStatic INTEGER DEFAULT 0);
+CREATE TABLE ScheduleImportLog (ScheduleImportLogId INTEGER PRIMARY KEY, FileName TEXT, ImportDate DATETIME);
+CREATE TABLE QuarterlyObjectiveImport (QuarterlyObjectiveImportId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, FileName TEXT, ImportDate DATETIME, Status TEXT);
+CREATE TABLE QuarterlyObjectiveImportDetails (QuarterlyObjectiveImportDetailsId INTEGER PRIMARY KEY, QuarterlyObjectiveImportId INTEGER, UserName TEXT, Objective INTEGER);
+CREATE TABLE County (CountyId INTEGER PRIMARY KEY, Name TEXT);
+CREATE TABLE InvoiceReport (Id INTEGER PRIMARY KEY, Name TEXT);
 
 INSERT INTO Client (clientId, clientName) VALUES (1, 'Default client');
 INSERT INTO Vertical (verticalId, verticalName) VALUES (1, 'Default vertical');
