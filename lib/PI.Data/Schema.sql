@@ -26,3 +26,9 @@ INSERT INTO Client (clientId, clientName) VALUES (1, 'Default client');
 INSERT INTO Vertical (verticalId, verticalName) VALUES (1, 'Default vertical');
 INSERT INTO Language (languageId, languageName, CultureInfo) VALUES (1, 'English', 'en-US');
 INSERT INTO Users (UserId, UserName, Password, clientId, verticalId, languageId, IsAdmin) VALUES (1, 'admin', 'admin', 1, 1, 1, 1);
+
+-- ChecklistProcess: question tree
+
+-- ChecklistProcess: executions and answers
+
+-- ChecklistProcess: images, observations, defects and results
