@@ -285,7 +285,7 @@ Public Class ChecklistProcess
 
     Function DeleteCheckListResultObservation(p_ObserId As Long) As Boolean Implements IChecklistProcess.DeleteCheckListResultObservation
         Dim objectBLCheckListExeResultObser As New BLCheckListExeResultObser()
-        objectBLCheckListExeResultObser.DeleteCheckListResultObservation(p_ObserId)
+        Return objectBLCheckListExeResultObser.DeleteCheckListResultObservation(p_ObserId)
 
     End Function
     Function GetCheckListExecutionObservationData(p_intCheckListExecution As Long, p_intObservationID As Long) As List(Of BLCheckListExeObservation) Implements IChecklistProcess.GetCheckListExecutionObservationData

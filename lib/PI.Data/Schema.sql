@@ -7,20 +7,23 @@ CREATE TABLE ServiceToken (Token TEXT PRIMARY KEY, UserName TEXT, IpAddress TEXT
 CREATE TABLE PILanguage (CultureInfo TEXT, ResourceKey TEXT, ResourceValue TEXT, PRIMARY KEY (CultureInfo, ResourceKey));
 CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIME, deviceType INTEGER, action TEXT, description TEXT);
 
-CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER);
+CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, Tipo INTEGER);
 CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER);
-CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT);
+CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC);
 
-CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER);
+CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER,
+    BookMark TEXT, ID_PI_FormulaHeader INTEGER, IsPositive INTEGER DEFAULT 0, IsNumeric INTEGER DEFAULT 0, IsDefault INTEGER DEFAULT 0,
+    AlterImage TEXT, PreAttachedImage TEXT, TemplateConfigId INTEGER);
 CREATE TABLE CheckListConfiqObser (ID INTEGER PRIMARY KEY, ID_PI_ChecklistConfiguration INTEGER REFERENCES CheckListConfig, ColumnName TEXT, SortOrder INTEGER);
 CREATE TABLE RiskFactor (RiskFactorId INTEGER PRIMARY KEY, Code INTEGER, Description TEXT);
 CREATE TABLE RiskScale (RiskScaleId INTEGER PRIMARY KEY, RiskFactorId INTEGER REFERENCES RiskFactor, ScaleId INTEGER, ScaleValue TEXT);
 CREATE TABLE ChecklistExecution (ID INTEGER PRIMARY KEY, ID_CH_tblAgendamentor INTEGER REFERENCES Schedule, ID_Project INTEGER, ID_ProjectService INTEGER,
     ID_PI_Checklist INTEGER, StartDate DATETIME, EndDate DATETIME);
 CREATE TABLE ChecklistExecutionDetails (ID INTEGER PRIMARY KEY, ID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, ID_PI_ChecklistConfiguration INTEGER,
-    Scale INTEGER, Observations TEXT, ID_PI_tblMastRiskFactor INTEGER, CorrectiveAction TEXT, ID_PI_FormulaResultsHeader INTEGER, NonConfirmation TEXT, UserID INTEGER);
+    Scale INTEGER, Observations TEXT, ID_PI_tblMastRiskFactor INTEGER, CorrectiveAction TEXT, ID_PI_FormulaResultsHeader INTEGER, NonConfirmation TEXT, UserID INTEGER,
+    Longitude TEXT, Lattitude TEXT);
 CREATE TABLE CheckListExeImages (dbID INTEGER PRIMARY KEY, dbID_PI_ChecklistExecutionDetails INTEGER REFERENCES ChecklistExecutionDetails, dbImageName TEXT,
     dbObservationText TEXT, dbLongitude TEXT, dbLattitude TEXT);
 
@@ -34,7 +37,18 @@ INSERT INTO Language (languageId, languageName, CultureInfo) VALUES (1, 'English
 INSERT INTO Users (UserId, UserName, Password, clientId, verticalId, languageId, IsAdmin) VALUES (1, 'admin', 'admin', 1, 1, 1, 1);
 
 -- ChecklistProcess: question tree
+CREATE TABLE BookMarkMaster (BookMarkId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE Observation (ObservationId INTEGER PRIMARY KEY, ID_Product INTEGER, Description TEXT);
+CREATE TABLE SpecificationManagement (SpecificationManagementId INTEGER PRIMARY KEY, ChecklistId INTEGER, Description TEXT);
+CREATE TABLE SynchronizationManagement (SynchronizationManagementId INTEGER PRIMARY KEY, ChecklistId INTEGER, SynchronizedDate DATETIME);
 
 -- ChecklistProcess: executions and answers
 
 -- ChecklistProcess: images, observations, defects and results
+CREATE TABLE CheckListExeObservation (dbID INTEGER PRIMARY KEY, dbDetailsId INTEGER, dbColumnId INTEGER, dbRowNumber INTEGER, dbObservationText TEXT);
+CREATE TABLE CheckListExeCmpHistory (dbID INTEGER PRIMARY KEY, dbExecutionId INTEGER, dbDescription TEXT);
+CREATE TABLE Defects (DefectsId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, Description TEXT);
+CREATE TABLE DefectsImages (DefectsImagesId INTEGER PRIMARY KEY, DefectsId INTEGER, ImageName TEXT);
+CREATE TABLE ChecklistExecutionResult (ID INTEGER PRIMARY KEY, ExecutionId INTEGER, ExecutedQuestionCount INTEGER, TotalScore NUMERIC, Observation TEXT);
+CREATE TABLE CheckListExeResult (dbID INTEGER PRIMARY KEY, dbDetailsId INTEGER, dbResultText TEXT, dbBookmark TEXT);
+CREATE TABLE CheckListExeResultObser (dbID INTEGER PRIMARY KEY, dbResultId INTEGER, dbObservationText TEXT);

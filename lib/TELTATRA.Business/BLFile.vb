@@ -65,13 +65,4 @@ Namespace TELTATRA.Business
         Public Property FileType As BLFile.FileType
         Public Property FileBytes As Byte()
     End Class
-
-    Public Class BLCheckListExeImages
-        Public Property dbID As Long
-        Public Property dbID_PI_ChecklistExecutionDetails As Long
-        Public Property dbImageName As String
-        Public Property dbObservationText As String
-        Public Property dbLongitude As String
-        Public Property dbLattitude As String
-    End Class
 End Namespace

@@ -1,0 +1,19 @@
+Namespace TELTATRA.Business
+    Public Class BLCheckListExeCmpHistory
+        Property dbID As Long
+        Property dbExecutionId As Long
+        Property dbDescription As String
+
+        Function InsertChecklistExecutionCompanyHistory(items As List(Of BLCheckListExeCmpHistory)) As Boolean
+            Return items.All(Function(i) DataHelper.Save("CheckListExeCmpHistory", i) > 0)
+        End Function
+
+        Function GetCompanyhistorydetails(executionId As Long, id As Long) As List(Of BLCheckListExeCmpHistory)
+            Return DataHelper.Query(Of BLCheckListExeCmpHistory)("SELECT * FROM CheckListExeCmpHistory WHERE dbExecutionId = ? AND ? IN (0, dbID)", executionId, id)
+        End Function
+
+        Function DeleteChecklistExecutionCompanyHistory(executionId As Long, id As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM CheckListExeCmpHistory WHERE dbExecutionId = ? AND ? IN (0, dbID)", executionId, id) > 0
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,55 @@
+Namespace TELTATRA.Business
+    Public Class BLCheckListExecutionDetails
+        Property ID As Long
+        Property ID_PI_ChecklistExecution As Long
+        Property ID_PI_ChecklistConfiguration As Long
+        Property Scale As Integer
+        Property Observations As String
+        Property ID_PI_tblMastRiskFactor As Long
+        Property CorrectiveAction As String
+        Property ID_PI_FormulaResultsHeader As Long
+        Property NonConfirmation As String
+        Property UserID As Long
+        Property Longitude As String
+        Property Lattitude As String
+        Property RiskFactor As String
+        Property ScaleValue As String
+
+        ''' Executions e, answers d; each id not 0 narrows them.
+        Friend Const Filter = " FROM ChecklistExecution e LEFT JOIN ChecklistExecutionDetails d ON e.ID = ID_PI_ChecklistExecution WHERE ? IN (0, ID_PI_ChecklistConfiguration) AND ? IN (0, ID_PI_Checklist) AND ? IN (0, d.ID) AND ? IN (0, e.ID) AND ? IN (0, ID_CH_tblAgendamentor) AND ? IN (0, ID_Project) AND ? IN (0, ID_ProjectService)"
+
+        Shared Function GetExecutionDetailsdata(q As Long, list As Long, id As Long, exe As Long, sched As Integer, proj As Integer, serv As Integer) As List(Of BLCheckListExecutionDetails)
+            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.*" & Filter & " AND d.ID", q, list, id, exe, sched, proj, serv)
+        End Function
+
+        Shared Function DeleteCheckListExecutionDetails(id As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM ChecklistExecutionDetails WHERE ID = ?", id) > 0
+        End Function
+
+        ''' The last non-conformity found.
+        Shared Function GetAlert(q As Long) As String
+            Return GetExecutionDetailsdata(q, 0, 0, 0, 0, 0, 0).LastOrDefault(Function(d) d.NonConfirmation <> "")?.NonConfirmation
+        End Function
+
+        Function ValidateMultipleAnswerList(exe As Long, id As Long, parent As Long) As List(Of BLCheckListExecutionDetails)
+            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.* FROM ChecklistExecutionDetails d JOIN CheckListConfig c ON c.ID = ID_PI_ChecklistConfiguration WHERE ID_PI_ChecklistExecution = ? AND d.ID <> ? AND ParentId = ?", exe, id, parent)
+        End Function
+
+        ''' Questions: nodes without children.
+        Function GetQuestionsCount(exe As Long, list As Long) As String
+            Return GetExecutionDetailsdata(0, 0, 0, exe, 0, 0, 0).Count & "/" & DataHelper.Scalar("SELECT count(*) FROM CheckListConfig WHERE ID_PI_Checklist = ? AND ID NOT IN (SELECT ParentId FROM CheckListConfig)", list)
+        End Function
+
+        Function GetLastExecutedData(exe As Long) As String
+            Return GetExecutionDetailsdata(0, 0, 0, exe, 0, 0, 0).LastOrDefault()?.ID_PI_ChecklistConfiguration
+        End Function
+
+        Function UpdateFormulaResult(id As Long, formula As Long) As Boolean
+            Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_FormulaResultsHeader = ? WHERE ID = ?", formula, id) > 0
+        End Function
+
+        Shared Function GetRiskFactorForRelavantScale(scale As Integer) As List(Of BLCheckListExecutionDetails)
+            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT RiskFactorId AS ID_PI_tblMastRiskFactor, ScaleId AS Scale, Description AS RiskFactor, ScaleValue FROM RiskScale JOIN RiskFactor USING (RiskFactorId) WHERE ScaleId = ?", scale)
+        End Function
+    End Class
+End Namespace
