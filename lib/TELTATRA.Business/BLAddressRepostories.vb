@@ -1,15 +1,15 @@
 Namespace TELTATRA.Business
-Public Class BLAddressRepostories
-    Property AddressRepostoriesId As Long
-    Property PostalCodeId As Long
-    Property Address As String
+    Public Class BLAddressRepostories
+        Property AddressRepostoriesId As Long
+        Property PostalCodeId As Long
+        Property Address As String
 
-    Function GetAllDDAddressRepository(filter As String, skip As Integer, size As Integer, ByRef count As Integer, countryId As Integer) As List(Of BLAddressRepostories)
-        Return GetAllAddressRepository(filter, 1, skip + size, count, countryId).Skip(skip).ToList()
-    End Function
+        Function GetAllDDAddressRepository(filter As String, skip As Integer, size As Integer, ByRef count As Integer, countryId As Integer) As List(Of BLAddressRepostories)
+            Return GetAllAddressRepository(filter, 1, skip + size, count, countryId).Skip(skip).ToList()
+        End Function
 
-    Function GetAllAddressRepository(filter As String, page As Integer, size As Integer, ByRef count As Integer, countryId As Integer) As List(Of BLAddressRepostories)
-        Return DataHelper.Page(Of BLAddressRepostories)("SELECT a.* FROM AddressRepostories a JOIN PostalCode USING (PostalCodeId) WHERE Address LIKE ? AND CountryId = ? ORDER BY Address", page, size, count, Nothing, DataHelper.Contains(filter), countryId)
-    End Function
-End Class
+        Function GetAllAddressRepository(filter As String, page As Integer, size As Integer, ByRef count As Integer, countryId As Integer) As List(Of BLAddressRepostories)
+            Return DataHelper.Page(Of BLAddressRepostories)("SELECT a.* FROM AddressRepostories a JOIN PostalCode USING (PostalCodeId) WHERE Address LIKE ? AND CountryId = ? ORDER BY Address", page, size, count, Nothing, DataHelper.Contains(filter), countryId)
+        End Function
+    End Class
 End Namespace

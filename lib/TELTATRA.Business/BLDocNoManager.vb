@@ -1,40 +1,40 @@
 Namespace TELTATRA.Business
-''' A document type's number sequence for a year and product (0: any).
-Public Class BLDocNoManager
-    Inherits ConfigRecord(Of BLDocNoManager)
-    Property DocNoManagerId As Long
-    Property DocumentType As String
-    Property Year As Integer
-    Property ProductId As Integer
-    Property Prefix As String
-    Property NumberFormat As String
-    Property LastNumber As Long
+    ''' A document type's number sequence for a year and product (0: any).
+    Public Class BLDocNoManager
+        Inherits ConfigRecord(Of BLDocNoManager)
+        Property DocNoManagerId As Long
+        Property DocumentType As String
+        Property Year As Integer
+        Property ProductId As Integer
+        Property Prefix As String
+        Property NumberFormat As String
+        Property LastNumber As Long
 
-    Function SaveDocNoManager(x As BLDocNoManager, ByRef messageKey As String) As Long
-        Return SaveRecord(x, CountOthers(x.DocNoManagerId, "DocumentType = ? AND Year = ? AND ProductId = ?", x.DocumentType, x.Year, x.ProductId), messageKey)
-    End Function
+        Function SaveDocNoManager(x As BLDocNoManager, ByRef messageKey As String) As Long
+            Return SaveRecord(x, CountOthers(x.DocNoManagerId, "DocumentType = ? AND Year = ? AND ProductId = ?", x.DocumentType, x.Year, x.ProductId), messageKey)
+        End Function
 
-    Function GetDocNoManager(id As Long) As BLDocNoManager
-        Return ById(id).FirstOrDefault()
-    End Function
+        Function GetDocNoManager(id As Long) As BLDocNoManager
+            Return ById(id).FirstOrDefault()
+        End Function
 
-    Function DeleteDocNoManager(id As Long) As Boolean
-        Return DeleteRows(id) > 0
-    End Function
+        Function DeleteDocNoManager(id As Long) As Boolean
+            Return DeleteRows(id) > 0
+        End Function
 
-    Function GetPagingDocumentNumberManagement(page As Integer, size As Integer, ByRef count As Integer) As List(Of BLDocNoManager)
-        Return DataHelper.Page(Of BLDocNoManager)("SELECT * FROM DocNoManager", page, size, count, "DocumentType")
-    End Function
+        Function GetPagingDocumentNumberManagement(page As Integer, size As Integer, ByRef count As Integer) As List(Of BLDocNoManager)
+            Return DataHelper.Page(Of BLDocNoManager)("SELECT * FROM DocNoManager", page, size, count, "DocumentType")
+        End Function
 
-    Function GetAllDocumentTypes() As List(Of String)
-        Return Rows("1 GROUP BY DocumentType").Select(Function(x) x.DocumentType).ToList()
-    End Function
+        Function GetAllDocumentTypes() As List(Of String)
+            Return Rows("1 GROUP BY DocumentType").Select(Function(x) x.DocumentType).ToList()
+        End Function
 
-    ''' Next number of the year of the document, else schedule, else creation date; "" where no sequence.
-    Function GetDocumentNoBasedOnYear(docType As String, employeeId As Long, created As Date, scheduled As Date, productId As Integer, scheduleId As Long?, documentDate As Date, reference As String, clientId As Integer?, verticalId As Integer?) As String
-        Dim year = If(documentDate > Date.MinValue, documentDate, If(scheduled > Date.MinValue, scheduled, created)).Year
-        Dim x = DataHelper.QueryFirst(Of BLDocNoManager)("UPDATE DocNoManager SET LastNumber = LastNumber + 1 WHERE DocNoManagerId = (SELECT DocNoManagerId FROM DocNoManager WHERE DocumentType = ? AND Year = ? AND ProductId IN (0, ?) ORDER BY ProductId DESC LIMIT 1) RETURNING *", docType, year, productId)
-        Return If(x Is Nothing, "", x.Prefix & x.LastNumber.ToString(x.NumberFormat))
-    End Function
-End Class
+        ''' Next number of the year of the document, else schedule, else creation date; "" where no sequence.
+        Function GetDocumentNoBasedOnYear(docType As String, employeeId As Long, created As Date, scheduled As Date, productId As Integer, scheduleId As Long?, documentDate As Date, reference As String, clientId As Integer?, verticalId As Integer?) As String
+            Dim year = If(documentDate > Date.MinValue, documentDate, If(scheduled > Date.MinValue, scheduled, created)).Year
+            Dim x = DataHelper.QueryFirst(Of BLDocNoManager)("UPDATE DocNoManager SET LastNumber = LastNumber + 1 WHERE DocNoManagerId = (SELECT DocNoManagerId FROM DocNoManager WHERE DocumentType = ? AND Year = ? AND ProductId IN (0, ?) ORDER BY ProductId DESC LIMIT 1) RETURNING *", docType, year, productId)
+            Return If(x Is Nothing, "", x.Prefix & x.LastNumber.ToString(x.NumberFormat))
+        End Function
+    End Class
 End Namespace

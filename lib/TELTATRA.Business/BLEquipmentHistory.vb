@@ -1,16 +1,16 @@
 Namespace TELTATRA.Business
-Public Class BLEquipmentHistory
-    Property EquipmentHistoryId As Integer
-    Property EquipmentId As Integer
-    Property HistoryDate As DateTime
-    Property Description As String
+    Public Class BLEquipmentHistory
+        Property EquipmentHistoryId As Integer
+        Property EquipmentId As Integer
+        Property HistoryDate As DateTime
+        Property Description As String
 
-    Function SaveORUpdateEquipmentHistory(data As BLEquipmentHistory) As Integer
-        Return DataHelper.Save("EquipmentHistory", data)
-    End Function
+        Function SaveORUpdateEquipmentHistory(data As BLEquipmentHistory) As Integer
+            Return DataHelper.Save("EquipmentHistory", data)
+        End Function
 
-    Function DeleteEquipment(EquipmentId As Long) As String
-        Return If(DataHelper.Execute("DELETE FROM EquipmentHistory WHERE EquipmentId = ?", EquipmentId) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
-    End Function
-End Class
+        Function DeleteEquipment(EquipmentId As Long) As String
+            Return If(DataHelper.Execute("DELETE FROM EquipmentHistory WHERE EquipmentId = ?", EquipmentId) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
+        End Function
+    End Class
 End Namespace

@@ -1,59 +1,59 @@
 Namespace TELTATRA.Business
-Public Class BLPostalCode
-    Inherits ConfigRecord(Of BLPostalCode)
-    Property PostalCodeId As Long
-    Property CountryId As Integer
-    Property Code As String
-    Property Locality As String
+    Public Class BLPostalCode
+        Inherits ConfigRecord(Of BLPostalCode)
+        Property PostalCodeId As Long
+        Property CountryId As Integer
+        Property Code As String
+        Property Locality As String
 
-    Shared Function GetPagingPostalCode(page As Integer, size As Integer, ByRef count As Integer, filter As String, Optional sorting As String = "Code") As List(Of BLPostalCode)
-        Return DataHelper.Page(Of BLPostalCode)("SELECT * FROM PostalCode WHERE Code LIKE ?", page, size, count, sorting, DataHelper.Contains(filter))
-    End Function
+        Shared Function GetPagingPostalCode(page As Integer, size As Integer, ByRef count As Integer, filter As String, Optional sorting As String = "Code") As List(Of BLPostalCode)
+            Return DataHelper.Page(Of BLPostalCode)("SELECT * FROM PostalCode WHERE Code LIKE ?", page, size, count, sorting, DataHelper.Contains(filter))
+        End Function
 
-    Shared Function GetPagingPostalCodePopup(page As Integer, size As Integer, ByRef count As Integer, filter As String) As List(Of BLPostalCode)
-        Return GetPagingPostalCode(page, size, count, filter)
-    End Function
+        Shared Function GetPagingPostalCodePopup(page As Integer, size As Integer, ByRef count As Integer, filter As String) As List(Of BLPostalCode)
+            Return GetPagingPostalCode(page, size, count, filter)
+        End Function
 
-    Shared Function DeletesPostalCode(id As Long) As String
-        Return DeleteRecord(id)
-    End Function
+        Shared Function DeletesPostalCode(id As Long) As String
+            Return DeleteRecord(id)
+        End Function
 
-    Function GetPostalCodeById(id As Long) As BLPostalCode
-        Return ById(id).FirstOrDefault()
-    End Function
+        Function GetPostalCodeById(id As Long) As BLPostalCode
+            Return ById(id).FirstOrDefault()
+        End Function
 
-    Shared Function CheckDuplicationForPostalCodeCode(code As String, locality As String, id As Integer) As Integer
-        Return CountOthers(id, "Code = ? AND Locality = ?", code, locality)
-    End Function
+        Shared Function CheckDuplicationForPostalCodeCode(code As String, locality As String, id As Integer) As Integer
+            Return CountOthers(id, "Code = ? AND Locality = ?", code, locality)
+        End Function
 
-    Function InsertPostalCode(x As BLPostalCode) As Long
-        x.PostalCodeId = 0
-        Return UpdatePostalCode(x)
-    End Function
+        Function InsertPostalCode(x As BLPostalCode) As Long
+            x.PostalCodeId = 0
+            Return UpdatePostalCode(x)
+        End Function
 
-    ''' 0 for a duplicate or an unknown id.
-    Function UpdatePostalCode(x As BLPostalCode) As Long
-        Return SaveRecord(x, CheckDuplicationForPostalCodeCode(x.Code, x.Locality, x.PostalCodeId), Nothing)
-    End Function
+        ''' 0 for a duplicate or an unknown id.
+        Function UpdatePostalCode(x As BLPostalCode) As Long
+            Return SaveRecord(x, CheckDuplicationForPostalCodeCode(x.Code, x.Locality, x.PostalCodeId), Nothing)
+        End Function
 
-    Function GetAllPostalCodeByCountryId(countryId As Integer?) As List(Of BLPostalCode)
-        Return Rows("ifnull(?, CountryId) = CountryId", countryId)
-    End Function
+        Function GetAllPostalCodeByCountryId(countryId As Integer?) As List(Of BLPostalCode)
+            Return Rows("ifnull(?, CountryId) = CountryId", countryId)
+        End Function
 
-    Function GetAllDDPostalCode(filter As String, skip As Integer, size As Integer, ByRef count As Integer) As List(Of PostalcodeIpad)
-        Return DataHelper.Page(Of PostalcodeIpad)("SELECT * FROM PostalCode WHERE Code LIKE ? ORDER BY Code", 1, skip + size, count, Nothing, DataHelper.Contains(filter)).Skip(skip).ToList()
-    End Function
+        Function GetAllDDPostalCode(filter As String, skip As Integer, size As Integer, ByRef count As Integer) As List(Of PostalcodeIpad)
+            Return DataHelper.Page(Of PostalcodeIpad)("SELECT * FROM PostalCode WHERE Code LIKE ? ORDER BY Code", 1, skip + size, count, Nothing, DataHelper.Contains(filter)).Skip(skip).ToList()
+        End Function
 
-    Function GetLocalidebyPostalCode(id As Long) As String
-        Return GetPostalCodeById(id)?.Locality
-    End Function
+        Function GetLocalidebyPostalCode(id As Long) As String
+            Return GetPostalCodeById(id)?.Locality
+        End Function
 
-    Function GetPostalCodeForResources(id As Long) As BLPostalCode
-        Return GetPostalCodeById(id)
-    End Function
+        Function GetPostalCodeForResources(id As Long) As BLPostalCode
+            Return GetPostalCodeById(id)
+        End Function
 
-    Function GetPostalCodeIDbyPostalCode(code As String) As BLPostalCode
-        Return Rows("Code = ?", code).FirstOrDefault()
-    End Function
-End Class
+        Function GetPostalCodeIDbyPostalCode(code As String) As BLPostalCode
+            Return Rows("Code = ?", code).FirstOrDefault()
+        End Function
+    End Class
 End Namespace

@@ -1,23 +1,23 @@
 Namespace TELTATRA.Business
-Public Class BLTitle
-    Inherits ConfigRecord(Of BLTitle)
-    Property TitleId As Long
-    Property Description As String
+    Public Class BLTitle
+        Inherits ConfigRecord(Of BLTitle)
+        Property TitleId As Long
+        Property Description As String
 
-    Function SaveTitle(x As BLTitle, ByRef messageKey As String) As Long
-        Return SaveRecord(x, CountOthers(x.TitleId, "Description = ?", x.Description), messageKey)
-    End Function
+        Function SaveTitle(x As BLTitle, ByRef messageKey As String) As Long
+            Return SaveRecord(x, CountOthers(x.TitleId, "Description = ?", x.Description), messageKey)
+        End Function
 
-    Function GetTitle(id As Long) As BLTitle
-        Return ById(id).FirstOrDefault()
-    End Function
+        Function GetTitle(id As Long) As BLTitle
+            Return ById(id).FirstOrDefault()
+        End Function
 
-    Function DeleteTitle(id As Long) As Long
-        Return DeleteRows(id)
-    End Function
+        Function DeleteTitle(id As Long) As Long
+            Return DeleteRows(id)
+        End Function
 
-    Function GetTitlePagingData(page As Integer, size As Integer, ByRef count As Integer, filter As String) As List(Of BLTitle)
-        Return PageOf(page, size, count, "Description", filter)
-    End Function
-End Class
+        Function GetTitlePagingData(page As Integer, size As Integer, ByRef count As Integer, filter As String) As List(Of BLTitle)
+            Return PageOf(page, size, count, "Description", filter)
+        End Function
+    End Class
 End Namespace

@@ -1,6 +1,6 @@
 Namespace TELTATRA.Business
-Public Class PIList
-    Property Id As Long
-    Property Name As String
-End Class
+    Public Class PIList
+        Property Id As Long
+        Property Name As String
+    End Class
 End Namespace

@@ -1,7 +1,7 @@
 Namespace TELTATRA.Business
-Public Class PostalcodeIpad
-    Property PostalCodeId As Long
-    Property Code As String
-    Property Locality As String
-End Class
+    Public Class PostalcodeIpad
+        Property PostalCodeId As Long
+        Property Code As String
+        Property Locality As String
+    End Class
 End Namespace
