@@ -82,3 +82,11 @@ CREATE TABLE DefectsImages (DefectsImagesId INTEGER PRIMARY KEY, DefectsId INTEG
 CREATE TABLE ChecklistExecutionResult (ID INTEGER PRIMARY KEY, ExecutionId INTEGER, ExecutedQuestionCount INTEGER, TotalScore NUMERIC, Observation TEXT);
 CREATE TABLE CheckListExeResult (dbID INTEGER PRIMARY KEY, dbDetailsId INTEGER, dbResultText TEXT, dbBookmark TEXT);
 CREATE TABLE CheckListExeResultObser (dbID INTEGER PRIMARY KEY, dbResultId INTEGER, dbObservationText TEXT);
+
+-- PropertyInspector (access levels ... products)
+
+-- PropertyInspector (civil status ... regions)
+
+-- PropertyInspector (report types ... address types)
+
+-- PropertyInspector (PropertyInspector.2.vb)
