@@ -516,7 +516,7 @@ Partial Public Class PropertyInspector
     ''' <summary>
     ''' This takes the same three arguments as CheckDocumentTypeExist.
     ''' </summary>
-    Public Function GetDocumentTypeProducts(DocumentType As String, year As Integer, Id As Long) As List(Of BLPIServiceTypes) Implements IPropertyInspector.GetDocumentTypeProducts
+    Public Function GetDocumentTypeProducts(DocumentType As String, year As Integer, Id As Long) As List(Of TELTATRA.Business.BLPIServiceTypes) Implements IPropertyInspector.GetDocumentTypeProducts
         Try
             Return New BLDocNoManager().GetDocumentTypeProducts(DocumentType, year, Id)
         Catch ex As Exception

@@ -63,6 +63,14 @@ Namespace PI.Data
             Return rows
         End Function
 
+        Public Shared Function Table(sql As String, ParamArray values As Object()) As DataTable
+            Dim result As New DataTable("Table")
+            Using connection = Open(), command = Run(connection, sql, values), adapter As New SqliteDataAdapter(command)
+                adapter.Fill(result)
+            End Using
+            Return result
+        End Function
+
         Public Shared Function QueryFirst(Of T As New)(sql As String, ParamArray values As Object()) As T
             Return Query(Of T)(sql, values).FirstOrDefault()
         End Function

@@ -2,16 +2,17 @@
 CREATE TABLE Client (clientId INTEGER PRIMARY KEY, clientName TEXT NOT NULL, imageURL TEXT);
 CREATE TABLE Vertical (verticalId INTEGER PRIMARY KEY, verticalName TEXT NOT NULL);
 CREATE TABLE Language (languageId INTEGER PRIMARY KEY, languageName TEXT NOT NULL, CultureInfo TEXT NOT NULL);
-CREATE TABLE Users (UserId INTEGER PRIMARY KEY, UserName TEXT NOT NULL UNIQUE, Password TEXT NOT NULL, clientId INTEGER, verticalId INTEGER, languageId INTEGER, IsAdmin INTEGER NOT NULL DEFAULT 0);
+CREATE TABLE Users (UserId INTEGER PRIMARY KEY, UserName TEXT NOT NULL UNIQUE, Password TEXT NOT NULL, clientId INTEGER, verticalId INTEGER, languageId INTEGER, IsAdmin INTEGER NOT NULL DEFAULT 0, Email TEXT);
 CREATE TABLE ServiceToken (Token TEXT PRIMARY KEY, UserName TEXT, IpAddress TEXT, CreatedDate DATETIME, UpdatedDate DATETIME);
 CREATE TABLE PILanguage (CultureInfo TEXT, ResourceKey TEXT, ResourceValue TEXT, PRIMARY KEY (CultureInfo, ResourceKey));
 CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIME, deviceType INTEGER, action TEXT, description TEXT);
 
-CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER);
-CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER);
+CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER);
 CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
-    inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER);
+    inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
+    requestTypeId INTEGER, startTime DATETIME, endTime DATETIME, price NUMERIC, vatPercent NUMERIC, parentScheduleId INTEGER);
 
 CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER,
     BookMark TEXT, ID_PI_FormulaHeader INTEGER, IsPositive INTEGER DEFAULT 0, IsNumeric INTEGER DEFAULT 0, IsDefault INTEGER DEFAULT 0,
@@ -58,7 +59,7 @@ CREATE TABLE EmailTemplate (EmailTemplateId INTEGER PRIMARY KEY, EmailTypeId INT
 CREATE TABLE ScheduleImportLog (ScheduleImportLogId INTEGER PRIMARY KEY, FileName TEXT, ImportDate DATETIME);
 CREATE TABLE QuarterlyObjectiveImport (QuarterlyObjectiveImportId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, FileName TEXT, ImportDate DATETIME, Status TEXT);
 CREATE TABLE QuarterlyObjectiveImportDetails (QuarterlyObjectiveImportDetailsId INTEGER PRIMARY KEY, QuarterlyObjectiveImportId INTEGER, UserName TEXT, Objective INTEGER);
-CREATE TABLE County (CountyId INTEGER PRIMARY KEY, Name TEXT);
+CREATE TABLE County (CountyId INTEGER PRIMARY KEY, Name TEXT, DistrictId INTEGER);
 CREATE TABLE InvoiceReport (Id INTEGER PRIMARY KEY, Name TEXT);
 
 INSERT INTO Client (clientId, clientName) VALUES (1, 'Default client');
@@ -84,9 +85,40 @@ CREATE TABLE CheckListExeResult (dbID INTEGER PRIMARY KEY, dbDetailsId INTEGER, 
 CREATE TABLE CheckListExeResultObser (dbID INTEGER PRIMARY KEY, dbResultId INTEGER, dbObservationText TEXT);
 
 -- PropertyInspector (access levels ... products)
+CREATE TABLE AccessLevel (AccessLevelId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE SHLOK_UI (SHLOK_UIId INTEGER PRIMARY KEY, ClientId INTEGER, UIType INTEGER, Name TEXT);
+CREATE TABLE _SHLOK_UI_AccessLevels (Id INTEGER PRIMARY KEY, IdShlok_UI INTEGER REFERENCES SHLOK_UI, GroupId INTEGER, CanView INTEGER, CanEdit INTEGER);
+CREATE TABLE Zona (ZonaId INTEGER PRIMARY KEY, AgendamentorId INTEGER REFERENCES Schedule, ZonaName TEXT);
+CREATE TABLE ClientType (ClientTypeId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE Coverage (CoverageId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE PIServiceTypes (PIServiceTypesId INTEGER PRIMARY KEY, ClientId INTEGER, Code TEXT, Description TEXT, MenuImage TEXT);
 
 -- PropertyInspector (civil status ... regions)
+CREATE TABLE CivilStatus (CivilStatusId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE TechnicoType (TechnicoTypeId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE ObjectAttribute (ObjectAttributeId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE Regions (RegionsId INTEGER PRIMARY KEY, Description TEXT);
 
 -- PropertyInspector (report types ... address types)
+CREATE TABLE RelatorioType (RelatorioTypeId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE CodeTRICEA (CodeTRICEAId INTEGER PRIMARY KEY, Code TEXT, Description TEXT);
+CREATE TABLE PerfilofClients (PerfilofClientsId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE Typologia (TypologiaId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE Types (TypesId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE EconomicActivity (EconomicActivityId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE PIAddressType (PIAddressTypeId INTEGER PRIMARY KEY, Description TEXT);
 
 -- PropertyInspector (PropertyInspector.2.vb)
+CREATE TABLE PaymentMethod (PaymentMethodId INTEGER PRIMARY KEY, PICode TEXT, ERPCode TEXT, INTCode TEXT, Description TEXT);
+CREATE TABLE District (DistrictId INTEGER PRIMARY KEY, CountryId INTEGER, Description TEXT);
+CREATE TABLE InspectionMails (InspectionMailsId INTEGER PRIMARY KEY, AgendamentorId INTEGER, MailTo TEXT, Subject TEXT, Body TEXT, MailSentDate DATETIME, MailStatus TEXT, API_MailStatus TEXT);
+CREATE TABLE ExternalUser (ExternalUserId INTEGER PRIMARY KEY, EntityId INTEGER, Name TEXT, EmailId TEXT);
+CREATE TABLE RelatorioTemplateUsers (RelatorioTemplateUsersId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, UserId INTEGER);
+CREATE TABLE DocNo_ProductMapping (DocNo_ProductMappingId INTEGER PRIMARY KEY, DocNoId INTEGER, ProductId INTEGER);
+CREATE TABLE CompanyAddressRegions (CompanyAddressRegionsId INTEGER PRIMARY KEY, ClientId INTEGER, ClientAddressId INTEGER, RegionId INTEGER);
+CREATE TABLE CompanyBranchUsers (CompanyBranchUsersId INTEGER PRIMARY KEY, EmployeeId INTEGER, ClientAddressId INTEGER, CreatedUserId INTEGER);
+CREATE TABLE InvoiceApplication (InvoiceApplicationId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE ChecklistManagement (ChecklistManagementId INTEGER PRIMARY KEY, ProductId INTEGER, ChecklistId INTEGER);
+CREATE VIEW ScheduleView AS SELECT s.*, o.entityId, o.countyId, o.naturezaId, r.Description AS inspectionType, n.Description AS installationType, u.UserName AS technician, c.Name AS county, strftime('%Y-%m', scheduleDate) AS month,
+    coalesce((SELECT max(EndDate) FROM ChecklistExecution WHERE ID_CH_tblAgendamentor = scheduleId), scheduleDate) AS doneDate FROM Schedule s LEFT JOIN Establishment o USING (establishmentId)
+    LEFT JOIN RequestType r USING (requestTypeId) LEFT JOIN Natureza n ON n.NaturezaId = o.naturezaId LEFT JOIN Users u ON u.UserId = s.inspectorId LEFT JOIN County c ON c.CountyId = o.countyId;

@@ -4,6 +4,7 @@ Namespace PI.Logging
             Web = 1
             Ipad = 2
             Website = 3
+            USERCONTROL = 4
         End Enum
 
         Public Shared Sub InsertLogging(userId As Long, logDate As DateTime, deviceType As DeviceType, action As String, description As String)

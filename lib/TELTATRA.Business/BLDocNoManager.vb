@@ -26,6 +26,15 @@ Namespace TELTATRA.Business
             Return DataHelper.Page(Of BLDocNoManager)("SELECT * FROM DocNoManager", page, size, count, "DocumentType")
         End Function
 
+        Function CheckDocumentTypeExist(DocumentType As String, year As Integer, Id As Long) As Boolean
+            Return CountOthers(Id, "DocumentType = ? AND Year = ?", DocumentType, year) > 0
+        End Function
+
+        ''' The products the type's other sequences of the year number already.
+        Function GetDocumentTypeProducts(DocumentType As String, year As Integer, Id As Long) As List(Of BLPIServiceTypes)
+            Return DataHelper.Query(Of BLPIServiceTypes)("SELECT * FROM PIServiceTypes WHERE PIServiceTypesId IN (SELECT m.ProductId FROM DocNo_ProductMapping m JOIN DocNoManager ON DocNoManagerId = DocNoId WHERE DocumentType = ? AND Year = ? AND DocNoId <> ?)", DocumentType, year, Id)
+        End Function
+
         Function GetAllDocumentTypes() As List(Of String)
             Return Rows("1 GROUP BY DocumentType").Select(Function(x) x.DocumentType).ToList()
         End Function

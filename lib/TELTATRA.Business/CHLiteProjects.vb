@@ -21,6 +21,14 @@ Namespace TELTATRA.Business
             Return Open("entityId, entityName", "entityTypeId = ?", tech, tipo)
         End Function
 
+        Shared Function GetProjectNameLITE(tech As Long) As List(Of CHLiteProjects)
+            Return GetProjectNameLITEForPI(tech)
+        End Function
+
+        Shared Function GetClientProj(tech As Long) As List(Of CHLiteProjects)
+            Return GetClientProjPI(tech, 0)
+        End Function
+
         Shared Function GetClientProjPI(tech As Long, proj As Integer, Optional page As Integer = 1, Optional size As Integer = 999999, Optional ByRef recordCount As Integer = 0, Optional filter As String = "") As List(Of CHLiteProjects)
             Return DataHelper.Page(Of CHLiteProjects)("SELECT *" & Inspections & "inspectorId = ? AND status IS NOT 'Completed' AND ? IN (0, entityId) AND IFNULL(establishmentName, '') LIKE ?", page, size, recordCount, "scheduleDate", tech, proj, DataHelper.Contains(filter))
         End Function

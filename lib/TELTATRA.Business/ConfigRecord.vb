@@ -26,6 +26,19 @@ Namespace TELTATRA.Business
             Return id
         End Function
 
+        Protected Shared Function SaveMessage(item As T, duplicates As Integer) As String
+            Dim messageKey = ""
+            SaveRecord(item, duplicates, messageKey)
+            Return messageKey
+        End Function
+
+        ''' Inserts the item unless a row meets the condition; returns the rows inserted.
+        Protected Shared Function InsertUnless(item As T, condition As String, ParamArray values As Object()) As Integer
+            If Rows(condition, values).Any() Then Return 0
+            DataHelper.Insert(Table, item)
+            Return 1
+        End Function
+
         Protected Shared Function DeleteRows(id As Long) As Integer
             Return DataHelper.Execute("DELETE FROM " & Table & " WHERE " & Table & "Id = ?", id)
         End Function

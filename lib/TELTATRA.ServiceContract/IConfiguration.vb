@@ -261,7 +261,7 @@ Namespace TELTATRA.ServiceContract
         <OperationContract()>
         Function GetInvoiceEntityPopup(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, productId As Long, endityId As Long) As List(Of BLInvoiceReport)
         <OperationContract()>
-        Function GetPagingEntityPopup(EntityType As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLEntity)
+        Function GetPagingEntityPopup(EntityType As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of PI.Business.BLEntity)
         <OperationContract()>
         Function GetEntityTypeByID(EntityTypeID As Long) As String
         <OperationContract()>

@@ -1,0 +1,29 @@
+Namespace TELTATRA.Business
+    ''' An object (Establishment) of a project (Entity); a group object is the parent (parentId) of others.
+    Public Class BLProjectObjects
+        Property establishmentId As Long
+        Property entityId As Long
+        Property parentId As Long
+        Property establishmentCode As String
+        Property establishmentName As String
+
+        ''' The objects with an open inspection of the technician (any technician where ? is 0).
+        Friend Const Inspected = " IN (SELECT establishmentId FROM Schedule WHERE status IS NOT 'Completed' AND ? IN (0, inspectorId))"
+
+        Friend Shared Function Find(where As String, ParamArray values As Object()) As List(Of BLProjectObjects)
+            Return DataHelper.Query(Of BLProjectObjects)("SELECT * FROM Establishment WHERE entityId = ? AND " & where & " ORDER BY establishmentName", values)
+        End Function
+
+        Shared Function GetNaturezaId(projectid As Integer) As Long
+            Return CLng(If(DataHelper.Scalar("SELECT naturezaId FROM Entity WHERE entityId = ?", projectid), 0))
+        End Function
+
+        Shared Function GetProjectObjectForProjectIdforServiceExecution(ProjectId As Integer) As List(Of BLProjectObjects)
+            Return GetProjectObjectsFilter(ProjectId, 0)
+        End Function
+
+        Shared Function GetProjectObjectsFilter(pProjectId As Integer, pTechnicoId As Integer) As List(Of BLProjectObjects)
+            Return Find("establishmentId" & Inspected, pProjectId, pTechnicoId)
+        End Function
+    End Class
+End Namespace

@@ -1,0 +1,22 @@
+Namespace TELTATRA.Business
+    ''' A zone of an inspection (AgendamentorId: its Schedule row).
+    Public Class BLZona
+        Inherits ConfigRecord(Of BLZona)
+        Property ZonaId As Long
+        Property AgendamentorId As Long
+        Property ZonaName As String
+
+        Shared Function LoadZona(AgendamentorId As Integer) As List(Of BLZona)
+            Return Rows("AgendamentorId = ? ORDER BY ZonaName", AgendamentorId)
+        End Function
+
+        ''' True when every zone of the list was saved (added, or updated where it has an id).
+        Shared Function InsertZona(lstzona As List(Of BLZona)) As Boolean
+            Return lstzona.Where(Function(z) DataHelper.Save("Zona", z) = 0).Count() = 0
+        End Function
+
+        Shared Function DeleteZona(zoneid As Integer, AgendaMendorid As Integer) As Integer
+            Return DataHelper.Execute("DELETE FROM Zona WHERE ZonaId = ? AND AgendamentorId = ?", zoneid, AgendaMendorid)
+        End Function
+    End Class
+End Namespace
