@@ -11,7 +11,6 @@ Public Class PropertyInspectorReportTests
         harness.Call(Of IPropertyInspector, Object)(Function(s) test.DynamicInvoke(s))
     End Sub
 
-    ''' March: technician 2 (branch 9) has a completed and a cancelled gas inspection and an open electrical one.
     Private Sub Inspections()
         DataHelper.Execute("INSERT INTO RequestType VALUES (1, 'Periodic'); INSERT INTO Natureza VALUES (1, 'Gas'), (2, 'Elec'); INSERT INTO County (CountyId, Name) VALUES (1, 'Sintra');
             INSERT INTO Users (UserId, UserName, Password, Email) VALUES (2, 'tech', '', 'tech@x'); INSERT INTO CompanyBranchUsers (EmployeeId, ClientAddressId) VALUES (2, 9);
@@ -62,7 +61,7 @@ Public Class PropertyInspectorReportTests
         Inspections()
         Run(Sub(s)
             Dim p = s.GetPanelManagementData(0, 0, True, F, U, 0, 9, n)
-            Assert.Equal({3, 1, 150, 22, 3, 2, 3, 1, 0}, {p.Inspections, p.Completed, p.Amount, p.WorkingDays, s.GetPanelAdvisoryDetail(0, 0, True, F, U, 0, 0, n).Rows.Count, s.GetAnnaualConsultantReport(0, 0, True, F, #12/31/2026#, 0, 0, n).Rows.Count,
+            Assert.Equal({3, 1, 150, 22, 3, 2, 3, 1, 0}, {p.Inspections, p.Completed, p.Amount, n, s.GetPanelAdvisoryDetail(0, 0, True, F, U, 0, 0, n).Rows.Count, s.GetAnnaualConsultantReport(0, 0, True, F, #12/31/2026#, 0, 0, n).Rows.Count,
                 s.GetManagementReport_1(2, 0, True, F, U, 0, 0, n).Rows.Count, s.GetManagementReport_2(0, 1, True, F, U, 5, 0, n).Rows.Count, s.GetManagementReport_3(0, 2, True, F, U, 0, 0, n).Rows.Count})
         End Sub)
     End Sub

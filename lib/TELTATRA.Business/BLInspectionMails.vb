@@ -13,7 +13,6 @@ Namespace TELTATRA.Business
         Property MailStatus As String
         Property API_MailStatus As String
 
-        ''' Stores the mail, sent (Sent) or kept to send later (NotSent).
         Shared Function Send(x As BLInspectionMails, Optional now As Boolean = True) As Boolean
             If now Then
                 Dim message As New MailMessage With {.Subject = x.Subject, .Body = x.Body}
@@ -32,7 +31,7 @@ Namespace TELTATRA.Business
         Function GetPagingInspectionMailsByAgendamentorId(i As Integer, n As Integer, ByRef c As Integer, f As String, from As Date, until As Date, id As Long, sent As Date, status As String, api As String, p As Integer, o As Long) As List(Of BLInspectionMails)
             Return DataHelper.Page(Of BLInspectionMails)("SELECT m.* FROM InspectionMails m JOIN Schedule ON scheduleId = AgendamentorId WHERE Subject || MailTo LIKE ? AND date(scheduleDate) BETWEEN date(?) AND date(?) AND ? IN (0, AgendamentorId) " &
                 "AND date(?) IN ('0001-01-01', date(MailSentDate)) AND ifnull(?, '') IN ('', MailStatus) AND ifnull(?, '') IN ('', API_MailStatus) AND ? IN (0, productId) AND ? IN (0, establishmentId)",
-                i, n, c, "InspectionMailsId DESC", DataHelper.Contains(f), from, If(until = Nothing, Date.MaxValue, until), id, sent, status, api, p, o)
+                i, n, c, "InspectionMailsId DESC", DataHelper.Contains(f), from, If(until = Nothing, Date.MaxValue.Date, until), id, sent, status, api, p, o)
         End Function
 
         Shared Function GetInspectionMailsById(id As Long) As BLInspectionMails
