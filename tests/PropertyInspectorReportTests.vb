@@ -52,7 +52,10 @@ Public Class PropertyInspectorReportTests
             Assert.Equal({2, 1, 2}, {s.GetStatisticsDGEG(True, 3, 2026, 3, 2026, a, b, 0, 9, False, e).Rows.Count, a, b})
             Assert.Equal({0, 1}, {s.GetStatisticsDGEGInspector(True, 3, 2026, 3, 2026, 2, a, b, 0, 8, e).Rows.Count, s.GetStatisticsDGEGInspectorExportExcel(True, 1, 2026, 12, 2026, 1, a, b, 0, 0, e).Rows.Count})
             Assert.Equal("02InvalidPeriod", s.GetStatisticsDGEGCounty(True, 4, 2026, 3, 2026, {1}.ToList(), a, 0, 0, e).Rows.Count & s.GetStatisticsDGEGCounty(True, 3, 2026, 3, 2026, {1}.ToList(), a, 0, 0, m).Rows(0)!Inspections & e)
-            Assert.EndsWith("Sintra;Periodic;Elec;1;0;50", File.ReadAllText(s.GetExportToExcelStatisticsDGEGOthersCounty(True, 3, 2026, 3, 2026, {1}.ToList(), a, 0, 0, e)).Trim())
+            Using book = DocumentFormat.OpenXml.Packaging.SpreadsheetDocument.Open(s.GetExportToExcelStatisticsDGEGOthersCounty(True, 3, 2026, 3, 2026, {1}.ToList(), a, 0, 0, e), False)
+                Dim lastRow = book.WorkbookPart.WorksheetParts.Single().Worksheet.Descendants(Of DocumentFormat.OpenXml.Spreadsheet.Row)().Last()
+                Assert.Equal("Sintra;Periodic;Elec;1;0;50", String.Join(";", lastRow.Descendants(Of DocumentFormat.OpenXml.Spreadsheet.Text)().Select(Function(t) t.Text)))
+            End Using
         End Sub)
     End Sub
 
