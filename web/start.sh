@@ -33,5 +33,5 @@ fastcgi=$!
 nginx -c "$run/nginx.conf" -p "$run" &
 nginx=$!
 trap 'kill $nginx $fastcgi 2>/dev/null; wait; rm -rf "$run"; exit 0' INT TERM
-echo "Services at http://127.0.0.1:$port/ (Transactions.svc, Feedback.svc, FileTransfer.svc, Configuration.svc, ChecklistProcess.svc)"
+echo "Services at http://127.0.0.1:$port/ (Transactions.svc, Feedback.svc, FileTransfer.svc, Configuration.svc, ChecklistProcess.svc, PropertyInspector.svc)"
 wait
