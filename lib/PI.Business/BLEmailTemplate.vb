@@ -34,8 +34,8 @@ Namespace PI.Business
             Return DeleteRecord(id)
         End Function
 
-        Function Update_EmailTemplate(x As BLEmailTemplate) As Long
-            Return If(DataHelper.Update("EmailTemplate", x) = 0, 0, x.EmailTemplateId)
+        Function Update_EmailTemplate(emailTemplate As BLEmailTemplate) As Long
+            Return If(DataHelper.Update("EmailTemplate", emailTemplate) = 0, 0, emailTemplate.EmailTemplateId)
         End Function
 
         Function CheckDuplicationEmailTemplate(id As Integer, description As String, productId As Integer?, checkListId As Integer?) As Boolean

@@ -4,8 +4,8 @@ Namespace PI.Business
         Property GasTypeId As Long
         Property Description As String
 
-        Function SaveGasType(x As BLGasType, ByRef messageKey As String) As Long
-            Return SaveRecord(x, CountOthers(x.GasTypeId, "Description = ?", x.Description), messageKey)
+        Function SaveGasType(gasType As BLGasType, ByRef messageKey As String) As Long
+            Return SaveRecord(gasType, CountOthers(gasType.GasTypeId, "Description = ?", gasType.Description), messageKey)
         End Function
 
         Function GetGasType(id As Long) As BLGasType

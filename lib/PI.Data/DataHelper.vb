@@ -50,11 +50,11 @@ Namespace PI.Data
             Using connection = Open(), command = Run(connection, sql, values), reader = command.ExecuteReader()
                 While reader.Read()
                     Dim row As New T()
-                    For i = 0 To reader.FieldCount - 1
-                        Dim member = GetType(T).GetProperty(reader.GetName(i), BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
-                        If member IsNot Nothing AndAlso Not reader.IsDBNull(i) Then
+                    For columnIndex = 0 To reader.FieldCount - 1
+                        Dim member = GetType(T).GetProperty(reader.GetName(columnIndex), BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+                        If member IsNot Nothing AndAlso Not reader.IsDBNull(columnIndex) Then
                             Dim target = If(Nullable.GetUnderlyingType(member.PropertyType), member.PropertyType)
-                            member.SetValue(row, If(target.IsEnum, [Enum].ToObject(target, reader.GetValue(i)), Convert.ChangeType(reader.GetValue(i), target)))
+                            member.SetValue(row, If(target.IsEnum, [Enum].ToObject(target, reader.GetValue(columnIndex)), Convert.ChangeType(reader.GetValue(columnIndex), target)))
                         End If
                     Next
                     rows.Add(row)

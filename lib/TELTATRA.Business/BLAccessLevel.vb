@@ -21,8 +21,8 @@ Namespace TELTATRA.Business
         End Function
 
         ''' True when every level of both lists was saved.
-        Function SaveAccesslevels(lstNew As List(Of BLAccessLevel), lstUpdate As List(Of BLAccessLevel)) As Boolean
-            Return lstNew.Concat(lstUpdate).Where(Function(a) InsertAccessLevel(a, Nothing) = 0).Count() = 0
+        Function SaveAccesslevels(newAccessLevels As List(Of BLAccessLevel), updatedAccessLevels As List(Of BLAccessLevel)) As Boolean
+            Return newAccessLevels.Concat(updatedAccessLevels).Where(Function(a) InsertAccessLevel(a, Nothing) = 0).Count() = 0
         End Function
 
         Function InsertAccessLevel(pEntity As BLAccessLevel, ByRef messageKey As String) As Long

@@ -1,13 +1,13 @@
 Namespace TELTATRA.Business
     Public Class BLAgendamentor
-        ''' No id: the technician's inspections of the object.
-        Shared Function UpdateStatusPI(id As Integer?, serv As Long, proj As Long, obj As Integer, tech As Long, Optional endDate As Date? = Nothing, Optional user As Long = 0) As Integer
-            Return DataHelper.Execute("UPDATE Schedule SET status = 'Completed' WHERE (scheduleId = ? OR ? IS NULL AND establishmentId = ? AND inspectorId = ?) AND status IS NOT 'Completed'", id, id, obj, tech)
+        ''' No scheduleId: the technician's inspections of the object.
+        Shared Function UpdateStatusPI(scheduleId As Integer?, projectServiceId As Long, projectId As Long, objectId As Integer, technicianId As Long, Optional endDate As Date? = Nothing, Optional user As Long = 0) As Integer
+            Return DataHelper.Execute("UPDATE Schedule SET status = 'Completed' WHERE (scheduleId = ? OR ? IS NULL AND establishmentId = ? AND inspectorId = ?) AND status IS NOT 'Completed'", scheduleId, scheduleId, objectId, technicianId)
         End Function
 
-        Shared Function ReopenAgendamentorStatusForPI(id As Integer?, serv As Long, proj As Long, obj As Integer, tech As Long, endDate As Date?, user As Long, list As Long) As Integer
-            DataHelper.Execute("UPDATE ChecklistExecution SET EndDate = NULL WHERE ID_CH_tblAgendamentor IN (SELECT scheduleId FROM Schedule WHERE scheduleId = ? AND status = 'Completed') AND ? IN (0, ID_PI_Checklist)", id, list)
-            Return DataHelper.Execute("UPDATE Schedule SET status = 'Reopened' WHERE scheduleId = ? AND status = 'Completed'", id)
+        Shared Function ReopenAgendamentorStatusForPI(scheduleId As Integer?, projectServiceId As Long, projectId As Long, objectId As Integer, technicianId As Long, endDate As Date?, user As Long, checklistId As Long) As Integer
+            DataHelper.Execute("UPDATE ChecklistExecution SET EndDate = NULL WHERE ID_CH_tblAgendamentor IN (SELECT scheduleId FROM Schedule WHERE scheduleId = ? AND status = 'Completed') AND ? IN (0, ID_PI_Checklist)", scheduleId, checklistId)
+            Return DataHelper.Execute("UPDATE Schedule SET status = 'Reopened' WHERE scheduleId = ? AND status = 'Completed'", scheduleId)
         End Function
 
         Function GetProductIdByScheduleId(scheduleId As Long) As Integer

@@ -2,8 +2,8 @@ Namespace TELTATRA.Business
     Public Class BLAnnualConsultantReport
         Inherits BLScheduleStatistics
 
-        Function GetAnnaualConsultantReport(t As Integer, w As Long, s As Boolean, f As Date, u As Date, p As Integer, d As Long, ByRef n As Integer) As DataTable
-            Return Management("technician, month, ", t, w, s, f, u, p, d, n)
+        Function GetAnnaualConsultantReport(technicianId As Integer, workshopId As Long, isScheduleDate As Boolean, fromDate As Date, toDate As Date, productId As Integer, delegationAddressId As Long, ByRef workingDays As Integer) As DataTable
+            Return Management("technician, month, ", technicianId, workshopId, isScheduleDate, fromDate, toDate, productId, delegationAddressId, workingDays)
         End Function
     End Class
 End Namespace

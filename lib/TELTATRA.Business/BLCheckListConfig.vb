@@ -23,32 +23,32 @@ Namespace TELTATRA.Business
             Return DataHelper.Query(Of BLCheckListConfig)("SELECT * FROM CheckListConfig WHERE " & where & " ORDER BY ParentId, SortOrder, ID", values)
         End Function
 
-        Shared Function GetConfiqurationList(checklistId As Long, id As Long) As Nodes
-            Return Rows("ID_PI_Checklist = ? AND (? = 0 OR " & Subtree & ")", checklistId, id, id)
+        Shared Function GetConfiqurationList(checklistId As Long, configurationId As Long) As Nodes
+            Return Rows("ID_PI_Checklist = ? AND (? = 0 OR " & Subtree & ")", checklistId, configurationId, configurationId)
         End Function
 
-        Function GetChecklistConfiqurationsByID(checklistId As Long, id As Long) As Nodes
-            Return Rows("ID_PI_Checklist = ? AND ID = ?", checklistId, id)
+        Function GetChecklistConfiqurationsByID(checklistId As Long, configurationId As Long) As Nodes
+            Return Rows("ID_PI_Checklist = ? AND ID = ?", checklistId, configurationId)
         End Function
 
-        Function GetChecklistConfigurationData(id As Long) As BLCheckListConfig
-            Return Rows("ID = ?", id).FirstOrDefault()
+        Function GetChecklistConfigurationData(configurationId As Long) As BLCheckListConfig
+            Return Rows("ID = ?", configurationId).FirstOrDefault()
         End Function
 
-        Shared Function GetConfiqurationListExist(checklistId As Long, id As Long) As Boolean
-            Return Rows("ID_PI_Checklist = ? AND ParentId = ?", checklistId, id).Count > 0
+        Shared Function GetConfiqurationListExist(checklistId As Long, configurationId As Long) As Boolean
+            Return Rows("ID_PI_Checklist = ? AND ParentId = ?", checklistId, configurationId).Count > 0
         End Function
 
-        Function GetConfiqurationParentSet(id As Long, checklistId As Integer) As Nodes
-            Return Rows("ID_PI_Checklist = ? AND ParentId = (SELECT ParentId FROM CheckListConfig WHERE ID = ?)", checklistId, id)
+        Function GetConfiqurationParentSet(configurationId As Long, checklistId As Integer) As Nodes
+            Return Rows("ID_PI_Checklist = ? AND ParentId = (SELECT ParentId FROM CheckListConfig WHERE ID = ?)", checklistId, configurationId)
         End Function
 
         Function GetAllChildsForParent(parentId As Long) As Nodes
             Return Rows("ParentId = ?", parentId)
         End Function
 
-        Shared Function GetMoveToConfigureationList(checklistId As Integer, id As Integer) As Nodes
-            Return Rows("ID_PI_Checklist = ? AND NOT " & Subtree, checklistId, id)
+        Shared Function GetMoveToConfigureationList(checklistId As Integer, moveToId As Integer) As Nodes
+            Return Rows("ID_PI_Checklist = ? AND NOT " & Subtree, checklistId, moveToId)
         End Function
 
         Shared Function GetTypesPositiveORNegativeAnswer(checklistId As Long, positive As Boolean, numeric As Boolean) As Nodes
@@ -59,12 +59,12 @@ Namespace TELTATRA.Business
             Return Rows("ID_PI_Checklist = ? AND IsDefault = 1", checklistId)
         End Function
 
-        Function CheckReportTemplate(checklistId As Long, id As Long) As String
-            Return GetChecklistConfiqurationsByID(checklistId, id).Select(Function(c) c.BookMark).FirstOrDefault()
+        Function CheckReportTemplate(checklistId As Long, questionId As Long) As String
+            Return GetChecklistConfiqurationsByID(checklistId, questionId).Select(Function(c) c.BookMark).FirstOrDefault()
         End Function
 
-        Function CheckReportTemplate(id As Long) As Long
-            Return Rows("ID = ? AND BookMark <> ''", id).Count
+        Function CheckReportTemplate(questionId As Long) As Long
+            Return Rows("ID = ? AND BookMark <> ''", questionId).Count
         End Function
 
         Function CheckFormulaConfigured(formulaHeaderId As Long) As Boolean
@@ -81,8 +81,8 @@ Namespace TELTATRA.Business
             Return DataHelper.Update("CheckListConfig", node) > 0
         End Function
 
-        Function DeleteConfiqurationList(id As Long, userName As String) As Boolean
-            Return DataHelper.Execute("DELETE FROM CheckListConfig WHERE " & Subtree, id) > 0
+        Function DeleteConfiqurationList(configurationId As Long, userName As String) As Boolean
+            Return DataHelper.Execute("DELETE FROM CheckListConfig WHERE " & Subtree, configurationId) > 0
         End Function
 
         Function UpdateChecklistConfigAlterImage(node As BLCheckListConfig) As Boolean
@@ -93,28 +93,28 @@ Namespace TELTATRA.Business
             Return DataHelper.Execute("UPDATE CheckListConfig SET PreAttachedImage = ? WHERE ID = ?", node.PreAttachedImage, node.ID) > 0
         End Function
 
-        Function UpdateSortOrder(checklistId As Long, sourceId As Long, destId As Long, dropPosition As String) As Boolean
-            Dim dest = Rows("ID_PI_Checklist = ? AND ID = ? AND NOT " & Subtree, checklistId, destId, sourceId).FirstOrDefault()
-            If dest Is Nothing Then Return False
-            Dim inside = dropPosition <> "before" AndAlso dropPosition <> "after", parent = If(inside, destId, dest.ParentId)
-            Dim order = If(inside, 1, dest.SortOrder + If(dropPosition = "after", 1, 0))
+        Function UpdateSortOrder(checklistId As Long, sourceId As Long, destinationId As Long, dropPosition As String) As Boolean
+            Dim destinationNode = Rows("ID_PI_Checklist = ? AND ID = ? AND NOT " & Subtree, checklistId, destinationId, sourceId).FirstOrDefault()
+            If destinationNode Is Nothing Then Return False
+            Dim inside = dropPosition <> "before" AndAlso dropPosition <> "after", parent = If(inside, destinationId, destinationNode.ParentId)
+            Dim order = If(inside, 1, destinationNode.SortOrder + If(dropPosition = "after", 1, 0))
             DataHelper.Execute("UPDATE CheckListConfig SET SortOrder = SortOrder + 1 WHERE ParentId = ? AND SortOrder >= ? AND ID_PI_Checklist = ?", parent, order, checklistId)
             Return DataHelper.Execute("UPDATE CheckListConfig SET ParentId = ?, SortOrder = ? WHERE ID = ? AND ID_PI_Checklist = ?", parent, order, sourceId, checklistId) > 0
         End Function
 
         ''' Copies nodes parents first, up to maxLevel levels, into the checklist (0: their own); a parent not among them: itself, its copy or the root.
         Private Shared Function CopyNodes(nodes As Nodes, checklistId As Long, Optional maxLevel As Integer = 99) As Integer
-            Dim ids As New Dictionary(Of Long, Long) From {{0, 0}}
+            Dim copyIds As New Dictionary(Of Long, Long) From {{0, 0}}
             For level = 1 To maxLevel
-                For Each n In nodes.Where(Function(x) Not ids.ContainsKey(x.ID) AndAlso (ids.ContainsKey(x.ParentId) OrElse Not nodes.Any(Function(p) p.ID = x.ParentId))).ToList()
-                    Dim copy As BLCheckListConfig = n.MemberwiseClone()
-                    If checklistId <> 0 AndAlso checklistId <> n.ID_PI_Checklist Then copy.ID_PI_Checklist = checklistId : copy.TemplateConfigId = n.ID
-                    copy.ParentId = If(ids.ContainsKey(n.ParentId), ids(n.ParentId), Convert.ToInt64(DataHelper.Scalar("SELECT ID FROM CheckListConfig WHERE ID_PI_Checklist = ? AND ? IN (ID, TemplateConfigId)", copy.ID_PI_Checklist, n.ParentId)))
+                For Each node In nodes.Where(Function(x) Not copyIds.ContainsKey(x.ID) AndAlso (copyIds.ContainsKey(x.ParentId) OrElse Not nodes.Any(Function(p) p.ID = x.ParentId))).ToList()
+                    Dim copy As BLCheckListConfig = node.MemberwiseClone()
+                    If checklistId <> 0 AndAlso checklistId <> node.ID_PI_Checklist Then copy.ID_PI_Checklist = checklistId : copy.TemplateConfigId = node.ID
+                    copy.ParentId = If(copyIds.ContainsKey(node.ParentId), copyIds(node.ParentId), Convert.ToInt64(DataHelper.Scalar("SELECT ID FROM CheckListConfig WHERE ID_PI_Checklist = ? AND ? IN (ID, TemplateConfigId)", copy.ID_PI_Checklist, node.ParentId)))
                     copy.ID = 0
-                    ids(n.ID) = DataHelper.Insert("CheckListConfig", copy)
+                    copyIds(node.ID) = DataHelper.Insert("CheckListConfig", copy)
                 Next
             Next
-            Return ids.Count - 1
+            Return copyIds.Count - 1
         End Function
 
         Function InsertNewServiceCheckListNodes(sourceId As Long, checklistId As Long, selectMode As Boolean, nodes As Nodes) As Boolean
@@ -126,8 +126,8 @@ Namespace TELTATRA.Business
             Return CopyNodes(nodes, 0, maxLevel) = nodes.Count
         End Function
 
-        Function GenerateDuplicateRecords(id As Long, checklistId As Integer, duplicateBookMark As Boolean) As Boolean
-            Dim nodes = GetConfiqurationList(checklistId, id)
+        Function GenerateDuplicateRecords(selectedId As Long, checklistId As Integer, duplicateBookMark As Boolean) As Boolean
+            Dim nodes = GetConfiqurationList(checklistId, selectedId)
             If Not duplicateBookMark Then nodes.ForEach(Sub(n) n.BookMark = Nothing)
             Return CopyNodes(nodes, checklistId) > 0
         End Function
@@ -139,8 +139,8 @@ Namespace TELTATRA.Business
             Return DataHelper.QueryFirst(Of BLServiceTypes)("SELECT *, EXISTS (SELECT 1 FROM CheckListConfig WHERE " & NotCopied & ") AS IsUpdateAvailable FROM Checklist WHERE checklistId = (SELECT TemplateChecklistId FROM Checklist WHERE checklistId = ?)", checklistId, checklistId, checklistId)
         End Function
 
-        Function UpdateCheckListFromTemplateChecklist(userId As Integer, checklistId As Long, ids As List(Of Long)) As Boolean
-            Return CopyNodes(Rows(NotCopied, checklistId, checklistId).Where(Function(n) ids.Contains(n.ID)).ToList(), checklistId) > 0
+        Function UpdateCheckListFromTemplateChecklist(userId As Integer, checklistId As Long, templateConfigurationIds As List(Of Long)) As Boolean
+            Return CopyNodes(Rows(NotCopied, checklistId, checklistId).Where(Function(n) templateConfigurationIds.Contains(n.ID)).ToList(), checklistId) > 0
         End Function
     End Class
 End Namespace

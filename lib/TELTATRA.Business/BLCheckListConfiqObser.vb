@@ -5,14 +5,14 @@ Namespace TELTATRA.Business
         Property ColumnName As String
         Property SortOrder As Integer
 
-        Function GetObsColumns(configId As Integer) As List(Of BLCheckListConfiqObser)
-            Return DataHelper.Query(Of BLCheckListConfiqObser)("SELECT * FROM CheckListConfiqObser WHERE ID_PI_ChecklistConfiguration = ? ORDER BY SortOrder", configId)
+        Function GetObsColumns(configurationId As Integer) As List(Of BLCheckListConfiqObser)
+            Return DataHelper.Query(Of BLCheckListConfiqObser)("SELECT * FROM CheckListConfiqObser WHERE ID_PI_ChecklistConfiguration = ? ORDER BY SortOrder", configurationId)
         End Function
 
         ''' Saves each column to the node (new while ID is 0); gives the number saved, 0 for an unknown node.
-        Function InsertServiceConfiqObsColumns(configId As Integer, columns As List(Of BLCheckListConfiqObser)) As Long
-            If New BLCheckListConfig().GetChecklistConfigurationData(configId) Is Nothing Then Return 0
-            columns.ForEach(Sub(c) c.ID_PI_ChecklistConfiguration = configId)
+        Function InsertServiceConfiqObsColumns(configurationId As Integer, columns As List(Of BLCheckListConfiqObser)) As Long
+            If New BLCheckListConfig().GetChecklistConfigurationData(configurationId) Is Nothing Then Return 0
+            columns.ForEach(Sub(c) c.ID_PI_ChecklistConfiguration = configurationId)
             Return columns.LongCount(Function(c) DataHelper.Save("CheckListConfiqObser", c) <> 0)
         End Function
     End Class

@@ -8,12 +8,12 @@ Namespace TELTATRA.Business
             Return items.All(Function(i) DataHelper.Save("CheckListExeCmpHistory", i) > 0)
         End Function
 
-        Function GetCompanyhistorydetails(executionId As Long, id As Long) As List(Of BLCheckListExeCmpHistory)
-            Return DataHelper.Query(Of BLCheckListExeCmpHistory)("SELECT * FROM CheckListExeCmpHistory WHERE dbExecutionId = ? AND ? IN (0, dbID)", executionId, id)
+        Function GetCompanyhistorydetails(executionId As Long, companyHistoryId As Long) As List(Of BLCheckListExeCmpHistory)
+            Return DataHelper.Query(Of BLCheckListExeCmpHistory)("SELECT * FROM CheckListExeCmpHistory WHERE dbExecutionId = ? AND ? IN (0, dbID)", executionId, companyHistoryId)
         End Function
 
-        Function DeleteChecklistExecutionCompanyHistory(executionId As Long, id As Long) As Boolean
-            Return DataHelper.Execute("DELETE FROM CheckListExeCmpHistory WHERE dbExecutionId = ? AND ? IN (0, dbID)", executionId, id) > 0
+        Function DeleteChecklistExecutionCompanyHistory(executionId As Long, companyHistoryId As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM CheckListExeCmpHistory WHERE dbExecutionId = ? AND ? IN (0, dbID)", executionId, companyHistoryId) > 0
         End Function
     End Class
 End Namespace

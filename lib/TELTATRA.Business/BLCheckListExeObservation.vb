@@ -8,8 +8,8 @@ Namespace TELTATRA.Business
         Property dbRowNumber As Long
         Property dbObservationText As String
 
-        Function GetObservationColumns(id As Long, Optional existing As List(Of BLCheckListExeObservation) = Nothing) As List(Of BLCheckListExeObservation)
-            Return DataHelper.Query(Of BLCheckListExeObservation)("SELECT ID AS dbColumnId, ColumnName AS dbColumnName FROM CheckListConfiqObser WHERE ID_PI_ChecklistConfiguration = ? ORDER BY SortOrder", id).
+        Function GetObservationColumns(checklistConfigurationId As Long, Optional existing As List(Of BLCheckListExeObservation) = Nothing) As List(Of BLCheckListExeObservation)
+            Return DataHelper.Query(Of BLCheckListExeObservation)("SELECT ID AS dbColumnId, ColumnName AS dbColumnName FROM CheckListConfiqObser WHERE ID_PI_ChecklistConfiguration = ? ORDER BY SortOrder", checklistConfigurationId).
                 Where(Function(c) existing Is Nothing OrElse Not existing.Any(Function(e) e.dbColumnId = c.dbColumnId)).ToList()
         End Function
 

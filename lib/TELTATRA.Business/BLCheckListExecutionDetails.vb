@@ -18,34 +18,34 @@ Namespace TELTATRA.Business
         ''' Executions e, answers d; each id not 0 narrows them.
         Friend Const Filter = " FROM ChecklistExecution e LEFT JOIN ChecklistExecutionDetails d ON e.ID = ID_PI_ChecklistExecution WHERE ? IN (0, ID_PI_ChecklistConfiguration) AND ? IN (0, ID_PI_Checklist) AND ? IN (0, d.ID) AND ? IN (0, e.ID) AND ? IN (0, ID_CH_tblAgendamentor) AND ? IN (0, ID_Project) AND ? IN (0, ID_ProjectService)"
 
-        Shared Function GetExecutionDetailsdata(q As Long, list As Long, id As Long, exe As Long, sched As Integer, proj As Integer, serv As Integer) As List(Of BLCheckListExecutionDetails)
-            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.*" & Filter & " AND d.ID", q, list, id, exe, sched, proj, serv)
+        Shared Function GetExecutionDetailsdata(questionId As Long, checklistId As Long, executionDetailsId As Long, executionId As Long, scheduleId As Integer, projectId As Integer, projectServiceId As Integer) As List(Of BLCheckListExecutionDetails)
+            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.*" & Filter & " AND d.ID", questionId, checklistId, executionDetailsId, executionId, scheduleId, projectId, projectServiceId)
         End Function
 
-        Shared Function DeleteCheckListExecutionDetails(id As Long) As Boolean
-            Return DataHelper.Execute("DELETE FROM ChecklistExecutionDetails WHERE ID = ?", id) > 0
+        Shared Function DeleteCheckListExecutionDetails(executionDetailsId As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM ChecklistExecutionDetails WHERE ID = ?", executionDetailsId) > 0
         End Function
 
         ''' The last non-conformity found.
-        Shared Function GetAlert(q As Long) As String
-            Return GetExecutionDetailsdata(q, 0, 0, 0, 0, 0, 0).LastOrDefault(Function(d) d.NonConfirmation <> "")?.NonConfirmation
+        Shared Function GetAlert(questionId As Long) As String
+            Return GetExecutionDetailsdata(questionId, 0, 0, 0, 0, 0, 0).LastOrDefault(Function(d) d.NonConfirmation <> "")?.NonConfirmation
         End Function
 
-        Function ValidateMultipleAnswerList(exe As Long, id As Long, parent As Long) As List(Of BLCheckListExecutionDetails)
-            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.* FROM ChecklistExecutionDetails d JOIN CheckListConfig c ON c.ID = ID_PI_ChecklistConfiguration WHERE ID_PI_ChecklistExecution = ? AND d.ID <> ? AND ParentId = ?", exe, id, parent)
+        Function ValidateMultipleAnswerList(executionId As Long, executionDetailsId As Long, parent As Long) As List(Of BLCheckListExecutionDetails)
+            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.* FROM ChecklistExecutionDetails d JOIN CheckListConfig c ON c.ID = ID_PI_ChecklistConfiguration WHERE ID_PI_ChecklistExecution = ? AND d.ID <> ? AND ParentId = ?", executionId, executionDetailsId, parent)
         End Function
 
         ''' Questions: nodes without children.
-        Function GetQuestionsCount(exe As Long, list As Long) As String
-            Return GetExecutionDetailsdata(0, 0, 0, exe, 0, 0, 0).Count & "/" & DataHelper.Scalar("SELECT count(*) FROM CheckListConfig WHERE ID_PI_Checklist = ? AND ID NOT IN (SELECT ParentId FROM CheckListConfig)", list)
+        Function GetQuestionsCount(executionId As Long, checklistId As Long) As String
+            Return GetExecutionDetailsdata(0, 0, 0, executionId, 0, 0, 0).Count & "/" & DataHelper.Scalar("SELECT count(*) FROM CheckListConfig WHERE ID_PI_Checklist = ? AND ID NOT IN (SELECT ParentId FROM CheckListConfig)", checklistId)
         End Function
 
-        Function GetLastExecutedData(exe As Long) As String
-            Return GetExecutionDetailsdata(0, 0, 0, exe, 0, 0, 0).LastOrDefault()?.ID_PI_ChecklistConfiguration
+        Function GetLastExecutedData(executionId As Long) As String
+            Return GetExecutionDetailsdata(0, 0, 0, executionId, 0, 0, 0).LastOrDefault()?.ID_PI_ChecklistConfiguration
         End Function
 
-        Function UpdateFormulaResult(id As Long, formula As Long) As Boolean
-            Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_FormulaResultsHeader = ? WHERE ID = ?", formula, id) > 0
+        Function UpdateFormulaResult(executionDetailsId As Long, formula As Long) As Boolean
+            Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_FormulaResultsHeader = ? WHERE ID = ?", formula, executionDetailsId) > 0
         End Function
 
         Shared Function GetRiskFactorForRelavantScale(scale As Integer) As List(Of BLCheckListExecutionDetails)

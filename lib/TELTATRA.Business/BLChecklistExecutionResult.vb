@@ -6,8 +6,8 @@ Namespace TELTATRA.Business
         Property TotalScore As Decimal
         Property Observation As String
 
-        Function GetChecklistExecutionResult(id As Long) As List(Of BLChecklistExecutionResult)
-            Return DataHelper.Query(Of BLChecklistExecutionResult)("SELECT * FROM ChecklistExecutionResult WHERE ExecutionId = ?", id)
+        Function GetChecklistExecutionResult(checklistExecutionId As Long) As List(Of BLChecklistExecutionResult)
+            Return DataHelper.Query(Of BLChecklistExecutionResult)("SELECT * FROM ChecklistExecutionResult WHERE ExecutionId = ?", checklistExecutionId)
         End Function
 
         Function InsertChecklistExecutionResult(item As BLChecklistExecutionResult) As Long
@@ -19,15 +19,15 @@ Namespace TELTATRA.Business
             Return If(DataHelper.Update("ChecklistExecutionResult", item) = 0, 0, item.ID)
         End Function
 
-        Function DeleteChecklistExecutionResult(id As Long) As Boolean
-            Return DataHelper.Execute("DELETE FROM ChecklistExecutionResult WHERE ExecutionId = ?", id) > 0
+        Function DeleteChecklistExecutionResult(checklistExecutionId As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM ChecklistExecutionResult WHERE ExecutionId = ?", checklistExecutionId) > 0
         End Function
 
         ''' Stores the questions answered and their Scale's sum in the execution's result.
-        Function ReCalculateChecklistValues(id As Long) As BLChecklistExecutionResult
-            Dim r = DataHelper.QueryFirst(Of BLChecklistExecutionResult)("SELECT r.*, e.ID AS ExecutionId, count(DISTINCT ID_PI_ChecklistConfiguration) AS ExecutedQuestionCount, total(Scale) AS TotalScore FROM ChecklistExecution e LEFT JOIN ChecklistExecutionResult r ON r.ExecutionId = e.ID LEFT JOIN ChecklistExecutionDetails ON ID_PI_ChecklistExecution = e.ID WHERE e.ID = ? GROUP BY e.ID", id)
-            If r IsNot Nothing Then r.ID = DataHelper.Save("ChecklistExecutionResult", r)
-            Return r
+        Function ReCalculateChecklistValues(checklistExecutionId As Long) As BLChecklistExecutionResult
+            Dim result = DataHelper.QueryFirst(Of BLChecklistExecutionResult)("SELECT r.*, e.ID AS ExecutionId, count(DISTINCT ID_PI_ChecklistConfiguration) AS ExecutedQuestionCount, total(Scale) AS TotalScore FROM ChecklistExecution e LEFT JOIN ChecklistExecutionResult r ON r.ExecutionId = e.ID LEFT JOIN ChecklistExecutionDetails ON ID_PI_ChecklistExecution = e.ID WHERE e.ID = ? GROUP BY e.ID", checklistExecutionId)
+            If result IsNot Nothing Then result.ID = DataHelper.Save("ChecklistExecutionResult", result)
+            Return result
         End Function
     End Class
 End Namespace

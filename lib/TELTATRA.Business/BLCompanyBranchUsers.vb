@@ -7,12 +7,12 @@ Namespace TELTATRA.Business
         Property CreatedUserId As Integer
 
         ''' One row per employee and branch: saving the pair again updates it. Returns the id.
-        Function SaveOrUpdateCompanyBranchUsers(e As Integer, b As Integer, u As Integer) As Long
-            Return DataHelper.Save("CompanyBranchUsers", New BLCompanyBranchUsers With {.CompanyBranchUsersId = GetCompanyBranchId(e, b), .EmployeeId = e, .ClientAddressId = b, .CreatedUserId = u})
+        Function SaveOrUpdateCompanyBranchUsers(pEmployeeId As Integer, pClientAddressId As Integer, pCreatedUserId As Integer) As Long
+            Return DataHelper.Save("CompanyBranchUsers", New BLCompanyBranchUsers With {.CompanyBranchUsersId = GetCompanyBranchId(pEmployeeId, pClientAddressId), .EmployeeId = pEmployeeId, .ClientAddressId = pClientAddressId, .CreatedUserId = pCreatedUserId})
         End Function
 
-        Function GetCompanyBranchId(e As Integer, b As Integer) As Integer
-            Return Rows("EmployeeId = ? AND ClientAddressId = ?", e, b).Sum(Function(x) x.CompanyBranchUsersId)
+        Function GetCompanyBranchId(pEmployeeId As Integer, pClientAddressId As Integer) As Integer
+            Return Rows("EmployeeId = ? AND ClientAddressId = ?", pEmployeeId, pClientAddressId).Sum(Function(x) x.CompanyBranchUsersId)
         End Function
 
         Function DeleteCompany(id As Long) As Boolean

@@ -9,16 +9,16 @@ Namespace TELTATRA.Business
             Return ById(id).FirstOrDefault()
         End Function
 
-        Function SaveCounty(x As BLCounty, ByRef m As String) As String
-            Return SaveRecord(x, CheckDuplicationForCounty(x.Name, x.DistrictId, x.CountyId), m)
+        Function SaveCounty(county As BLCounty, ByRef messageKey As String) As String
+            Return SaveRecord(county, CheckDuplicationForCounty(county.Name, county.DistrictId, county.CountyId), messageKey)
         End Function
 
-        Function CheckDuplicationForCounty(name As String, d As Long, Optional id As Long = 0) As Integer
-            Return CountOthers(id, "Name = ? AND DistrictId = ?", name, d)
+        Function CheckDuplicationForCounty(name As String, pDistrictId As Long, Optional id As Long = 0) As Integer
+            Return CountOthers(id, "Name = ? AND DistrictId = ?", name, pDistrictId)
         End Function
 
-        Function GetPagingCounty(i As Integer, n As Integer, ByRef c As Integer, f As String, s As String) As List(Of BLCounty)
-            Return DataHelper.Page(Of BLCounty)("SELECT * FROM County WHERE Name LIKE ?", i, n, c, s, DataHelper.Contains(f))
+        Function GetPagingCounty(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filter As String, sorting As String) As List(Of BLCounty)
+            Return DataHelper.Page(Of BLCounty)("SELECT * FROM County WHERE Name LIKE ?", pageIndex, pageSize, recordCount, sorting, DataHelper.Contains(filter))
         End Function
 
         Function DeleteCounty(id As Long) As Long

@@ -18,9 +18,9 @@ Namespace TELTATRA.Business
             Return DataHelper.Query(Of BLDefects)("SELECT * FROM Defects WHERE ProjectId = ? AND ? IN (0, ProjectObjectId)", projectId, objectId)
         End Function
 
-        Function DeleteDefects(id As Long) As Long
-            DataHelper.Execute("DELETE FROM DefectsImages WHERE DefectsId = ?", id)
-            Return DataHelper.Execute("DELETE FROM Defects WHERE DefectsId = ?", id)
+        Function DeleteDefects(defectId As Long) As Long
+            DataHelper.Execute("DELETE FROM DefectsImages WHERE DefectsId = ?", defectId)
+            Return DataHelper.Execute("DELETE FROM Defects WHERE DefectsId = ?", defectId)
         End Function
     End Class
 End Namespace

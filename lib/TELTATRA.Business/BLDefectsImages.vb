@@ -8,12 +8,12 @@ Namespace TELTATRA.Business
             Return DataHelper.Insert("DefectsImages", item)
         End Function
 
-        Function GetDefectsImagesPagingData(id As Long) As List(Of BLDefectsImages)
-            Return DataHelper.Query(Of BLDefectsImages)("SELECT * FROM DefectsImages WHERE DefectsId = ?", id)
+        Function GetDefectsImagesPagingData(defectId As Long) As List(Of BLDefectsImages)
+            Return DataHelper.Query(Of BLDefectsImages)("SELECT * FROM DefectsImages WHERE DefectsId = ?", defectId)
         End Function
 
-        Function DeleteDefectsImages(id As Long, Optional defectId As Long = 0) As Long
-            Return DataHelper.Execute("DELETE FROM DefectsImages WHERE DefectsImagesId = ? OR DefectsId = ?", id, defectId)
+        Function DeleteDefectsImages(defectImageId As Long, Optional defectId As Long = 0) As Long
+            Return DataHelper.Execute("DELETE FROM DefectsImages WHERE DefectsImagesId = ? OR DefectsId = ?", defectImageId, defectId)
         End Function
     End Class
 End Namespace

@@ -13,16 +13,16 @@ Namespace TELTATRA.Business
             Return Rows("1 ORDER BY Description")
         End Function
 
-        Function SaveDistrict(x As BLDistrict, ByRef m As String) As String
-            Return SaveRecord(x, CheckDuplicationForDistrict(x.Description, x.DistrictId, x.CountryId), m)
+        Function SaveDistrict(district As BLDistrict, ByRef messageKey As String) As String
+            Return SaveRecord(district, CheckDuplicationForDistrict(district.Description, district.DistrictId, district.CountryId), messageKey)
         End Function
 
-        Function CheckDuplicationForDistrict(d As String, id As Long, c As Integer) As Integer
-            Return CountOthers(id, "Description = ? AND CountryId = ?", d, c)
+        Function CheckDuplicationForDistrict(pDescription As String, id As Long, pCountryId As Integer) As Integer
+            Return CountOthers(id, "Description = ? AND CountryId = ?", pDescription, pCountryId)
         End Function
 
-        Function GetPagingDistrict(i As Integer, n As Integer, ByRef c As Integer, f As String, s As String) As List(Of BLDistrict)
-            Return PageOf(i, n, c, s, f)
+        Function GetPagingDistrict(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filter As String, sorting As String) As List(Of BLDistrict)
+            Return PageOf(pageIndex, pageSize, recordCount, sorting, filter)
         End Function
 
         Function DeleteDistrict(id As Long) As Long

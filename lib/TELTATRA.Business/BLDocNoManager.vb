@@ -10,8 +10,8 @@ Namespace TELTATRA.Business
         Property NumberFormat As String
         Property LastNumber As Long
 
-        Function SaveDocNoManager(x As BLDocNoManager, ByRef messageKey As String) As Long
-            Return SaveRecord(x, CountOthers(x.DocNoManagerId, "DocumentType = ? AND Year = ? AND ProductId = ?", x.DocumentType, x.Year, x.ProductId), messageKey)
+        Function SaveDocNoManager(sequence As BLDocNoManager, ByRef messageKey As String) As Long
+            Return SaveRecord(sequence, CountOthers(sequence.DocNoManagerId, "DocumentType = ? AND Year = ? AND ProductId = ?", sequence.DocumentType, sequence.Year, sequence.ProductId), messageKey)
         End Function
 
         Function GetDocNoManager(id As Long) As BLDocNoManager
@@ -40,10 +40,10 @@ Namespace TELTATRA.Business
         End Function
 
         ''' Next number of the year of the document, else schedule, else creation date; "" where no sequence.
-        Function GetDocumentNoBasedOnYear(docType As String, employeeId As Long, created As Date, scheduled As Date, productId As Integer, scheduleId As Long?, documentDate As Date, reference As String, clientId As Integer?, verticalId As Integer?) As String
+        Function GetDocumentNoBasedOnYear(pDocumentType As String, employeeId As Long, created As Date, scheduled As Date, productId As Integer, scheduleId As Long?, documentDate As Date, reference As String, clientId As Integer?, verticalId As Integer?) As String
             Dim year = If(documentDate > Date.MinValue, documentDate, If(scheduled > Date.MinValue, scheduled, created)).Year
-            Dim x = DataHelper.QueryFirst(Of BLDocNoManager)("UPDATE DocNoManager SET LastNumber = LastNumber + 1 WHERE DocNoManagerId = (SELECT DocNoManagerId FROM DocNoManager WHERE DocumentType = ? AND Year = ? AND ProductId IN (0, ?) ORDER BY ProductId DESC LIMIT 1) RETURNING *", docType, year, productId)
-            Return If(x Is Nothing, "", x.Prefix & x.LastNumber.ToString(x.NumberFormat))
+            Dim sequence = DataHelper.QueryFirst(Of BLDocNoManager)("UPDATE DocNoManager SET LastNumber = LastNumber + 1 WHERE DocNoManagerId = (SELECT DocNoManagerId FROM DocNoManager WHERE DocumentType = ? AND Year = ? AND ProductId IN (0, ?) ORDER BY ProductId DESC LIMIT 1) RETURNING *", pDocumentType, year, productId)
+            Return If(sequence Is Nothing, "", sequence.Prefix & sequence.LastNumber.ToString(sequence.NumberFormat))
         End Function
     End Class
 End Namespace

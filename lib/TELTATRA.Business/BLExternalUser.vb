@@ -6,8 +6,8 @@ Namespace TELTATRA.Business
         Property Name As String
         Property EmailId As String
 
-        Function GetClientPortalUsersPagingData(i As Integer, n As Integer, ByRef c As Integer, f As String, entityId As Long) As List(Of BLExternalUser)
-            Return DataHelper.Page(Of BLExternalUser)("SELECT * FROM ExternalUser WHERE ? IN (0, EntityId) AND Name || EmailId LIKE ?", i, n, c, "Name", entityId, DataHelper.Contains(f))
+        Function GetClientPortalUsersPagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filter As String, entityId As Long) As List(Of BLExternalUser)
+            Return DataHelper.Page(Of BLExternalUser)("SELECT * FROM ExternalUser WHERE ? IN (0, EntityId) AND Name || EmailId LIKE ?", pageIndex, pageSize, recordCount, "Name", entityId, DataHelper.Contains(filter))
         End Function
 
         Function GetExternalUsersById(id As Long) As BLExternalUser

@@ -26,14 +26,14 @@ Namespace TELTATRA.Business
 
         ''' The files of the list that the server lacks or holds with another size.
         Public Function CompareFileToSynchronize(fileDetail As List(Of BLFileProperty)) As List(Of BLFileProperty)
-            Return fileDetail.Where(Function(f)
-                                        Dim serverFile As New FileInfo(GetFilePath(f.FileName, f.FileType))
-                                        Return Not serverFile.Exists OrElse serverFile.Length <> f.FileSize
+            Return fileDetail.Where(Function(fileProperty)
+                                        Dim serverFile As New FileInfo(GetFilePath(fileProperty.FileName, fileProperty.FileType))
+                                        Return Not serverFile.Exists OrElse serverFile.Length <> fileProperty.FileSize
                                     End Function).ToList()
         End Function
 
-        ''' Writes the files; one that exists is kept unless IsOverWrite, and named in strMsg.
-        Public Function SynchronizeFile(fileInfo As List(Of BLFileInfo), IsOverWrite As Boolean, ByRef strMsg As String) As Boolean
+        ''' Writes the files; one that exists is kept unless IsOverWrite, and named in message.
+        Public Function SynchronizeFile(fileInfo As List(Of BLFileInfo), IsOverWrite As Boolean, ByRef message As String) As Boolean
             Dim skipped As New List(Of String)
             For Each info In fileInfo
                 If Not IsOverWrite AndAlso File.Exists(GetFilePath(info.FileName, info.FileType)) Then
@@ -42,7 +42,7 @@ Namespace TELTATRA.Business
                     UploadFile(info.FileBytes, info.FileName, info.FileType)
                 End If
             Next
-            strMsg = If(skipped.Count = 0, String.Empty, "Already exists: " & String.Join(", ", skipped))
+            message = If(skipped.Count = 0, String.Empty, "Already exists: " & String.Join(", ", skipped))
             Return skipped.Count = 0
         End Function
 

@@ -7,14 +7,14 @@ Namespace TELTATRA.Business
         End Function
 
         ''' False where the import has no objectives.
-        Function DeleteImportQuarterlyRecordsDetails(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Integer, id As Long) As Boolean
-            Return DataHelper.Execute("DELETE FROM QuarterlyObjectiveImportDetails WHERE QuarterlyObjectiveImportId" & OfClient & ")", id, clientId, verticalId) > 0
+        Function DeleteImportQuarterlyRecordsDetails(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Integer, importId As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM QuarterlyObjectiveImportDetails WHERE QuarterlyObjectiveImportId" & OfClient & ")", importId, clientId, verticalId) > 0
         End Function
 
         ''' False where the import is unknown or already rolled back.
-        Function DoRollBack(userId As Integer, clientId As Integer, verticalId As Integer, languageId As Integer, id As Integer) As Boolean
-            If DataHelper.Execute("UPDATE QuarterlyObjectiveImport SET Status = ? WHERE QuarterlyObjectiveImportId" & OfClient & " AND Status IS NOT ?)", "RolledBack", id, clientId, verticalId, "RolledBack") = 0 Then Return False
-            DeleteImportQuarterlyRecordsDetails(clientId, languageId, verticalId, userId, id)
+        Function DoRollBack(userId As Integer, clientId As Integer, verticalId As Integer, languageId As Integer, importId As Integer) As Boolean
+            If DataHelper.Execute("UPDATE QuarterlyObjectiveImport SET Status = ? WHERE QuarterlyObjectiveImportId" & OfClient & " AND Status IS NOT ?)", "RolledBack", importId, clientId, verticalId, "RolledBack") = 0 Then Return False
+            DeleteImportQuarterlyRecordsDetails(clientId, languageId, verticalId, userId, importId)
             Return True
         End Function
     End Class

@@ -13,25 +13,25 @@ Namespace TELTATRA.Business
         Property MailStatus As String
         Property API_MailStatus As String
 
-        Shared Function Send(x As BLInspectionMails, Optional now As Boolean = True) As Boolean
+        Shared Function Send(inspectionMail As BLInspectionMails, Optional now As Boolean = True) As Boolean
             If now Then
-                Dim message As New MailMessage With {.Subject = x.Subject, .Body = x.Body}
-                message.To.Add(x.MailTo)
+                Dim message As New MailMessage With {.Subject = inspectionMail.Subject, .Body = inspectionMail.Body}
+                message.To.Add(inspectionMail.MailTo)
                 Dim config = CType(ConfigurationManager.GetSection("system.net/mailSettings/smtp"), SmtpSection)
                 ''' Mono's SmtpClient does not read the delivery method and pickup folder from the configuration.
                 Using client As New SmtpClient() With {.DeliveryMethod = config.DeliveryMethod, .PickupDirectoryLocation = config.SpecifiedPickupDirectory.PickupDirectoryLocation}
                     client.Send(message)
                 End Using
-                x.MailSentDate = Date.Now
+                inspectionMail.MailSentDate = Date.Now
             End If
-            x.MailStatus = If(now, "Sent", "NotSent")
-            Return DataHelper.Save("InspectionMails", x) > 0
+            inspectionMail.MailStatus = If(now, "Sent", "NotSent")
+            Return DataHelper.Save("InspectionMails", inspectionMail) > 0
         End Function
 
-        Function GetPagingInspectionMailsByAgendamentorId(i As Integer, n As Integer, ByRef c As Integer, f As String, from As Date, until As Date, id As Long, sent As Date, status As String, api As String, p As Integer, o As Long) As List(Of BLInspectionMails)
+        Function GetPagingInspectionMailsByAgendamentorId(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filter As String, from As Date, until As Date, scheduleId As Long, sent As Date, status As String, apiMailStatus As String, productId As Integer, objectId As Long) As List(Of BLInspectionMails)
             Return DataHelper.Page(Of BLInspectionMails)("SELECT m.* FROM InspectionMails m JOIN Schedule ON scheduleId = AgendamentorId WHERE Subject || MailTo LIKE ? AND date(scheduleDate) BETWEEN date(?) AND date(?) AND ? IN (0, AgendamentorId) " &
                 "AND date(?) IN ('0001-01-01', date(MailSentDate)) AND ifnull(?, '') IN ('', MailStatus) AND ifnull(?, '') IN ('', API_MailStatus) AND ? IN (0, productId) AND ? IN (0, establishmentId)",
-                i, n, c, "InspectionMailsId DESC", DataHelper.Contains(f), from, If(until = Nothing, Date.MaxValue.Date, until), id, sent, status, api, p, o)
+                pageIndex, pageSize, recordCount, "InspectionMailsId DESC", DataHelper.Contains(filter), from, If(until = Nothing, Date.MaxValue.Date, until), scheduleId, sent, status, apiMailStatus, productId, objectId)
         End Function
 
         Shared Function GetInspectionMailsById(id As Long) As BLInspectionMails

@@ -5,9 +5,9 @@ Namespace TELTATRA.Business
         Property Completed As Integer
         Property Amount As Decimal
 
-        Function GetPanelManagementData(t As Integer, w As Long, s As Boolean, f As Date, u As Date, p As Integer, d As Long, ByRef n As Integer) As BLPanelManagement
-            Dim r = Management("", t, w, s, f, u, p, d, n).Rows(0)
-            Return New BLPanelManagement With {.Inspections = r!Inspections, .Completed = r!Completed, .Amount = r!Amount}
+        Function GetPanelManagementData(technicianId As Integer, workshopId As Long, isScheduleDate As Boolean, fromDate As Date, toDate As Date, productId As Integer, delegationAddressId As Long, ByRef workingDays As Integer) As BLPanelManagement
+            Dim totalsRow = Management("", technicianId, workshopId, isScheduleDate, fromDate, toDate, productId, delegationAddressId, workingDays).Rows(0)
+            Return New BLPanelManagement With {.Inspections = totalsRow!Inspections, .Completed = totalsRow!Completed, .Amount = totalsRow!Amount}
         End Function
     End Class
 End Namespace

@@ -6,8 +6,8 @@ Namespace TELTATRA.Business
         Property Description As String
         Property SortNo As Long
 
-        Function SaveParseText(x As BLParseText, ByRef messageKey As String) As Long
-            Return SaveRecord(x, CountOthers(x.ParseTextId, "PlaceHolderText = ? AND Description = ?", x.PlaceHolderText, x.Description), messageKey)
+        Function SaveParseText(parseText As BLParseText, ByRef messageKey As String) As Long
+            Return SaveRecord(parseText, CountOthers(parseText.ParseTextId, "PlaceHolderText = ? AND Description = ?", parseText.PlaceHolderText, parseText.Description), messageKey)
         End Function
 
         Function GetParseText(id As Long) As BLParseText

@@ -6,8 +6,8 @@ Namespace TELTATRA.Business
         Property InspectionTypeId As Integer
         Property Style As String
 
-        Function SaveParseTextStyle(x As BLParseTextStyle, ByRef messageKey As String) As Long
-            Return SaveRecord(x, If(IsExisParseStyle(x.ParseTextId, x.InspectionTypeId, x.ParseTextStyleId), 1, 0), messageKey)
+        Function SaveParseTextStyle(parseTextStyle As BLParseTextStyle, ByRef messageKey As String) As Long
+            Return SaveRecord(parseTextStyle, If(IsExisParseStyle(parseTextStyle.ParseTextId, parseTextStyle.InspectionTypeId, parseTextStyle.ParseTextStyleId), 1, 0), messageKey)
         End Function
 
         Function IsExisParseStyle(parseTextId As Long, inspectionTypeId As Integer, Optional id As Long = 0) As Boolean

@@ -11,16 +11,16 @@ Namespace TELTATRA.Business
             Return Rows("1 ORDER BY Description")
         End Function
 
-        Function SavePaymentMethod(x As BLPaymentMethod, ByRef m As String) As String
-            Return SaveRecord(x, CheckDuplicatePaymentMethod(x.PICode, x.ERPCode, x.INTCode, x.Description, x.PaymentMethodId), m)
+        Function SavePaymentMethod(paymentMethod As BLPaymentMethod, ByRef messageKey As String) As String
+            Return SaveRecord(paymentMethod, CheckDuplicatePaymentMethod(paymentMethod.PICode, paymentMethod.ERPCode, paymentMethod.INTCode, paymentMethod.Description, paymentMethod.PaymentMethodId), messageKey)
         End Function
 
-        Function CheckDuplicatePaymentMethod(a As String, b As String, c As String, d As String, id As Long) As Integer
-            Return CountOthers(id, "PICode = nullif(?, '') OR ERPCode = nullif(?, '') OR INTCode = nullif(?, '') OR Description = ?", a, b, c, d)
+        Function CheckDuplicatePaymentMethod(pPICode As String, pERPCode As String, pINTCode As String, pDescription As String, id As Long) As Integer
+            Return CountOthers(id, "PICode = nullif(?, '') OR ERPCode = nullif(?, '') OR INTCode = nullif(?, '') OR Description = ?", pPICode, pERPCode, pINTCode, pDescription)
         End Function
 
-        Function GetPaymentMethodPagingData(i As Integer, n As Integer, ByRef c As Integer, f As String, s As String) As List(Of BLPaymentMethod)
-            Return PageOf(i, n, c, s, f)
+        Function GetPaymentMethodPagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filter As String, sorting As String) As List(Of BLPaymentMethod)
+            Return PageOf(pageIndex, pageSize, recordCount, sorting, filter)
         End Function
 
         Function DeletePaymentMethod(id As Long) As String

@@ -26,14 +26,14 @@ Namespace TELTATRA.Business
             Return CountOthers(id, "Code = ? AND Locality = ?", code, locality)
         End Function
 
-        Function InsertPostalCode(x As BLPostalCode) As Long
-            x.PostalCodeId = 0
-            Return UpdatePostalCode(x)
+        Function InsertPostalCode(postalCode As BLPostalCode) As Long
+            postalCode.PostalCodeId = 0
+            Return UpdatePostalCode(postalCode)
         End Function
 
         ''' 0 for a duplicate or an unknown id.
-        Function UpdatePostalCode(x As BLPostalCode) As Long
-            Return SaveRecord(x, CheckDuplicationForPostalCodeCode(x.Code, x.Locality, x.PostalCodeId), Nothing)
+        Function UpdatePostalCode(postalCode As BLPostalCode) As Long
+            Return SaveRecord(postalCode, CheckDuplicationForPostalCodeCode(postalCode.Code, postalCode.Locality, postalCode.PostalCodeId), Nothing)
         End Function
 
         Function GetAllPostalCodeByCountryId(countryId As Integer?) As List(Of BLPostalCode)

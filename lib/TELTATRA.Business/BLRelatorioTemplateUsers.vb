@@ -5,16 +5,16 @@ Namespace TELTATRA.Business
         Property RelatorioTemplateId As Integer
         Property UserId As Long
 
-        Function InsertRelatorioTemplateUsers(list As List(Of BLRelatorioTemplateUsers)) As Integer
-            Return list.Sum(Function(x) InsertUnless(x, "RelatorioTemplateId = ? AND UserId = ?", x.RelatorioTemplateId, x.UserId))
+        Function InsertRelatorioTemplateUsers(templateUsers As List(Of BLRelatorioTemplateUsers)) As Integer
+            Return templateUsers.Sum(Function(x) InsertUnless(x, "RelatorioTemplateId = ? AND UserId = ?", x.RelatorioTemplateId, x.UserId))
         End Function
 
-        Function GetRelatorioTemplateUsers(id As Integer) As List(Of BLRelatorioTemplateUsers)
-            Return Rows("RelatorioTemplateId = ?", id)
+        Function GetRelatorioTemplateUsers(templateId As Integer) As List(Of BLRelatorioTemplateUsers)
+            Return Rows("RelatorioTemplateId = ?", templateId)
         End Function
 
-        Function DeleteRelatorioTemplateUsers(id As Long) As String
-            Return If(DataHelper.Execute("DELETE FROM RelatorioTemplateUsers WHERE RelatorioTemplateId = ?", id) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
+        Function DeleteRelatorioTemplateUsers(templateId As Long) As String
+            Return If(DataHelper.Execute("DELETE FROM RelatorioTemplateUsers WHERE RelatorioTemplateId = ?", templateId) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
         End Function
     End Class
 End Namespace

@@ -20,8 +20,8 @@ Namespace TELTATRA.Business
             Return Save(pEntity, Riskscale)
         End Function
 
-        Shared Function UpdateRiskFactor(pEnitty As BLRiskFactor, pEditRiskFactCode As Integer, Riskscale As List(Of BLRiskFactor)) As Long
-            pEnitty.RiskFactorId = CInt(DataHelper.Scalar("SELECT RiskFactorId FROM RiskFactor WHERE Code = ?", pEditRiskFactCode))
+        Shared Function UpdateRiskFactor(pEnitty As BLRiskFactor, pEditRiskFactorCode As Integer, Riskscale As List(Of BLRiskFactor)) As Long
+            pEnitty.RiskFactorId = CInt(DataHelper.Scalar("SELECT RiskFactorId FROM RiskFactor WHERE Code = ?", pEditRiskFactorCode))
             Return If(pEnitty.RiskFactorId = 0, 0, Save(pEnitty, Riskscale))
         End Function
 

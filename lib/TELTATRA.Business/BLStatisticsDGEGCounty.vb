@@ -5,18 +5,18 @@ Namespace TELTATRA.Business
     Public Class BLStatisticsDGEGCounty
         Inherits BLScheduleStatistics
 
-        Function GetStatisticsDGEGCounty(s As Boolean, fm As Integer, fy As Integer, tm As Integer, ty As Integer, ids As List(Of Integer), ByRef a As Integer, p As Long, ByRef d As Long, ByRef e As String, Optional op As String = "IN") As DataTable
-            Return Dgeg("county, inspectionType, installationType, ", If(ids.Count = 0, "1", "ifnull(naturezaId, 0) " & op & " (" & String.Join(", ", ids.Select(Function(i) "?")) & ")"), s, fm, fy, tm, ty, a, 0, p, d, e, ids.Cast(Of Object).ToArray())
+        Function GetStatisticsDGEGCounty(isScheduleDate As Boolean, fromMonth As Integer, fromYear As Integer, toMonth As Integer, toYear As Integer, natureIds As List(Of Integer), ByRef inspectionTypeCount As Integer, productId As Long, ByRef delegationAddressId As Long, ByRef errorCode As String, Optional natureOperator As String = "IN") As DataTable
+            Return Dgeg("county, inspectionType, installationType, ", If(natureIds.Count = 0, "1", "ifnull(naturezaId, 0) " & natureOperator & " (" & String.Join(", ", natureIds.Select(Function(i) "?")) & ")"), isScheduleDate, fromMonth, fromYear, toMonth, toYear, inspectionTypeCount, 0, productId, delegationAddressId, errorCode, natureIds.Cast(Of Object).ToArray())
         End Function
 
         ''' Those of the other natures, as an Excel workbook under FileFolder (a header row, then a row each); returns its path.
-        Function GetExportToExcelStatisticsDGEGOthersCounty(s As Boolean, fm As Integer, fy As Integer, tm As Integer, ty As Integer, ids As List(Of Integer), ByRef a As Integer, p As Long, ByRef d As Long, ByRef e As String) As String
-            Dim t = GetStatisticsDGEGCounty(s, fm, fy, tm, ty, ids, a, p, d, e, "NOT IN")
+        Function GetExportToExcelStatisticsDGEGOthersCounty(isScheduleDate As Boolean, fromMonth As Integer, fromYear As Integer, toMonth As Integer, toYear As Integer, natureIds As List(Of Integer), ByRef inspectionTypeCount As Integer, productId As Long, ByRef delegationAddressId As Long, ByRef errorCode As String) As String
+            Dim statistics = GetStatisticsDGEGCounty(isScheduleDate, fromMonth, fromYear, toMonth, toYear, natureIds, inspectionTypeCount, productId, delegationAddressId, errorCode, "NOT IN")
             Dim path = Directory.CreateDirectory(BaseBusiness.GetSetting("FileFolder")).FullName & "/DGEGOthersCounty" & Guid.NewGuid().ToString() & ".xlsx"
             Using document = SpreadsheetDocument.Create(path, DocumentFormat.OpenXml.SpreadsheetDocumentType.Workbook)
                 Dim workbook = document.AddWorkbookPart()
                 Dim sheet = workbook.AddNewPart(Of WorksheetPart)()
-                Dim rows = {t.Columns.Cast(Of DataColumn).Select(Function(c) CObj(c.ColumnName)).ToArray()}.Concat(t.Rows.Cast(Of DataRow).Select(Function(r) r.ItemArray))
+                Dim rows = {statistics.Columns.Cast(Of DataColumn).Select(Function(c) CObj(c.ColumnName)).ToArray()}.Concat(statistics.Rows.Cast(Of DataRow).Select(Function(r) r.ItemArray))
                 sheet.Worksheet = New Worksheet(New SheetData(rows.Select(Function(r) New Row(r.Select(Function(v) New Cell With {.DataType = CellValues.InlineString, .InlineString = New InlineString(New Text(Convert.ToString(v)))})))))
                 workbook.Workbook = New Workbook(New Sheets(New Sheet With {.Id = workbook.GetIdOfPart(sheet), .SheetId = 1, .Name = "DGEG"}))
             End Using

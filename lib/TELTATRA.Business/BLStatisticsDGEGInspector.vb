@@ -2,12 +2,12 @@ Namespace TELTATRA.Business
     Public Class BLStatisticsDGEGInspector
         Inherits BLScheduleStatistics
 
-        Function GetStatisticsDGEGInspector(s As Boolean, fm As Integer, fy As Integer, tm As Integer, ty As Integer, t As Integer, ByRef a As Integer, ByRef b As Integer, p As Long, d As Long, ByRef e As String) As DataTable
-            Return Dgeg("technician, inspectionType, installationType, ", "? IN (0, inspectorId)", s, fm, fy, tm, ty, a, b, p, d, e, t)
+        Function GetStatisticsDGEGInspector(isScheduleDate As Boolean, fromMonth As Integer, fromYear As Integer, toMonth As Integer, toYear As Integer, technicianId As Integer, ByRef inspectionTypeCount As Integer, ByRef installationTypeCount As Integer, productId As Long, delegationAddressId As Long, ByRef errorCode As String) As DataTable
+            Return Dgeg("technician, inspectionType, installationType, ", "? IN (0, inspectorId)", isScheduleDate, fromMonth, fromYear, toMonth, toYear, inspectionTypeCount, installationTypeCount, productId, delegationAddressId, errorCode, technicianId)
         End Function
 
-        Function GetStatisticsDGEGInspectorExportExcel(s As Boolean, fm As Integer, fy As Integer, tm As Integer, ty As Integer, t As Integer, ByRef a As Integer, ByRef b As Integer, p As Long, d As Long, ByRef e As String) As DataTable
-            Return GetStatisticsDGEGInspector(s, fm, fy, tm, ty, t, a, b, p, d, e)
+        Function GetStatisticsDGEGInspectorExportExcel(isScheduleDate As Boolean, fromMonth As Integer, fromYear As Integer, toMonth As Integer, toYear As Integer, technicianId As Integer, ByRef inspectionTypeCount As Integer, ByRef installationTypeCount As Integer, productId As Long, delegationAddressId As Long, ByRef errorCode As String) As DataTable
+            Return GetStatisticsDGEGInspector(isScheduleDate, fromMonth, fromYear, toMonth, toYear, technicianId, inspectionTypeCount, installationTypeCount, productId, delegationAddressId, errorCode)
         End Function
     End Class
 End Namespace

@@ -4,8 +4,8 @@ Namespace TELTATRA.Business
         Property TitleId As Long
         Property Description As String
 
-        Function SaveTitle(x As BLTitle, ByRef messageKey As String) As Long
-            Return SaveRecord(x, CountOthers(x.TitleId, "Description = ?", x.Description), messageKey)
+        Function SaveTitle(title As BLTitle, ByRef messageKey As String) As Long
+            Return SaveRecord(title, CountOthers(title.TitleId, "Description = ?", title.Description), messageKey)
         End Function
 
         Function GetTitle(id As Long) As BLTitle

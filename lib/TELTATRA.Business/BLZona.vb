@@ -11,8 +11,8 @@ Namespace TELTATRA.Business
         End Function
 
         ''' True when every zone of the list was saved (added, or updated where it has an id).
-        Shared Function InsertZona(lstzona As List(Of BLZona)) As Boolean
-            Return lstzona.Where(Function(z) DataHelper.Save("Zona", z) = 0).Count() = 0
+        Shared Function InsertZona(zonas As List(Of BLZona)) As Boolean
+            Return zonas.Where(Function(z) DataHelper.Save("Zona", z) = 0).Count() = 0
         End Function
 
         Shared Function DeleteZona(zoneid As Integer, AgendaMendorid As Integer) As Integer

@@ -13,28 +13,28 @@ Namespace TELTATRA.Business
             Return DataHelper.Query(Of CHLiteProjects)("SELECT DISTINCT " & columns & Inspections & "IFNULL(?, inspectorId) = inspectorId AND status IS NOT 'Completed' AND " & where, values)
         End Function
 
-        Shared Function GetProjectNameLITEForPI(tech As Long) As List(Of CHLiteProjects)
-            Return Open("entityId, entityName", "1", tech)
+        Shared Function GetProjectNameLITEForPI(technicianId As Long) As List(Of CHLiteProjects)
+            Return Open("entityId, entityName", "1", technicianId)
         End Function
 
-        Shared Function GetProjectNameBasedTipo(tech As Long?, tipo As Integer) As List(Of CHLiteProjects)
-            Return Open("entityId, entityName", "entityTypeId = ?", tech, tipo)
+        Shared Function GetProjectNameBasedTipo(technicianId As Long?, tipo As Integer) As List(Of CHLiteProjects)
+            Return Open("entityId, entityName", "entityTypeId = ?", technicianId, tipo)
         End Function
 
-        Shared Function GetProjectNameLITE(tech As Long) As List(Of CHLiteProjects)
-            Return GetProjectNameLITEForPI(tech)
+        Shared Function GetProjectNameLITE(technicianId As Long) As List(Of CHLiteProjects)
+            Return GetProjectNameLITEForPI(technicianId)
         End Function
 
-        Shared Function GetClientProj(tech As Long) As List(Of CHLiteProjects)
-            Return GetClientProjPI(tech, 0)
+        Shared Function GetClientProj(technicianId As Long) As List(Of CHLiteProjects)
+            Return GetClientProjPI(technicianId, 0)
         End Function
 
-        Shared Function GetClientProjPI(tech As Long, proj As Integer, Optional page As Integer = 1, Optional size As Integer = 999999, Optional ByRef recordCount As Integer = 0, Optional filter As String = "") As List(Of CHLiteProjects)
-            Return DataHelper.Page(Of CHLiteProjects)("SELECT *" & Inspections & "inspectorId = ? AND status IS NOT 'Completed' AND ? IN (0, entityId) AND IFNULL(establishmentName, '') LIKE ?", page, size, recordCount, "scheduleDate", tech, proj, DataHelper.Contains(filter))
+        Shared Function GetClientProjPI(technicianId As Long, projectId As Integer, Optional page As Integer = 1, Optional size As Integer = 999999, Optional ByRef recordCount As Integer = 0, Optional filter As String = "") As List(Of CHLiteProjects)
+            Return DataHelper.Page(Of CHLiteProjects)("SELECT *" & Inspections & "inspectorId = ? AND status IS NOT 'Completed' AND ? IN (0, entityId) AND IFNULL(establishmentName, '') LIKE ?", page, size, recordCount, "scheduleDate", technicianId, projectId, DataHelper.Contains(filter))
         End Function
 
-        Shared Function GetClientProjWithOnlyProjectObjectAndcheckListForPI(tech As Long, proj As Integer) As List(Of CHLiteProjects)
-            Return Open("entityId, entityName, establishmentId, establishmentName, checklistId, checklistName", "? IN (0, entityId)", tech, proj)
+        Shared Function GetClientProjWithOnlyProjectObjectAndcheckListForPI(technicianId As Long, projectId As Integer) As List(Of CHLiteProjects)
+            Return Open("entityId, entityName, establishmentId, establishmentName, checklistId, checklistName", "? IN (0, entityId)", technicianId, projectId)
         End Function
     End Class
 End Namespace

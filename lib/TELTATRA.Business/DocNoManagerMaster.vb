@@ -3,8 +3,8 @@ Namespace TELTATRA.Business
         Inherits ConfigRecord(Of BLDocNoManager)
 
         ''' Whether the type has a number sequence this year.
-        Function GetDocumentNoExist(docType As String) As Boolean
-            Return Rows("DocumentType = ? AND Year = ?", docType, Now.Year).Any()
+        Function GetDocumentNoExist(documentType As String) As Boolean
+            Return Rows("DocumentType = ? AND Year = ?", documentType, Now.Year).Any()
         End Function
     End Class
 End Namespace

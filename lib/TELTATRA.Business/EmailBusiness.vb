@@ -1,8 +1,8 @@
 Namespace TELTATRA.Business
     Partial Public Class EmailBusiness
-        Function ResendInspectionMail(x As BLInspectionMails) As Boolean
-            x = BLInspectionMails.GetInspectionMailsById(x.InspectionMailsId)
-            Return x IsNot Nothing AndAlso BLInspectionMails.Send(x)
+        Function ResendInspectionMail(inspectionMail As BLInspectionMails) As Boolean
+            inspectionMail = BLInspectionMails.GetInspectionMailsById(inspectionMail.InspectionMailsId)
+            Return inspectionMail IsNot Nothing AndAlso BLInspectionMails.Send(inspectionMail)
         End Function
     End Class
 End Namespace

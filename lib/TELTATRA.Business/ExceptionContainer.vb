@@ -16,8 +16,8 @@ Namespace TELTATRA.Business
             Return New WebFaultException(Of ExceptionContainer)(New ExceptionContainer With {.ErrorMessage = message, .OperationName = OPERATION_NAME}, HttpStatusCode.InternalServerError)
         End Function
 
-        Public Shared Function PIException(ex As Exception, OPERATION_NAME As String) As WebFaultException(Of ExceptionContainer)
-            Return PIException(ex.Message, OPERATION_NAME)
+        Public Shared Function PIException(caughtException As Exception, OPERATION_NAME As String) As WebFaultException(Of ExceptionContainer)
+            Return PIException(caughtException.Message, OPERATION_NAME)
         End Function
     End Class
 End Namespace

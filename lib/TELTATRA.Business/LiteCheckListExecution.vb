@@ -1,7 +1,7 @@
 Namespace TELTATRA.Business
     Public Class LiteCheckListExecution
-        Function ValidateMultipleAnswer(exe As Long, id As Long, parent As Long) As Boolean
-            Return New BLCheckListExecutionDetails().ValidateMultipleAnswerList(exe, id, parent).Count = 0
+        Function ValidateMultipleAnswer(executionId As Long, executionDetailsId As Long, parent As Long) As Boolean
+            Return New BLCheckListExecutionDetails().ValidateMultipleAnswerList(executionId, executionDetailsId, parent).Count = 0
         End Function
     End Class
 End Namespace

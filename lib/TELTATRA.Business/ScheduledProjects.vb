@@ -7,8 +7,8 @@ Namespace TELTATRA.Business
         Property ChecklistId As Long
         Property TechnicoId As Long
 
-        Function GetProjectKeyInfo(id As Long) As ScheduledProjects
-            Return DataHelper.QueryFirst(Of ScheduledProjects)("SELECT scheduleId, entityId AS ProjectId, establishmentId AS ProjectObjectId, productId, checklistId, inspectorId AS TechnicoId FROM ScheduleView WHERE scheduleId = ?", id)
+        Function GetProjectKeyInfo(pScheduleId As Long) As ScheduledProjects
+            Return DataHelper.QueryFirst(Of ScheduledProjects)("SELECT scheduleId, entityId AS ProjectId, establishmentId AS ProjectObjectId, productId, checklistId, inspectorId AS TechnicoId FROM ScheduleView WHERE scheduleId = ?", pScheduleId)
         End Function
     End Class
 End Namespace
