@@ -122,3 +122,11 @@ CREATE TABLE ChecklistManagement (ChecklistManagementId INTEGER PRIMARY KEY, Pro
 CREATE VIEW ScheduleView AS SELECT s.*, o.entityId, o.countyId, o.naturezaId, r.Description AS inspectionType, n.Description AS installationType, u.UserName AS technician, c.Name AS county, strftime('%Y-%m', scheduleDate) AS month,
     coalesce((SELECT max(EndDate) FROM ChecklistExecution WHERE ID_CH_tblAgendamentor = scheduleId), scheduleDate) AS doneDate FROM Schedule s LEFT JOIN Establishment o USING (establishmentId)
     LEFT JOIN RequestType r USING (requestTypeId) LEFT JOIN Natureza n ON n.NaturezaId = o.naturezaId LEFT JOIN Users u ON u.UserId = s.inspectorId LEFT JOIN County c ON c.CountyId = o.countyId;
+
+-- PropertyInspector part 2 (PropertyInspector.19 and .21)
+
+-- PropertyInspector part 2 (clients and contacts)
+
+-- PropertyInspector part 2 (employees)
+
+-- PropertyInspector part 2 (employee addresses ... project documents)
