@@ -23,5 +23,20 @@ Namespace PI.Business
         Public Function GetObjectDetailsByIdForTransactions(establishmentId As Long, clientId As Integer) As Establishment
             Return DataHelper.QueryFirst(Of Establishment)("SELECT * FROM Establishment WHERE establishmentId = ? AND clientId = ?", establishmentId, clientId)
         End Function
+
+        ''' Ids of 0 take any value; start is the first row's offset.
+        Function GetObjectChecklistSettingsPaging(productId As Integer, checklistId As Integer, objectId As Long, start As Integer, size As Integer, sorting As String, ByRef count As Integer) As List(Of PI.Entity.ObjectChecklistSettings)
+            Return DataHelper.Page(Of PI.Entity.ObjectChecklistSettings)("SELECT * FROM ObjectChecklistSettings WHERE ? IN (0, ProductID) AND ? IN (0, ChecklistID) AND ? IN (0, ObjectID)", start \ size + 1, size, count, sorting, productId, checklistId, objectId)
+        End Function
+
+        ''' One setting per object, product and checklist.
+        Function SaveObjectChecklistSetting(o As PI.Entity.ObjectChecklistSettings) As Long
+            If DataHelper.Scalar("SELECT count(*) FROM ObjectChecklistSettings WHERE ObjectID = ? AND ProductID = ? AND ChecklistID = ? AND ID <> ?", o.ObjectID, o.ProductID, o.ChecklistID, o.ID) Then Return 0
+            Return DataHelper.Save("ObjectChecklistSettings", o)
+        End Function
+
+        Function DeleteObjectChecklistSetting(id As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM ObjectChecklistSettings WHERE ID = ?", id)
+        End Function
     End Class
 End Namespace

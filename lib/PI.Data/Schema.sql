@@ -1,18 +1,21 @@
 -- Applied to a new, empty database. Seed: what a first login needs (see README).
-CREATE TABLE Client (clientId INTEGER PRIMARY KEY, clientName TEXT NOT NULL, imageURL TEXT);
+CREATE TABLE Client (clientId INTEGER PRIMARY KEY, clientName TEXT NOT NULL, imageURL TEXT, ClientCode TEXT, NIF TEXT, Phone TEXT, Mobile TEXT, Fax TEXT, Email TEXT, EmployeeId INTEGER, ClientTypeId INTEGER, PerfilOfClientId INTEGER);
 CREATE TABLE Vertical (verticalId INTEGER PRIMARY KEY, verticalName TEXT NOT NULL);
-CREATE TABLE Language (languageId INTEGER PRIMARY KEY, languageName TEXT NOT NULL, CultureInfo TEXT NOT NULL);
-CREATE TABLE Users (UserId INTEGER PRIMARY KEY, UserName TEXT NOT NULL UNIQUE, Password TEXT NOT NULL, clientId INTEGER, verticalId INTEGER, languageId INTEGER, IsAdmin INTEGER NOT NULL DEFAULT 0, Email TEXT);
+CREATE TABLE Language (languageId INTEGER PRIMARY KEY, languageName TEXT NOT NULL, CultureInfo TEXT NOT NULL, PICode TEXT, ERPCode TEXT, INTCode TEXT);
+CREATE TABLE Users (UserId INTEGER PRIMARY KEY, UserName TEXT NOT NULL UNIQUE, Password TEXT NOT NULL, clientId INTEGER, verticalId INTEGER, languageId INTEGER, IsAdmin INTEGER NOT NULL DEFAULT 0, Email TEXT,
+    EmployeeCode TEXT, EmployeeName TEXT, DesignationId INTEGER, Sex TEXT, SignatureImage TEXT, IsTecnico INTEGER DEFAULT 0, IsExternal INTEGER DEFAULT 0, PermissionId INTEGER,
+    PackageCode TEXT, InvoiceSeries TEXT, UpdatedBy INTEGER, ERPUserName TEXT, ERPPassword TEXT);
 CREATE TABLE ServiceToken (Token TEXT PRIMARY KEY, UserName TEXT, IpAddress TEXT, CreatedDate DATETIME, UpdatedDate DATETIME);
 CREATE TABLE PILanguage (CultureInfo TEXT, ResourceKey TEXT, ResourceValue TEXT, PRIMARY KEY (CultureInfo, ResourceKey));
 CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIME, deviceType INTEGER, action TEXT, description TEXT);
 
 CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER);
-CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER);
 CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
-    requestTypeId INTEGER, startTime DATETIME, endTime DATETIME, price NUMERIC, vatPercent NUMERIC, parentScheduleId INTEGER);
+    requestTypeId INTEGER, startTime DATETIME, endTime DATETIME, price NUMERIC, vatPercent NUMERIC, parentScheduleId INTEGER,
+    reInspectionComment TEXT, CertificateStatus TEXT, InspectionResult TEXT, ApprovedDate DATETIME, LastMailedDate DATETIME, LastPrintedDate DATETIME, PaperOrEmail TEXT, IsAllowToShareCertificate INTEGER);
 
 CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER,
     BookMark TEXT, ID_PI_FormulaHeader INTEGER, IsPositive INTEGER DEFAULT 0, IsNumeric INTEGER DEFAULT 0, IsDefault INTEGER DEFAULT 0,
@@ -124,9 +127,37 @@ CREATE VIEW ScheduleView AS SELECT s.*, o.entityId, o.countyId, o.naturezaId, r.
     LEFT JOIN RequestType r USING (requestTypeId) LEFT JOIN Natureza n ON n.NaturezaId = o.naturezaId LEFT JOIN Users u ON u.UserId = s.inspectorId LEFT JOIN County c ON c.CountyId = o.countyId;
 
 -- PropertyInspector part 2 (PropertyInspector.19 and .21)
+CREATE TABLE PaymentTerm (PaymentTermId INTEGER PRIMARY KEY, PICode TEXT, ERPCode TEXT, INTCode TEXT, Description TEXT);
+CREATE TABLE TaxRate (TaxRateId INTEGER PRIMARY KEY, ERPCode TEXT, INTCode TEXT, Description TEXT, Rate NUMERIC);
+CREATE TABLE Tag (TagId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE EnvironmentDetails (ID INTEGER PRIMARY KEY, UserId INTEGER, Description TEXT, Url TEXT);
+CREATE TABLE TM_TaskStatus (ID INTEGER PRIMARY KEY, ClientID INTEGER, VerticalId INTEGER, ComponentType TEXT, Description TEXT);
+CREATE TABLE InspectionStatus (ID INTEGER PRIMARY KEY, ClientID INTEGER, VerticalId INTEGER, Description TEXT);
+CREATE TABLE PI_GYRScoreConfiguration (ID INTEGER PRIMARY KEY, ID_ReportConfig INTEGER, ClientID INTEGER, VerticalId INTEGER, Description TEXT, MinScore NUMERIC, MaxScore NUMERIC);
+CREATE TABLE ChecklistKPI (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, ChecklistId INTEGER, Description TEXT, Target NUMERIC);
+CREATE TABLE PI_CheckListAdditonalSignature (ID INTEGER PRIMARY KEY, ID_PI_ChecklistExecution INTEGER, Name TEXT, Signature TEXT, UserId INTEGER);
+CREATE TABLE UserSettingsDetails (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, UserId INTEGER, ProductId INTEGER, DelegationAddressId INTEGER);
+CREATE TABLE BackupTypes (BackupTypesId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE BackupHistory (BackupHistoryId INTEGER PRIMARY KEY, BackupTypesId INTEGER, FileName TEXT, BackupDate DATETIME, DeletedBy INTEGER);
+CREATE TABLE TransparancyData (TransparancyDataId INTEGER PRIMARY KEY, UserId INTEGER, UserName TEXT);
 
 -- PropertyInspector part 2 (clients and contacts)
+CREATE TABLE ObjectChecklistSettings (ID INTEGER PRIMARY KEY, ProductID INTEGER, ChecklistID INTEGER, ObjectID INTEGER);
+CREATE TABLE Contacts (dbID INTEGER PRIMARY KEY, dbParentId INTEGER, dbType TEXT, dbContactName TEXT, dbEmail TEXT);
+CREATE TABLE ClientAddress (ClientAddressId INTEGER PRIMARY KEY, ClientId INTEGER, Address TEXT, IsMainAddress INTEGER);
 
 -- PropertyInspector part 2 (employees)
+CREATE TABLE PasswordHistory (PasswordHistoryId INTEGER PRIMARY KEY, UserId INTEGER REFERENCES Users, Password TEXT, ChangedDate DATETIME);
+CREATE TABLE LicenseInfo (LicenseInfoId INTEGER PRIMARY KEY, ClientId INTEGER, UserId INTEGER, LicenseKey TEXT, ExpiryDate DATETIME);
+CREATE TABLE UserEquipments (UserEquipmentId INTEGER PRIMARY KEY, UserId INTEGER REFERENCES Users, EquipmentId INTEGER REFERENCES Equipment, SerialNumber TEXT);
 
 -- PropertyInspector part 2 (employee addresses ... project documents)
+CREATE TABLE EmployeeAddress (EmployeeAddressId INTEGER PRIMARY KEY, EmployeeId INTEGER, Address TEXT);
+CREATE TABLE EmployeeRegions (EmployeeRegionsId INTEGER PRIMARY KEY, EmployeeId INTEGER, RegionId INTEGER);
+CREATE TABLE EmployeeServices (EmployeeServicesId INTEGER PRIMARY KEY, EmployeeId INTEGER, ServiceId INTEGER);
+CREATE TABLE ProjectObjectAttributes (ProjectObjectAttributesId INTEGER PRIMARY KEY, ProjectObjectId INTEGER, ObjectAttributeId INTEGER, Value TEXT);
+CREATE TABLE ProjectOutrosElements (ProjectOutrosElementsId INTEGER PRIMARY KEY, ProjectObjectId INTEGER, Description TEXT);
+CREATE TABLE ProjectServices (ProjectServicesId INTEGER PRIMARY KEY, ProjectObjectId INTEGER, ServiceId INTEGER, IsRelatorio INTEGER);
+CREATE TABLE CoverageValues (CoverageValuesId INTEGER PRIMARY KEY, ProjectObjectId INTEGER, CoverageId INTEGER, Value TEXT);
+CREATE TABLE ProjectDocuments (ProjectDocumentsId INTEGER PRIMARY KEY, ProjectId INTEGER, ParentId INTEGER, DocumentName TEXT, FilePath TEXT);
+CREATE TABLE ProjectObjectDocuments (ProjectObjectDocumentsId INTEGER PRIMARY KEY, ProjectDocumentsId INTEGER, ProjectObjectId INTEGER);

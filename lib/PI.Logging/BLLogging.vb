@@ -5,6 +5,7 @@ Namespace PI.Logging
             Ipad = 2
             Website = 3
             USERCONTROL = 4
+            ServiceApp = 5
         End Enum
 
         Public Shared Sub InsertLogging(userId As Long, logDate As DateTime, deviceType As DeviceType, action As String, description As String)

@@ -51,5 +51,11 @@ Namespace TELTATRA.Business
         Shared Function GetRiskFactorForRelavantScale(scale As Integer) As List(Of BLCheckListExecutionDetails)
             Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT RiskFactorId AS ID_PI_tblMastRiskFactor, ScaleId AS Scale, Description AS RiskFactor, ScaleValue FROM RiskScale JOIN RiskFactor USING (RiskFactorId) WHERE ScaleId = ?", scale)
         End Function
+
+        ''' Turns a negative answer into its question's positive one (the option marked IsPositive); returns the rows changed.
+        Function ChangeResponseToPositive(client As Integer, language As Integer, v As Integer, technician As Integer, id As Long) As Long
+            Dim positive = DataHelper.Scalar("SELECT p.ID FROM ChecklistExecutionDetails d JOIN CheckListConfig a ON a.ID = ID_PI_ChecklistConfiguration JOIN CheckListConfig p USING (ParentId) WHERE d.ID = ? AND NOT a.IsPositive AND p.IsPositive", id)
+            Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_ChecklistConfiguration = ?, NonConfirmation = NULL, UserID = ? WHERE ID = ? AND ? NOT NULL", positive, technician, id, positive)
+        End Function
     End Class
 End Namespace

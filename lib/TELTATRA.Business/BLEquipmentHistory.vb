@@ -5,6 +5,10 @@ Namespace TELTATRA.Business
         Property HistoryDate As DateTime
         Property Description As String
 
+        Shared Function GetAllEquipmentHistoryById(equipmentId As Integer?) As List(Of BLEquipmentHistory)
+            Return DataHelper.Query(Of BLEquipmentHistory)("SELECT * FROM EquipmentHistory WHERE ifnull(?, EquipmentId) = EquipmentId ORDER BY HistoryDate DESC", equipmentId)
+        End Function
+
         Function SaveORUpdateEquipmentHistory(data As BLEquipmentHistory) As Integer
             Return DataHelper.Save("EquipmentHistory", data)
         End Function

@@ -46,5 +46,9 @@ Namespace TELTATRA.Business
         Protected Shared Function DeleteRecord(id As Long) As String
             Return If(DeleteRows(id) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
         End Function
+
+        Protected Shared Function DeleteWhere(condition As String, ParamArray values As Object()) As String
+            Return If(DataHelper.Execute("DELETE FROM " & Table & " WHERE " & condition, values) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
+        End Function
     End Class
 End Namespace

@@ -53,7 +53,7 @@ Namespace TELTATRA.ServiceContract
         <OperationContract()>
         Function DeleteEnvironment(id As Long) As Boolean
         <OperationContract()>
-        Function GetSupportUsers() As List(Of Lookup)
+        Function GetSupportUsers() As List(Of PI.Entity.Lookup)
         <OperationContract()>
         Function GetAllTaskStatusPaging(ClientID As Integer, VerticalId As Long, ComponentType As String, Search As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef RecordCount As Long) As List(Of TM_TaskStatus)
         <OperationContract()>
@@ -223,13 +223,13 @@ Namespace TELTATRA.ServiceContract
         <OperationContract()>
         Function CheckDuplicateUserEquipment(equipmentId As Integer, userEquipmentId As Integer, employeeId As Integer) As Integer
         <OperationContract()>
-        Function GetUserEquipmentsInfo(userId As Integer, userEquipmentId As Integer) As List(Of UserEquipments)
+        Function GetUserEquipmentsInfo(userId As Integer, userEquipmentId As Integer) As List(Of PI.Entity.UserEquipments)
         <OperationContract()>
-        Function SaveORUpdateUserEqipment(data As UserEquipments) As Integer
+        Function SaveORUpdateUserEqipment(data As PI.Entity.UserEquipments) As Integer
         <OperationContract()>
         Function DeleteUserEquipments(userEquipmentId As Integer) As Boolean
         <OperationContract()>
-        Function GetPagingUserEquipment(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, userId As Integer) As List(Of UserEquipments)
+        Function GetPagingUserEquipment(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, userId As Integer) As List(Of PI.Entity.UserEquipments)
         <OperationContract()>
         Function UpdateEmployeeDetailsOthers(loginUserId As Integer, employeedId As Integer, PackageCode As String, InvoiceSeries As String) As Long
         <OperationContract()>

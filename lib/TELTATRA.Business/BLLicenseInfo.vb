@@ -1,0 +1,24 @@
+Namespace TELTATRA.Business
+    Public Class BLLicenseInfo
+        Inherits ConfigRecord(Of BLLicenseInfo)
+        Property LicenseInfoId As Long
+        Property ClientId As Long
+        Property UserId As Long
+        Property LicenseKey As String
+        Property ExpiryDate As Date?
+
+        Function GetUserLicenseInfo(userId As Integer) As BLLicenseInfo
+            Return Rows("UserId = ?", userId).FirstOrDefault()
+        End Function
+
+        Function GetClientLicenseInfo(clientId As Integer) As BLLicenseInfo
+            Return Rows("ClientId = ? AND UserId = 0", clientId).FirstOrDefault()
+        End Function
+
+        ''' One licence per client and user: a new one replaces theirs.
+        Function SaveORUpdateLicenseInfo(x As BLLicenseInfo) As Integer
+            If x.LicenseInfoId = 0 Then x.LicenseInfoId = If(Rows("ClientId = ? AND UserId = ?", x.ClientId, x.UserId).FirstOrDefault()?.LicenseInfoId, 0)
+            Return DataHelper.Save("LicenseInfo", x)
+        End Function
+    End Class
+End Namespace

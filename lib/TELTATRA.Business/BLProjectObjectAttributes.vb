@@ -1,0 +1,87 @@
+Namespace TELTATRA.Business
+    Public Class BLProjectObjectAttributes
+        Inherits ConfigRecord(Of BLProjectObjectAttributes)
+        Property ProjectObjectAttributesId As Long
+        Property ProjectObjectId As Long
+        Property ObjectAttributeId As Long
+        Property Description As String
+        Property Value As String
+
+        ''' Every attribute, with the values of the objects selected.
+        Private Shared Function WithValues(objects As String, ParamArray values As Object()) As List(Of BLProjectObjectAttributes)
+            Return DataHelper.Query(Of BLProjectObjectAttributes)("SELECT a.*, ProjectObjectAttributesId, ProjectObjectId, Value FROM ObjectAttribute a LEFT JOIN ProjectObjectAttributes v ON v.ObjectAttributeId = a.ObjectAttributeId AND ProjectObjectId " & objects, values)
+        End Function
+
+        Shared Function GetGOAttributesAndValues() As List(Of BLProjectObjectAttributes)
+            Return WithValues("IN (SELECT parentId FROM Establishment)")
+        End Function
+
+        Shared Function GetAttributeValues(id As Integer) As List(Of BLProjectObjectAttributes)
+            Return WithValues("= ?", id)
+        End Function
+
+        Friend Shared Sub Remove(id As Long, attribute As Long)
+            DeleteWhere("ProjectObjectId = ? AND ObjectAttributeId = ?", id, attribute)
+        End Sub
+
+        Friend Shared Sub SaveValues(id As Long, values As IEnumerable(Of BLProjectObjectAttributes))
+            For Each v In If(values, {})
+                Remove(id, v.ObjectAttributeId)
+                v.ProjectObjectId = id : v.ProjectObjectAttributesId = 0
+                DataHelper.Insert("ProjectObjectAttributes", v)
+            Next
+        End Sub
+    End Class
+
+    Public Class BLProjectOutrosElements
+        Inherits ConfigRecord(Of BLProjectOutrosElements)
+        Property ProjectOutrosElementsId As Long
+        Property ProjectObjectId As Long
+        Property Description As String
+
+        Shared Function GetProjectOutrosElements(id As Integer) As List(Of BLProjectOutrosElements)
+            Return Rows("ProjectObjectId = ?", id)
+        End Function
+
+        Shared Function UpdateProjectOutrosElements(e As BLProjectOutrosElements) As Integer
+            Return SaveRecord(e, CountOthers(e.ProjectOutrosElementsId, "ProjectObjectId = ?", e.ProjectObjectId), Nothing)
+        End Function
+    End Class
+
+    Public Class BLProjectServices
+        Inherits ConfigRecord(Of BLProjectServices)
+        Property ProjectServicesId As Long
+        Property ProjectObjectId As Long
+        Property ServiceId As Long
+        Property IsRelatorio As Boolean
+
+        Friend Shared Sub Add(id As Long, service As Long, relatorio As Boolean)
+            InsertUnless(New BLProjectServices With {.ProjectObjectId = id, .ServiceId = service, .IsRelatorio = relatorio}, "ProjectObjectId = ? AND ServiceId = ?", id, service)
+        End Sub
+
+        Friend Shared Sub Remove(id As Long, service As Long)
+            DeleteWhere("ProjectObjectId = ? AND ServiceId = ?", id, service)
+        End Sub
+    End Class
+
+    ''' One value a coverage and object.
+    Public Class BLCoverageValues
+        Inherits ConfigRecord(Of BLCoverageValues)
+        Property CoverageValuesId As Long
+        Property ProjectObjectId As Long
+        Property CoverageId As Long
+        Property Value As String
+
+        Shared Function GetCoverageValues(id As Integer) As List(Of BLCoverageValues)
+            Return Rows("ProjectObjectId = ?", id)
+        End Function
+
+        Shared Function InsertCoverageValues(l As List(Of BLCoverageValues)) As Boolean
+            Return l.FindAll(Function(v) SaveRecord(v, CountOthers(v.CoverageValuesId, "ProjectObjectId = ? AND CoverageId = ?", v.ProjectObjectId, v.CoverageId), Nothing) > 0).Count = l.Count
+        End Function
+
+        Shared Function DeleteCoverageValue(id As Long) As Long
+            Return DeleteRows(id)
+        End Function
+    End Class
+End Namespace
