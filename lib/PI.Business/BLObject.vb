@@ -30,9 +30,9 @@ Namespace PI.Business
         End Function
 
         ''' One setting per object, product and checklist.
-        Function SaveObjectChecklistSetting(o As PI.Entity.ObjectChecklistSettings) As Long
-            If DataHelper.Scalar("SELECT count(*) FROM ObjectChecklistSettings WHERE ObjectID = ? AND ProductID = ? AND ChecklistID = ? AND ID <> ?", o.ObjectID, o.ProductID, o.ChecklistID, o.ID) Then Return 0
-            Return DataHelper.Save("ObjectChecklistSettings", o)
+        Function SaveObjectChecklistSetting(setting As PI.Entity.ObjectChecklistSettings) As Long
+            If DataHelper.Scalar("SELECT count(*) FROM ObjectChecklistSettings WHERE ObjectID = ? AND ProductID = ? AND ChecklistID = ? AND ID <> ?", setting.ObjectID, setting.ProductID, setting.ChecklistID, setting.ID) Then Return 0
+            Return DataHelper.Save("ObjectChecklistSettings", setting)
         End Function
 
         Function DeleteObjectChecklistSetting(id As Long) As Boolean

@@ -4,23 +4,23 @@ Namespace PI.Business
             Return Guid.NewGuid().ToString("N").Substring(0, 10)
         End Function
 
-        Private Shared Function Has(table As String, id As Integer, p As String) As Boolean
-            Return DataHelper.Scalar("SELECT count(*) FROM " & table & " WHERE UserId = ? AND Password = ?", id, p) > 0
+        Private Shared Function Has(table As String, id As Integer, password As String) As Boolean
+            Return DataHelper.Scalar("SELECT count(*) FROM " & table & " WHERE UserId = ? AND Password = ?", id, password) > 0
         End Function
 
         ''' Sets the password (a random one where none is given), the old one kept in the history; returns it, Nothing for an unknown user.
-        Function GeneratePassword(id As Integer, client As Integer, vertical As Long, p As String, language As Integer, admin As Boolean, mail As Boolean) As String
-            If String.IsNullOrEmpty(p) Then p = RandomPassword()
-            Return If(DataHelper.Execute("INSERT INTO PasswordHistory (UserId, Password, ChangedDate) SELECT UserId, Password, ? FROM Users WHERE UserId = ?; UPDATE Users SET Password = ? WHERE UserId = ?", Date.Now, id, p, id) > 0, p, Nothing)
+        Function GeneratePassword(userId As Integer, clientId As Integer, verticalId As Long, newPassword As String, languageId As Integer, adminLogin As Boolean, sendMail As Boolean) As String
+            If String.IsNullOrEmpty(newPassword) Then newPassword = RandomPassword()
+            Return If(DataHelper.Execute("INSERT INTO PasswordHistory (UserId, Password, ChangedDate) SELECT UserId, Password, ? FROM Users WHERE UserId = ?; UPDATE Users SET Password = ? WHERE UserId = ?", Date.Now, userId, newPassword, userId) > 0, newPassword, Nothing)
         End Function
 
-        Function CheckExistingPassword(id As Integer, p As String, admin As Boolean) As Boolean
-            Return Has("Users", id, p)
+        Function CheckExistingPassword(id As Integer, password As String, adminLogin As Boolean) As Boolean
+            Return Has("Users", id, password)
         End Function
 
         ''' True while the password is new to the user: neither the current one nor one in the history.
-        Function CheckHistoryPassword(id As Integer, p As String, admin As Boolean) As Boolean
-            Return Not Has("(SELECT UserId, Password FROM Users UNION ALL SELECT UserId, Password FROM PasswordHistory)", id, p)
+        Function CheckHistoryPassword(id As Integer, password As String, adminLogin As Boolean) As Boolean
+            Return Not Has("(SELECT UserId, Password FROM Users UNION ALL SELECT UserId, Password FROM PasswordHistory)", id, password)
         End Function
     End Class
 End Namespace

@@ -15,16 +15,16 @@ Namespace PI.Entity
             Return DataHelper.Query(Of UserEquipments)(Sql & "? IN (0, UserEquipmentId)", userId, id)
         End Function
 
-        Function SaveORUpdateUserEqipment(x As UserEquipments) As Integer
-            Return If(CheckDuplicateUserEquipment(x.EquipmentId, x.UserEquipmentId, x.UserId) > 0, 0, DataHelper.Save("UserEquipments", x))
+        Function SaveORUpdateUserEqipment(userEquipment As UserEquipments) As Integer
+            Return If(CheckDuplicateUserEquipment(userEquipment.EquipmentId, userEquipment.UserEquipmentId, userEquipment.UserId) > 0, 0, DataHelper.Save("UserEquipments", userEquipment))
         End Function
 
         Function DeleteUserEquipments(id As Integer) As Boolean
             Return DataHelper.Execute("DELETE FROM UserEquipments WHERE UserEquipmentId = ?", id) > 0
         End Function
 
-        Function GetPagingUserEquipment(i As Integer, n As Integer, ByRef c As Integer, f As String, userId As Integer) As List(Of UserEquipments)
-            Return DataHelper.Page(Of UserEquipments)(Sql & "SerialNumber LIKE ?", i, n, c, "SerialNumber", userId, DataHelper.Contains(f))
+        Function GetPagingUserEquipment(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, userId As Integer) As List(Of UserEquipments)
+            Return DataHelper.Page(Of UserEquipments)(Sql & "SerialNumber LIKE ?", pageIndex, pageSize, recordCount, "SerialNumber", userId, DataHelper.Contains(filterCondition))
         End Function
     End Class
 End Namespace

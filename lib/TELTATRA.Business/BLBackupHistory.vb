@@ -7,12 +7,12 @@ Namespace TELTATRA.Business
         Property FileName As String
         Property BackupDate As Date?
 
-        Function BackupHistorySaveOrUpdate(o As BLBackupHistory, ByRef messageKey As String) As Long
-            Return SaveRecord(o, CountOthers(o.BackupHistoryId, "FileName = ? AND DeletedBy IS NULL", o.FileName), messageKey)
+        Function BackupHistorySaveOrUpdate(backupHistory As BLBackupHistory, ByRef messageKey As String) As Long
+            Return SaveRecord(backupHistory, CountOthers(backupHistory.BackupHistoryId, "FileName = ? AND DeletedBy IS NULL", backupHistory.FileName), messageKey)
         End Function
 
-        Function DeleteBackupHistory(user As Integer, id As Long) As Boolean
-            Return DataHelper.Execute("UPDATE BackupHistory SET DeletedBy = ? WHERE BackupHistoryId = ? AND DeletedBy IS NULL", user, id) > 0
+        Function DeleteBackupHistory(loginUserId As Integer, pBackupHistoryId As Long) As Boolean
+            Return DataHelper.Execute("UPDATE BackupHistory SET DeletedBy = ? WHERE BackupHistoryId = ? AND DeletedBy IS NULL", loginUserId, pBackupHistoryId) > 0
         End Function
     End Class
 End Namespace

@@ -44,8 +44,8 @@ Namespace TELTATRA.Business
             Return GetExecutionDetailsdata(0, 0, 0, executionId, 0, 0, 0).LastOrDefault()?.ID_PI_ChecklistConfiguration
         End Function
 
-        Function UpdateFormulaResult(executionDetailsId As Long, formula As Long) As Boolean
-            Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_FormulaResultsHeader = ? WHERE ID = ?", formula, executionDetailsId) > 0
+        Function UpdateFormulaResult(executionDetailsId As Long, formulaResultsHeaderId As Long) As Boolean
+            Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_FormulaResultsHeader = ? WHERE ID = ?", formulaResultsHeaderId, executionDetailsId) > 0
         End Function
 
         Shared Function GetRiskFactorForRelavantScale(scale As Integer) As List(Of BLCheckListExecutionDetails)
@@ -53,9 +53,9 @@ Namespace TELTATRA.Business
         End Function
 
         ''' Turns a negative answer into its question's positive one (the option marked IsPositive); returns the rows changed.
-        Function ChangeResponseToPositive(client As Integer, language As Integer, v As Integer, technician As Integer, id As Long) As Long
-            Dim positive = DataHelper.Scalar("SELECT p.ID FROM ChecklistExecutionDetails d JOIN CheckListConfig a ON a.ID = ID_PI_ChecklistConfiguration JOIN CheckListConfig p USING (ParentId) WHERE d.ID = ? AND NOT a.IsPositive AND p.IsPositive", id)
-            Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_ChecklistConfiguration = ?, NonConfirmation = NULL, UserID = ? WHERE ID = ? AND ? NOT NULL", positive, technician, id, positive)
+        Function ChangeResponseToPositive(clientId As Integer, languageId As Integer, verticalId As Integer, technicianId As Integer, executionDetailsId As Long) As Long
+            Dim positive = DataHelper.Scalar("SELECT p.ID FROM ChecklistExecutionDetails d JOIN CheckListConfig a ON a.ID = ID_PI_ChecklistConfiguration JOIN CheckListConfig p USING (ParentId) WHERE d.ID = ? AND NOT a.IsPositive AND p.IsPositive", executionDetailsId)
+            Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_ChecklistConfiguration = ?, NonConfirmation = NULL, UserID = ? WHERE ID = ? AND ? NOT NULL", positive, technicianId, executionDetailsId, positive)
         End Function
     End Class
 End Namespace

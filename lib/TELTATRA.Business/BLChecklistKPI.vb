@@ -2,16 +2,16 @@ Namespace TELTATRA.Business
     Public Class BLChecklistKPI
         Inherits IdRecord(Of ChecklistKPI)
 
-        Function GetAllChecklistKPIPaging(cl As Integer, v As Long, q As String, i As Integer, n As Integer, o As String, ByRef c As Long) As List(Of ChecklistKPI)
-            Return JtPage("ClientId = ? AND VerticalId = ?", q, i, n, o, c, cl, v)
+        Function GetAllChecklistKPIPaging(clientId As Integer, verticalId As Long, search As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of ChecklistKPI)
+            Return JtPage("ClientId = ? AND VerticalId = ?", search, jtStartIndex, jtPageSize, jtSorting, recordCount, clientId, verticalId)
         End Function
 
         Function GetChecklistKPIbyID(id As Integer) As ChecklistKPI
             Return ById(id)
         End Function
 
-        Function SaveChecklistKPI(o As ChecklistKPI) As Long
-            Return Save(o)
+        Function SaveChecklistKPI(kpi As ChecklistKPI) As Long
+            Return Save(kpi)
         End Function
 
         Function DeleteChecklistKPI(id As Integer) As Boolean

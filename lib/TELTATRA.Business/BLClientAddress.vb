@@ -6,14 +6,14 @@ Namespace TELTATRA.Business
         Property Address As String
         Property IsMainAddress As Boolean
 
-        Function InsertClientAddress(a As BLClientAddress) As String
-            Dim key = "", id = SaveRecord(a, CountOthers(a.ClientAddressId, "ClientId = ? AND Address = ?", a.ClientId, a.Address), key)
-            If a.IsMainAddress Then UpdateClientAddressforMainAddress(id, True)
-            Return key
+        Function InsertClientAddress(clientAddress As BLClientAddress) As String
+            Dim messageKey = "", savedAddressId = SaveRecord(clientAddress, CountOthers(clientAddress.ClientAddressId, "ClientId = ? AND Address = ?", clientAddress.ClientId, clientAddress.Address), messageKey)
+            If clientAddress.IsMainAddress Then UpdateClientAddressforMainAddress(savedAddressId, True)
+            Return messageKey
         End Function
 
-        Function UpdateClientAddress(a As BLClientAddress) As String
-            Return InsertClientAddress(a)
+        Function UpdateClientAddress(clientAddress As BLClientAddress) As String
+            Return InsertClientAddress(clientAddress)
         End Function
 
         Function GetAllClientAddress(clientId As Integer) As List(Of BLClientAddress)

@@ -16,27 +16,27 @@ Namespace TELTATRA.Business
             Return DataHelper.Scalar("SELECT count(*) FROM Client WHERE " & column & " = ? AND ClientId <> ?", value, id)
         End Function
 
-        Function UpdateClientData(c As BLClients, ByRef messageKey As String) As Long
-            If Others("ClientCode", c.ClientCode, c.ClientId) + Others("ClientName", c.ClientName, c.ClientId) > 0 Then messageKey = "RecordAlreadyExists" : Return 0
-            Dim id = DataHelper.Save("Client", c)
-            messageKey = If(id = 0, "RecordNotFound", "RecordSavedSuccessfully")
-            Return id
+        Function UpdateClientData(client As BLClients, ByRef messageKey As String) As Long
+            If Others("ClientCode", client.ClientCode, client.ClientId) + Others("ClientName", client.ClientName, client.ClientId) > 0 Then messageKey = "RecordAlreadyExists" : Return 0
+            Dim savedClientId = DataHelper.Save("Client", client)
+            messageKey = If(savedClientId = 0, "RecordNotFound", "RecordSavedSuccessfully")
+            Return savedClientId
         End Function
 
-        Function UpdateClients(c As BLClients) As String
-            Dim key = ""
-            UpdateClientData(c, key)
-            Return key
+        Function UpdateClients(client As BLClients) As String
+            Dim messageKey = ""
+            UpdateClientData(client, messageKey)
+            Return messageKey
         End Function
 
-        Function InsertClientData(c As BLClients, address As BLClientAddress, ByRef messageKey As String) As Integer
-            Dim id = UpdateClientData(c, messageKey)
-            If id > 0 AndAlso address IsNot Nothing Then address.ClientId = id : address.IsMainAddress = True : DataHelper.Insert("ClientAddress", address)
-            Return id
+        Function InsertClientData(client As BLClients, address As BLClientAddress, ByRef messageKey As String) As Integer
+            Dim savedClientId = UpdateClientData(client, messageKey)
+            If savedClientId > 0 AndAlso address IsNot Nothing Then address.ClientId = savedClientId : address.IsMainAddress = True : DataHelper.Insert("ClientAddress", address)
+            Return savedClientId
         End Function
 
-        Function InsertClientDetailsandAddress(c As BLClients, address As BLClientAddress) As Integer
-            Return InsertClientData(c, address, "")
+        Function InsertClientDetailsandAddress(client As BLClients, address As BLClientAddress) As Integer
+            Return InsertClientData(client, address, "")
         End Function
 
         Function GetAllClients() As List(Of BLClients)
@@ -68,17 +68,17 @@ Namespace TELTATRA.Business
             Return If(DataHelper.Execute("DELETE FROM Client WHERE ClientId = ?", id) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
         End Function
 
-        Function GetClientsPagingData(page As Integer, size As Integer, ByRef count As Integer, filter As String) As List(Of BLClients)
-            Return FilteredClients(False, True, False, False, False, False, False, 0, 0, 0, filter, page, size, count, "")
+        Function GetClientsPagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLClients)
+            Return FilteredClients(False, True, False, False, False, False, False, 0, 0, 0, filterCondition, pageIndex, pageSize, recordCount, "")
         End Function
 
-        ''' text is looked for in the flagged columns (all when none is); ids of 0 take any value.
-        Function FilteredClients(code As Boolean, name As Boolean, mobile As Boolean, phone As Boolean, nif As Boolean, fax As Boolean, mail As Boolean, employee As Integer, type As Integer, perfil As Integer,
-                                 text As String, page As Integer, size As Integer, ByRef count As Integer, filter As String) As List(Of BLClients)
-            Dim flags = {code, name, mobile, phone, nif, fax, mail}
+        ''' searchText is looked for in the flagged columns (all when none is); ids of 0 take any value.
+        Function FilteredClients(byCode As Boolean, byName As Boolean, byMobile As Boolean, byPhone As Boolean, byNif As Boolean, byFax As Boolean, byEmail As Boolean, pEmployeeId As Integer, pClientTypeId As Integer, pPerfilOfClientId As Integer,
+                                 searchText As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLClients)
+            Dim flags = {byCode, byName, byMobile, byPhone, byNif, byFax, byEmail}
             Dim searched = {"ClientCode", "ClientName", "Mobile", "Phone", "NIF", "Fax", "Email"}.Where(Function(c, i) flags(i) Or Not flags.Contains(True))
             Return DataHelper.Page(Of BLClients)("SELECT * FROM Client WHERE ifnull(" & String.Join(", '') || '|' || ifnull(", searched) & ", '') LIKE ? AND ? IN (0, EmployeeId) AND ? IN (0, ClientTypeId) AND ? IN (0, PerfilOfClientId) AND ClientName LIKE ?",
-                                                 page, size, count, "ClientName", DataHelper.Contains(text), employee, type, perfil, DataHelper.Contains(filter))
+                                                 pageIndex, pageSize, recordCount, "ClientName", DataHelper.Contains(searchText), pEmployeeId, pClientTypeId, pPerfilOfClientId, DataHelper.Contains(filterCondition))
         End Function
     End Class
 End Namespace

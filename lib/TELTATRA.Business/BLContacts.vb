@@ -6,13 +6,13 @@ Namespace TELTATRA.Business
         Property dbContactName As String
         Property dbEmail As String
 
-        Function InsertContact(c As BLContacts) As Long
-            If CheckDuplicationPIContact(c.dbContactName, c.dbID, c.dbType, c.dbParentId) Then Return 0
-            Return DataHelper.Save("Contacts", c)
+        Function InsertContact(contact As BLContacts) As Long
+            If CheckDuplicationPIContact(contact.dbContactName, contact.dbID, contact.dbType, contact.dbParentId) Then Return 0
+            Return DataHelper.Save("Contacts", contact)
         End Function
 
-        Function UpdateContact(c As BLContacts) As Long
-            Return InsertContact(c)
+        Function UpdateContact(contact As BLContacts) As Long
+            Return InsertContact(contact)
         End Function
 
         Function DeletePIContact(id As Long) As Long

@@ -3,13 +3,13 @@ Namespace TELTATRA.Business
     Public Class BLDefaultSettings
         Inherits IdRecord(Of UserSettingsDetails)
 
-        Function GetUserSettings(client As Integer, v As Long, user As Integer) As UserSettingsDetails
-            Return Rows("ClientId = ? AND VerticalId = ? AND UserId = ?", client, v, user).FirstOrDefault()
+        Function GetUserSettings(clientId As Integer, verticalId As Long, userId As Integer) As UserSettingsDetails
+            Return Rows("ClientId = ? AND VerticalId = ? AND UserId = ?", clientId, verticalId, userId).FirstOrDefault()
         End Function
 
-        Function SaveUserSettings(o As UserSettingsDetails) As Long
-            o.ID = If(GetUserSettings(o.ClientId, o.VerticalId, o.UserId)?.ID, 0)
-            Return Save(o)
+        Function SaveUserSettings(settings As UserSettingsDetails) As Long
+            settings.ID = If(GetUserSettings(settings.ClientId, settings.VerticalId, settings.UserId)?.ID, 0)
+            Return Save(settings)
         End Function
     End Class
 

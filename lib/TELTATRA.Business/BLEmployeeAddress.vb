@@ -7,20 +7,20 @@ Namespace TELTATRA.Business
         Property Address As String
         Const Same = "EmployeeId = ?"
 
-        Function GetEmployeeAddress(p As Integer, s As Integer, ByRef n As Integer, f As String) As List(Of BLEmployeeAddress)
-            Return DataHelper.Page(Of BLEmployeeAddress)("SELECT * FROM EmployeeAddress WHERE Address LIKE ?", p, s, n, "Address", DataHelper.Contains(f))
+        Function GetEmployeeAddress(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLEmployeeAddress)
+            Return DataHelper.Page(Of BLEmployeeAddress)("SELECT * FROM EmployeeAddress WHERE Address LIKE ?", pageIndex, pageSize, recordCount, "Address", DataHelper.Contains(filterCondition))
         End Function
 
-        Function GetEmployeeAddressPagingData(p As Integer, s As Integer, ByRef n As Integer, f As String) As List(Of BLEmployeeAddress)
-            Return GetEmployeeAddress(p, s, n, f)
+        Function GetEmployeeAddressPagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLEmployeeAddress)
+            Return GetEmployeeAddress(pageIndex, pageSize, recordCount, filterCondition)
         End Function
 
-        Function InsertEmployeeAddress(a As BLEmployeeAddress) As Integer
-            Return SaveRecord(a, CountOthers(a.EmployeeAddressId, Same, a.EmployeeId), Nothing)
+        Function InsertEmployeeAddress(employeeAddress As BLEmployeeAddress) As Integer
+            Return SaveRecord(employeeAddress, CountOthers(employeeAddress.EmployeeAddressId, Same, employeeAddress.EmployeeId), Nothing)
         End Function
 
-        Function UpdateEmployeeAddress(a As BLEmployeeAddress) As String
-            Return SaveMessage(a, CountOthers(a.EmployeeAddressId, Same, a.EmployeeId))
+        Function UpdateEmployeeAddress(employeeAddress As BLEmployeeAddress) As String
+            Return SaveMessage(employeeAddress, CountOthers(employeeAddress.EmployeeAddressId, Same, employeeAddress.EmployeeId))
         End Function
 
         Function EditEmployeeAddress(id As Long) As List(Of BLEmployeeAddress)

@@ -23,59 +23,59 @@ Namespace TELTATRA.Business
         ''' Rows with one of the services in a JSON array; any row where it is empty.
         Private Const Services = " AND (? = '[]' OR UserId IN (SELECT EmployeeId FROM EmployeeServices WHERE ServiceId IN (SELECT value FROM json_each(?))))"
 
-        Private Shared Function Rows(where As String, ParamArray v As Object()) As List(Of BLEmployeeBasics)
-            Return DataHelper.Query(Of BLEmployeeBasics)("SELECT * FROM Users WHERE " & where & " ORDER BY EmployeeName", v)
+        Private Shared Function Rows(where As String, ParamArray values As Object()) As List(Of BLEmployeeBasics)
+            Return DataHelper.Query(Of BLEmployeeBasics)("SELECT * FROM Users WHERE " & where & " ORDER BY EmployeeName", values)
         End Function
 
         Private Shared Function Field(column As String, id As Long) As Object
             Return DataHelper.Scalar("SELECT " & column & " FROM Users WHERE UserId = ?", id)
         End Function
 
-        Private Shared Function Others(id As Long, where As String, ParamArray v As Object()) As Integer
-            Return DataHelper.Scalar("SELECT count(*) FROM Users WHERE UserId <> ? AND (" & where & ")", {CObj(id)}.Concat(v).ToArray())
+        Private Shared Function Others(id As Long, where As String, ParamArray values As Object()) As Integer
+            Return DataHelper.Scalar("SELECT count(*) FROM Users WHERE UserId <> ? AND (" & where & ")", {CObj(id)}.Concat(values).ToArray())
         End Function
 
-        Private Shared Function Taken(e As BLEmployeeBasics, id As Long) As Boolean
-            Return Others(id, "UserName = ? OR EmployeeCode = ? OR Email = ?", e.UserName, e.EmployeeCode, e.Email) > 0
+        Private Shared Function Taken(employee As BLEmployeeBasics, id As Long) As Boolean
+            Return Others(id, "UserName = ? OR EmployeeCode = ? OR Email = ?", employee.UserName, employee.EmployeeCode, employee.Email) > 0
         End Function
 
-        Friend Shared Function Ids(v As IEnumerable(Of Integer)) As String
-            Return "[" & String.Join(",", v) & "]"
+        Friend Shared Function Ids(idList As IEnumerable(Of Integer)) As String
+            Return "[" & String.Join(",", idList) & "]"
         End Function
 
-        Private Shared Function Technicos(f As String, s As IEnumerable(Of Integer), d As Integer, i As Integer, n As Integer, ByRef c As Integer) As List(Of BLEmployeeBasics)
+        Private Shared Function Technicos(filterCondition As String, serviceIds As IEnumerable(Of Integer), delegationAddressId As Integer, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer) As List(Of BLEmployeeBasics)
             Return DataHelper.Page(Of BLEmployeeBasics)("SELECT * FROM Users WHERE IsTecnico = 1 AND ifnull(EmployeeName, UserName) LIKE ?" & Services & " AND (? = 0 OR UserId IN (SELECT EmployeeId FROM CompanyBranchUsers WHERE ClientAddressId = ?))",
-                i, n, c, "EmployeeName", DataHelper.Contains(f), Ids(s), Ids(s), d, d)
+                pageIndex, pageSize, recordCount, "EmployeeName", DataHelper.Contains(filterCondition), Ids(serviceIds), Ids(serviceIds), delegationAddressId, delegationAddressId)
         End Function
 
         ''' Writes the row but its password (GeneratePassword sets that); the external update marks it external.
-        Private Shared Function Update(e As BLEmployeeBasics, external As Boolean) As String
-            If Taken(e, e.UserId) Then Return "RecordAlreadyExists"
-            e.Password = Field("Password", e.UserId) : e.IsExternal = external
-            Return If(DataHelper.Update("Users", e) > 0, "RecordSavedSuccessfully", "RecordNotFound")
+        Private Shared Function Update(employee As BLEmployeeBasics, external As Boolean) As String
+            If Taken(employee, employee.UserId) Then Return "RecordAlreadyExists"
+            employee.Password = Field("Password", employee.UserId) : employee.IsExternal = external
+            Return If(DataHelper.Update("Users", employee) > 0, "RecordSavedSuccessfully", "RecordNotFound")
         End Function
 
         ''' 0 where the user name, code or e-mail is taken; a random password where none is given.
-        Function InsertEmployeeDetails(e As BLEmployeeBasics) As Integer
-            If Taken(e, 0) Then Return 0
-            e.UserId = 0 : e.Password = If(e.Password, PI.Business.BLUsers.RandomPassword())
-            Return DataHelper.Insert("Users", e)
+        Function InsertEmployeeDetails(employee As BLEmployeeBasics) As Integer
+            If Taken(employee, 0) Then Return 0
+            employee.UserId = 0 : employee.Password = If(employee.Password, PI.Business.BLUsers.RandomPassword())
+            Return DataHelper.Insert("Users", employee)
         End Function
 
-        Function UpdateEmployeeDetails(e As BLEmployeeBasics) As String
-            Return Update(e, False)
+        Function UpdateEmployeeDetails(employee As BLEmployeeBasics) As String
+            Return Update(employee, False)
         End Function
 
-        Function UpdatExternalEmployeeBasic(e As BLEmployeeBasics) As String
-            Return Update(e, True)
+        Function UpdatExternalEmployeeBasic(employee As BLEmployeeBasics) As String
+            Return Update(employee, True)
         End Function
 
-        Function UpdateEmployeeSignatureImage(e As BLEmployeeBasics) As Integer
-            Return DataHelper.Execute("UPDATE Users SET SignatureImage = ? WHERE UserId = ?", e.SignatureImage, e.UserId)
+        Function UpdateEmployeeSignatureImage(employee As BLEmployeeBasics) As Integer
+            Return DataHelper.Execute("UPDATE Users SET SignatureImage = ? WHERE UserId = ?", employee.SignatureImage, employee.UserId)
         End Function
 
-        Function UpdateEmployeeDetailsOthers(user As Integer, id As Integer, package As String, series As String) As Long
-            Return DataHelper.Execute("UPDATE Users SET PackageCode = ?, InvoiceSeries = ?, UpdatedBy = ? WHERE UserId = ?", package, series, user, id)
+        Function UpdateEmployeeDetailsOthers(loginUserId As Integer, employeeId As Integer, pPackageCode As String, pInvoiceSeries As String) As Long
+            Return DataHelper.Execute("UPDATE Users SET PackageCode = ?, InvoiceSeries = ?, UpdatedBy = ? WHERE UserId = ?", pPackageCode, pInvoiceSeries, loginUserId, employeeId)
         End Function
 
         Function GetEmployeeDetails(id As Long) As List(Of BLEmployeeBasics)
@@ -94,30 +94,30 @@ Namespace TELTATRA.Business
             Return If(DataHelper.Execute("DELETE FROM Users WHERE UserId = ?", id) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
         End Function
 
-        Function GetEmployeesPagingData(i As Integer, n As Integer, ByRef c As Integer, f As String) As List(Of BLEmployeeBasics)
-            Return DataHelper.Page(Of BLEmployeeBasics)("SELECT * FROM Users WHERE IsExternal = 0 AND ifnull(EmployeeName, UserName) LIKE ?", i, n, c, "EmployeeName", DataHelper.Contains(f))
+        Function GetEmployeesPagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLEmployeeBasics)
+            Return DataHelper.Page(Of BLEmployeeBasics)("SELECT * FROM Users WHERE IsExternal = 0 AND ifnull(EmployeeName, UserName) LIKE ?", pageIndex, pageSize, recordCount, "EmployeeName", DataHelper.Contains(filterCondition))
         End Function
 
-        Function FilterEmployeeBasic(code As String, login As String, name As String, d As Integer, sex As String, r As List(Of Integer), s As List(Of Integer), i As Integer, n As Integer, ByRef c As Integer, f As String) As List(Of BLEmployeeAddress)
+        Function FilterEmployeeBasic(pEmployeeCode As String, pUserName As String, pEmployeeName As String, pDesignationId As Integer, pSex As String, regionIds As List(Of Integer), serviceIds As List(Of Integer), pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLEmployeeAddress)
             Return DataHelper.Page(Of BLEmployeeAddress)("SELECT UserId AS EmployeeId, a.* FROM Users LEFT JOIN EmployeeAddress a ON EmployeeId = UserId WHERE ifnull(EmployeeCode, '') LIKE ? AND UserName LIKE ? AND ifnull(EmployeeName, UserName) LIKE ? AND ? IN (0, DesignationId) " &
-                "AND ifnull(?, '') IN ('', Sex) AND (? = '[]' OR UserId IN (SELECT EmployeeId FROM EmployeeRegions WHERE RegionId IN (SELECT value FROM json_each(?))))" & Services & " AND ifnull(EmployeeName, UserName) LIKE ?", i, n, c, "EmployeeId",
-                DataHelper.Contains(code), DataHelper.Contains(login), DataHelper.Contains(name), d, sex, Ids(r), Ids(r), Ids(s), Ids(s), DataHelper.Contains(f))
+                "AND ifnull(?, '') IN ('', Sex) AND (? = '[]' OR UserId IN (SELECT EmployeeId FROM EmployeeRegions WHERE RegionId IN (SELECT value FROM json_each(?))))" & Services & " AND ifnull(EmployeeName, UserName) LIKE ?", pageIndex, pageSize, recordCount, "EmployeeId",
+                DataHelper.Contains(pEmployeeCode), DataHelper.Contains(pUserName), DataHelper.Contains(pEmployeeName), pDesignationId, pSex, Ids(regionIds), Ids(regionIds), Ids(serviceIds), Ids(serviceIds), DataHelper.Contains(filterCondition))
         End Function
 
-        Function CheckDuplicateEmployeeCode(v As String, id As Integer) As Integer
-            Return Others(id, "EmployeeCode = ?", v)
+        Function CheckDuplicateEmployeeCode(pEmployeeCode As String, id As Integer) As Integer
+            Return Others(id, "EmployeeCode = ?", pEmployeeCode)
         End Function
 
-        Function CheckDuplicateEmployeeName(v As String, id As Integer) As Integer
-            Return Others(id, "EmployeeName = ?", v)
+        Function CheckDuplicateEmployeeName(pEmployeeName As String, id As Integer) As Integer
+            Return Others(id, "EmployeeName = ?", pEmployeeName)
         End Function
 
-        Function CheckDuplicateEmployeeUserName(v As String, id As Integer) As Integer
-            Return Others(id, "UserName = ?", v)
+        Function CheckDuplicateEmployeeUserName(pUserName As String, id As Integer) As Integer
+            Return Others(id, "UserName = ?", pUserName)
         End Function
 
-        Function CheckDuplicateEmployeeEmail(v As String, id As Integer) As Integer
-            Return Others(id, "Email = ?", v)
+        Function CheckDuplicateEmployeeEmail(pEmail As String, id As Integer) As Integer
+            Return Others(id, "Email = ?", pEmail)
         End Function
 
         Function GetAllEmployeeDetails(id As Integer) As List(Of BLEmployeeBasics)
@@ -156,24 +156,24 @@ Namespace TELTATRA.Business
             Return Rows("UserId = ?", id)
         End Function
 
-        Function GetTechnicoPagingData(i As Integer, n As Integer, ByRef c As Integer, f As String, product As Integer, d As Integer) As List(Of BLEmployeeBasics)
-            Return Technicos(f, {product}.Where(Function(p) p <> 0), d, i, n, c)
+        Function GetTechnicoPagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, productId As Integer, delegationId As Integer) As List(Of BLEmployeeBasics)
+            Return Technicos(filterCondition, {productId}.Where(Function(p) p <> 0), delegationId, pageIndex, pageSize, recordCount)
         End Function
 
-        Shared Function GetAllTechnicoFortheSelectedProducts(s As List(Of Integer)) As List(Of BLEmployeeBasics)
-            Return Technicos("", s, 0, 1, Integer.MaxValue, 0)
+        Shared Function GetAllTechnicoFortheSelectedProducts(serviceIds As List(Of Integer)) As List(Of BLEmployeeBasics)
+            Return Technicos("", serviceIds, 0, 1, Integer.MaxValue, 0)
         End Function
 
-        Function GetAllTechnicoForProductAndDelegation(s As List(Of Integer), d As Integer) As List(Of BLEmployeeBasics)
-            Return Technicos("", s, d, 1, Integer.MaxValue, 0)
+        Function GetAllTechnicoForProductAndDelegation(serviceIds As List(Of Integer), delegationAddressId As Integer) As List(Of BLEmployeeBasics)
+            Return Technicos("", serviceIds, delegationAddressId, 1, Integer.MaxValue, 0)
         End Function
 
         Function GetERPUserNameAndPassword(id As Integer) As BLEmployeeBasics
             Return DataHelper.QueryFirst(Of BLEmployeeBasics)("SELECT UserId, ERPUserName, ERPPassword FROM Users WHERE UserId = ?", id)
         End Function
 
-        Function UpdateERPUserNameAndPassword(e As BLEmployeeBasics) As Long
-            Return DataHelper.Execute("UPDATE Users SET ERPUserName = ?, ERPPassword = ? WHERE UserId = ?", e.ERPUserName, e.ERPPassword, e.UserId)
+        Function UpdateERPUserNameAndPassword(employee As BLEmployeeBasics) As Long
+            Return DataHelper.Execute("UPDATE Users SET ERPUserName = ?, ERPPassword = ? WHERE UserId = ?", employee.ERPUserName, employee.ERPPassword, employee.UserId)
         End Function
     End Class
 End Namespace

@@ -11,12 +11,12 @@ Namespace TELTATRA.Business
             Return Rows("EmployeeId = ?", id)
         End Function
 
-        Function InsertEmployeeRegion(l As List(Of BLEmployeeRegions)) As Integer
-            Return l.Sum(Function(r) InsertUnless(r, Same, r.EmployeeId, r.RegionId))
+        Function InsertEmployeeRegion(employeeRegions As List(Of BLEmployeeRegions)) As Integer
+            Return employeeRegions.Sum(Function(r) InsertUnless(r, Same, r.EmployeeId, r.RegionId))
         End Function
 
-        Function UpdateEmployeeRegion(r As BLEmployeeRegions) As String
-            Return SaveMessage(r, CountOthers(r.EmployeeRegionsId, Same, r.EmployeeId, r.RegionId))
+        Function UpdateEmployeeRegion(employeeRegion As BLEmployeeRegions) As String
+            Return SaveMessage(employeeRegion, CountOthers(employeeRegion.EmployeeRegionsId, Same, employeeRegion.EmployeeId, employeeRegion.RegionId))
         End Function
 
         Function EditEmployeeRegion(id As Long) As List(Of BLEmployeeRegions)

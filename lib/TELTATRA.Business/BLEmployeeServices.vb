@@ -14,12 +14,12 @@ Namespace TELTATRA.Business
             Return ids.SelectMany(Function(id) GetEmployeeService(id)).ToList()
         End Function
 
-        Function InsertEmployeeService(l As List(Of BLEmployeeServices)) As Integer
-            Return l.Sum(Function(s) InsertUnless(s, Same, s.EmployeeId, s.ServiceId))
+        Function InsertEmployeeService(employeeServices As List(Of BLEmployeeServices)) As Integer
+            Return employeeServices.Sum(Function(s) InsertUnless(s, Same, s.EmployeeId, s.ServiceId))
         End Function
 
-        Function UpdateEmployeeService(s As BLEmployeeServices) As String
-            Return SaveMessage(s, CountOthers(s.EmployeeServicesId, Same, s.EmployeeId, s.ServiceId))
+        Function UpdateEmployeeService(employeeService As BLEmployeeServices) As String
+            Return SaveMessage(employeeService, CountOthers(employeeService.EmployeeServicesId, Same, employeeService.EmployeeId, employeeService.ServiceId))
         End Function
 
         Function EditEmployeeService(id As Long) As List(Of BLEmployeeServices)

@@ -2,8 +2,8 @@ Namespace TELTATRA.Business
     Public Class BLGYRScoreConfiguration
         Inherits IdRecord(Of PI_GYRScoreConfiguration)
 
-        Function GetAllGYRScoreConfigurationPaging(report As Long, cl As Integer, v As Long, q As String, i As Integer, n As Integer, o As String, ByRef c As Long) As List(Of PI_GYRScoreConfiguration)
-            Return JtPage("? IN (0, ID_ReportConfig) AND ClientID = ? AND VerticalId = ?", q, i, n, o, c, report, cl, v)
+        Function GetAllGYRScoreConfigurationPaging(reportConfigId As Long, clientId As Integer, verticalId As Long, search As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of PI_GYRScoreConfiguration)
+            Return JtPage("? IN (0, ID_ReportConfig) AND ClientID = ? AND VerticalId = ?", search, jtStartIndex, jtPageSize, jtSorting, recordCount, reportConfigId, clientId, verticalId)
         End Function
 
         Function GetGYRScoreConfigurationbyID(id As Integer) As PI_GYRScoreConfiguration
@@ -11,8 +11,8 @@ Namespace TELTATRA.Business
         End Function
 
         ''' 0 where the minimum is above the maximum.
-        Function SaveGYRConfiguration(o As PI_GYRScoreConfiguration) As Long
-            Return If(o.MinScore > o.MaxScore, 0, Save(o))
+        Function SaveGYRConfiguration(scoreConfiguration As PI_GYRScoreConfiguration) As Long
+            Return If(scoreConfiguration.MinScore > scoreConfiguration.MaxScore, 0, Save(scoreConfiguration))
         End Function
 
         Function DeleteGYRConfiguration(id As Integer) As Boolean

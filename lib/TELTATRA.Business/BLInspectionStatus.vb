@@ -2,16 +2,16 @@ Namespace TELTATRA.Business
     Public Class BLInspectionStatus
         Inherits IdRecord(Of InspectionStatus)
 
-        Function GetAllInspectionStatusPaging(cl As Integer, v As Long, q As String, i As Integer, n As Integer, o As String, ByRef c As Long) As List(Of InspectionStatus)
-            Return JtPage("ClientID = ? AND VerticalId = ?", q, i, n, o, c, cl, v)
+        Function GetAllInspectionStatusPaging(clientId As Integer, verticalId As Long, search As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of InspectionStatus)
+            Return JtPage("ClientID = ? AND VerticalId = ?", search, jtStartIndex, jtPageSize, jtSorting, recordCount, clientId, verticalId)
         End Function
 
         Function GetInspectionStatusbyID(id As Integer) As InspectionStatus
             Return ById(id)
         End Function
 
-        Function SaveInspectionStatus(o As InspectionStatus) As Long
-            Return Save(o)
+        Function SaveInspectionStatus(status As InspectionStatus) As Long
+            Return Save(status)
         End Function
     End Class
 

@@ -8,12 +8,12 @@ Namespace TELTATRA.Business
         Property ERPCode As String
         Property INTCode As String
 
-        Function InsertLanguage(o As BLLanguage) As String
-            Return SaveMessage(o, CheckDuplicationForLanguage(o.PICode, o.ERPCode, o.INTCode, o.LanguageId))
+        Function InsertLanguage(language As BLLanguage) As String
+            Return SaveMessage(language, CheckDuplicationForLanguage(language.PICode, language.ERPCode, language.INTCode, language.LanguageId))
         End Function
 
-        Function UpdateLanguage(o As BLLanguage) As String
-            Return InsertLanguage(o)
+        Function UpdateLanguage(language As BLLanguage) As String
+            Return InsertLanguage(language)
         End Function
 
         Function GetLanguage(id As Long) As BLLanguage
@@ -28,12 +28,12 @@ Namespace TELTATRA.Business
             Return DeleteRecord(id)
         End Function
 
-        Function GetPagingLanguage(i As Integer, n As Integer, ByRef c As Integer, f As String) As List(Of BLLanguage)
-            Return DataHelper.Page(Of BLLanguage)("SELECT * FROM Language WHERE LanguageName LIKE ?", i, n, c, Nothing, DataHelper.Contains(f))
+        Function GetPagingLanguage(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLLanguage)
+            Return DataHelper.Page(Of BLLanguage)("SELECT * FROM Language WHERE LanguageName LIKE ?", pageIndex, pageSize, recordCount, Nothing, DataHelper.Contains(filterCondition))
         End Function
 
-        Function CheckDuplicationForLanguage(p As String, e As String, t As String, id As Integer) As Integer
-            Return CountOthers(id, "PICode = ? OR ERPCode = ? OR INTCode = ?", p, e, t)
+        Function CheckDuplicationForLanguage(pPICode As String, pErpCode As String, pIntCode As String, id As Integer) As Integer
+            Return CountOthers(id, "PICode = ? OR ERPCode = ? OR INTCode = ?", pPICode, pErpCode, pIntCode)
         End Function
     End Class
 End Namespace

@@ -16,9 +16,9 @@ Namespace TELTATRA.Business
         End Function
 
         ''' One licence per client and user: a new one replaces theirs.
-        Function SaveORUpdateLicenseInfo(x As BLLicenseInfo) As Integer
-            If x.LicenseInfoId = 0 Then x.LicenseInfoId = If(Rows("ClientId = ? AND UserId = ?", x.ClientId, x.UserId).FirstOrDefault()?.LicenseInfoId, 0)
-            Return DataHelper.Save("LicenseInfo", x)
+        Function SaveORUpdateLicenseInfo(licenseInfo As BLLicenseInfo) As Integer
+            If licenseInfo.LicenseInfoId = 0 Then licenseInfo.LicenseInfoId = If(Rows("ClientId = ? AND UserId = ?", licenseInfo.ClientId, licenseInfo.UserId).FirstOrDefault()?.LicenseInfoId, 0)
+            Return DataHelper.Save("LicenseInfo", licenseInfo)
         End Function
     End Class
 End Namespace

@@ -7,12 +7,12 @@ Namespace TELTATRA.Business
         Property INTCode As String
         Property Description As String
 
-        Function InsertPaymentTerm(o As BLPaymentTerm) As String
-            Return SaveMessage(o, CheckDuplicationForPaymentTerm(o.PICode, o.ERPCode, o.INTCode, o.PaymentTermId))
+        Function InsertPaymentTerm(paymentTerm As BLPaymentTerm) As String
+            Return SaveMessage(paymentTerm, CheckDuplicationForPaymentTerm(paymentTerm.PICode, paymentTerm.ERPCode, paymentTerm.INTCode, paymentTerm.PaymentTermId))
         End Function
 
-        Function UpdatePaymentTerm(o As BLPaymentTerm) As String
-            Return InsertPaymentTerm(o)
+        Function UpdatePaymentTerm(paymentTerm As BLPaymentTerm) As String
+            Return InsertPaymentTerm(paymentTerm)
         End Function
 
         Function GetPaymentTerm(id As Long) As BLPaymentTerm
@@ -23,13 +23,13 @@ Namespace TELTATRA.Business
             Return DeleteRecord(id)
         End Function
 
-        Function GetPagingPaymentTerm(i As Integer, n As Integer, ByRef c As Integer, f As String, o As String) As List(Of BLPaymentTerm)
-            Return PageOf(i, n, c, o, f)
+        Function GetPagingPaymentTerm(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, sorting As String) As List(Of BLPaymentTerm)
+            Return PageOf(pageIndex, pageSize, recordCount, sorting, filterCondition)
         End Function
 
         ''' Other rows with any of the codes.
-        Function CheckDuplicationForPaymentTerm(p As String, e As String, t As String, id As Integer) As Integer
-            Return CountOthers(id, "PICode = ? OR ERPCode = ? OR INTCode = ?", p, e, t)
+        Function CheckDuplicationForPaymentTerm(pPICode As String, pErpCode As String, pIntCode As String, id As Integer) As Integer
+            Return CountOthers(id, "PICode = ? OR ERPCode = ? OR INTCode = ?", pPICode, pErpCode, pIntCode)
         End Function
     End Class
 End Namespace

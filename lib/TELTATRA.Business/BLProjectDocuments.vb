@@ -9,37 +9,37 @@ Namespace TELTATRA.Business
         Property FilePath As String
 
         ''' All, or the one given (not 0).
-        Shared Function GetAllProjectDocuments(id As Integer?, project As Integer) As List(Of BLProjectDocuments)
-            Return Rows("ProjectId = ? AND ? IN (0, ProjectDocumentsId)", project, If(id, 0))
+        Shared Function GetAllProjectDocuments(projectDocumentId As Integer?, pProjectId As Integer) As List(Of BLProjectDocuments)
+            Return Rows("ProjectId = ? AND ? IN (0, ProjectDocumentsId)", pProjectId, If(projectDocumentId, 0))
         End Function
 
-        Shared Function GetProjectDocumentForLevel(id As Integer, project As Integer) As List(Of BLProjectDocuments)
-            Return Rows("ProjectId = ? AND ParentId = ?", project, id)
+        Shared Function GetProjectDocumentForLevel(projectDocumentId As Integer, pProjectId As Integer) As List(Of BLProjectDocuments)
+            Return Rows("ProjectId = ? AND ParentId = ?", pProjectId, projectDocumentId)
         End Function
 
-        Shared Function GetAllProjectDocumentsByProjectObjectId(id As Integer?, project As Integer, establishment As Long) As List(Of BLProjectDocuments)
-            Return Rows("ProjectId = ? AND ProjectDocumentsId IN (SELECT ProjectDocumentsId FROM ProjectObjectDocuments WHERE ProjectObjectId IN (?, ?))", project, id, establishment)
+        Shared Function GetAllProjectDocumentsByProjectObjectId(projectObjectId As Integer?, pProjectId As Integer, establishmentId As Long) As List(Of BLProjectDocuments)
+            Return Rows("ProjectId = ? AND ProjectDocumentsId IN (SELECT ProjectDocumentsId FROM ProjectObjectDocuments WHERE ProjectObjectId IN (?, ?))", pProjectId, projectObjectId, establishmentId)
         End Function
 
-        Shared Function GetValueForLoadingTreeview(id As Integer, project As Integer) As List(Of BLProjectObjectDocuments)
-            Return DataHelper.Query(Of BLProjectObjectDocuments)("SELECT d.*, establishmentName FROM ProjectObjectDocuments d JOIN Establishment ON establishmentId = ProjectObjectId WHERE ProjectDocumentsId = ? AND entityId = ?", id, project)
+        Shared Function GetValueForLoadingTreeview(projectDocumentId As Integer, pProjectId As Integer) As List(Of BLProjectObjectDocuments)
+            Return DataHelper.Query(Of BLProjectObjectDocuments)("SELECT d.*, establishmentName FROM ProjectObjectDocuments d JOIN Establishment ON establishmentId = ProjectObjectId WHERE ProjectDocumentsId = ? AND entityId = ?", projectDocumentId, pProjectId)
         End Function
 
-        Shared Function InsertAllProjectDocument(d As BLProjectDocuments, links As List(Of BLProjectObjectDocuments)) As String
-            Dim key = ""
-            InsertAllProjectDocumentData(d, links, key)
-            Return key
+        Shared Function InsertAllProjectDocument(document As BLProjectDocuments, objectDocuments As List(Of BLProjectObjectDocuments)) As String
+            Dim messageKey = ""
+            InsertAllProjectDocumentData(document, objectDocuments, messageKey)
+            Return messageKey
         End Function
 
         ''' The name is unique in its folder; returns the id.
-        Shared Function InsertAllProjectDocumentData(d As BLProjectDocuments, links As List(Of BLProjectObjectDocuments), ByRef messageKey As String) As String
-            Dim id = SaveRecord(d, CountOthers(d.ProjectDocumentsId, "ProjectId = ? AND ParentId = ? AND DocumentName = ?", d.ProjectId, d.ParentId, d.DocumentName), messageKey)
-            If id = 0 Then Return id
-            For Each l In links
-                l.ProjectDocumentsId = id
-                DataHelper.Insert("ProjectObjectDocuments", l)
+        Shared Function InsertAllProjectDocumentData(document As BLProjectDocuments, objectDocuments As List(Of BLProjectObjectDocuments), ByRef messageKey As String) As String
+            Dim documentId = SaveRecord(document, CountOthers(document.ProjectDocumentsId, "ProjectId = ? AND ParentId = ? AND DocumentName = ?", document.ProjectId, document.ParentId, document.DocumentName), messageKey)
+            If documentId = 0 Then Return documentId
+            For Each objectDocument In objectDocuments
+                objectDocument.ProjectDocumentsId = documentId
+                DataHelper.Insert("ProjectObjectDocuments", objectDocument)
             Next
-            Return id
+            Return documentId
         End Function
     End Class
 

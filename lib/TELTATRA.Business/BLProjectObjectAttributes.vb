@@ -20,15 +20,15 @@ Namespace TELTATRA.Business
             Return WithValues("= ?", id)
         End Function
 
-        Friend Shared Sub Remove(id As Long, attribute As Long)
-            DeleteWhere("ProjectObjectId = ? AND ObjectAttributeId = ?", id, attribute)
+        Friend Shared Sub Remove(id As Long, attributeId As Long)
+            DeleteWhere("ProjectObjectId = ? AND ObjectAttributeId = ?", id, attributeId)
         End Sub
 
         Friend Shared Sub SaveValues(id As Long, values As IEnumerable(Of BLProjectObjectAttributes))
-            For Each v In If(values, {})
-                Remove(id, v.ObjectAttributeId)
-                v.ProjectObjectId = id : v.ProjectObjectAttributesId = 0
-                DataHelper.Insert("ProjectObjectAttributes", v)
+            For Each attributeValue In If(values, {})
+                Remove(id, attributeValue.ObjectAttributeId)
+                attributeValue.ProjectObjectId = id : attributeValue.ProjectObjectAttributesId = 0
+                DataHelper.Insert("ProjectObjectAttributes", attributeValue)
             Next
         End Sub
     End Class
@@ -43,8 +43,8 @@ Namespace TELTATRA.Business
             Return Rows("ProjectObjectId = ?", id)
         End Function
 
-        Shared Function UpdateProjectOutrosElements(e As BLProjectOutrosElements) As Integer
-            Return SaveRecord(e, CountOthers(e.ProjectOutrosElementsId, "ProjectObjectId = ?", e.ProjectObjectId), Nothing)
+        Shared Function UpdateProjectOutrosElements(element As BLProjectOutrosElements) As Integer
+            Return SaveRecord(element, CountOthers(element.ProjectOutrosElementsId, "ProjectObjectId = ?", element.ProjectObjectId), Nothing)
         End Function
     End Class
 
@@ -76,8 +76,8 @@ Namespace TELTATRA.Business
             Return Rows("ProjectObjectId = ?", id)
         End Function
 
-        Shared Function InsertCoverageValues(l As List(Of BLCoverageValues)) As Boolean
-            Return l.FindAll(Function(v) SaveRecord(v, CountOthers(v.CoverageValuesId, "ProjectObjectId = ? AND CoverageId = ?", v.ProjectObjectId, v.CoverageId), Nothing) > 0).Count = l.Count
+        Shared Function InsertCoverageValues(coverageValues As List(Of BLCoverageValues)) As Boolean
+            Return coverageValues.FindAll(Function(v) SaveRecord(v, CountOthers(v.CoverageValuesId, "ProjectObjectId = ? AND CoverageId = ?", v.ProjectObjectId, v.CoverageId), Nothing) > 0).Count = coverageValues.Count
         End Function
 
         Shared Function DeleteCoverageValue(id As Long) As Long

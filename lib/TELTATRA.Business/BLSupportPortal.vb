@@ -7,16 +7,16 @@ Namespace TELTATRA.Business
             Return CLng(If(DataHelper.Scalar("SELECT UserId FROM Users WHERE UserName = ? AND Password = ?", name, password), 0))
         End Function
 
-        Function GetUsersEnvironments(user As Long, f As String, n As Integer, i As Integer, ByRef c As Long) As List(Of EnvironmentDetails)
-            Return JtPage("UserId = ?", f, (i - 1) * n, n, Nothing, c, user)
+        Function GetUsersEnvironments(userId As Long, filterCondition As String, pageSize As Integer, pageIndex As Integer, ByRef recordCount As Long) As List(Of EnvironmentDetails)
+            Return JtPage("UserId = ?", filterCondition, (pageIndex - 1) * pageSize, pageSize, Nothing, recordCount, userId)
         End Function
 
         Function GetUsersEnvironment(id As Long) As EnvironmentDetails
             Return ById(id)
         End Function
 
-        Function SaveEnvironment(o As EnvironmentDetails) As Long
-            Return Save(o)
+        Function SaveEnvironment(userEnvironment As EnvironmentDetails) As Long
+            Return Save(userEnvironment)
         End Function
 
         Function DeleteEnvironment(id As Long) As Boolean

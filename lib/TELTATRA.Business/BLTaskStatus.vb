@@ -2,16 +2,16 @@ Namespace TELTATRA.Business
     Public Class BLTaskStatus
         Inherits IdRecord(Of TM_TaskStatus)
 
-        Function GetAllTaskStatusPaging(cl As Integer, v As Long, type As String, q As String, i As Integer, n As Integer, o As String, ByRef c As Long) As List(Of TM_TaskStatus)
-            Return JtPage("ClientID = ? AND VerticalId = ? AND ifnull(?, '') IN ('', ComponentType)", q, i, n, o, c, cl, v, type)
+        Function GetAllTaskStatusPaging(clientId As Integer, verticalId As Long, componentType As String, search As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of TM_TaskStatus)
+            Return JtPage("ClientID = ? AND VerticalId = ? AND ifnull(?, '') IN ('', ComponentType)", search, jtStartIndex, jtPageSize, jtSorting, recordCount, clientId, verticalId, componentType)
         End Function
 
         Function GetTaskStatusbyID(id As Integer) As TM_TaskStatus
             Return ById(id)
         End Function
 
-        Function SaveTaskStatus(o As TM_TaskStatus) As Long
-            Return Save(o)
+        Function SaveTaskStatus(taskStatus As TM_TaskStatus) As Long
+            Return Save(taskStatus)
         End Function
 
         Function DeleteTaskStatus(id As Integer) As Boolean

@@ -7,12 +7,12 @@ Namespace TELTATRA.Business
         Property Description As String
         Property Rate As Decimal
 
-        Function InsertTaxRate(o As BLTaxRate) As String
-            Return SaveMessage(o, CheckDuplicationForTaxRate(o.ERPCode, o.INTCode, o.TaxRateId))
+        Function InsertTaxRate(taxRate As BLTaxRate) As String
+            Return SaveMessage(taxRate, CheckDuplicationForTaxRate(taxRate.ERPCode, taxRate.INTCode, taxRate.TaxRateId))
         End Function
 
-        Function UpdateTaxRate(o As BLTaxRate) As String
-            Return InsertTaxRate(o)
+        Function UpdateTaxRate(taxRate As BLTaxRate) As String
+            Return InsertTaxRate(taxRate)
         End Function
 
         Function GetTaxRate(id As Long) As BLTaxRate
@@ -23,12 +23,12 @@ Namespace TELTATRA.Business
             Return DeleteRecord(id)
         End Function
 
-        Function GetPagingTaxRate(i As Integer, n As Integer, ByRef c As Integer, f As String) As List(Of BLTaxRate)
-            Return PageOf(i, n, c, Nothing, f)
+        Function GetPagingTaxRate(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLTaxRate)
+            Return PageOf(pageIndex, pageSize, recordCount, Nothing, filterCondition)
         End Function
 
-        Function CheckDuplicationForTaxRate(e As String, t As String, id As Integer) As Integer
-            Return CountOthers(id, "ERPCode = ? OR INTCode = ?", e, t)
+        Function CheckDuplicationForTaxRate(pErpCode As String, pIntCode As String, pTaxRateId As Integer) As Integer
+            Return CountOthers(pTaxRateId, "ERPCode = ? OR INTCode = ?", pErpCode, pIntCode)
         End Function
     End Class
 End Namespace

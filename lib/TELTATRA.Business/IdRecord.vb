@@ -19,11 +19,11 @@ Namespace TELTATRA.Business
             Return DataHelper.Execute("DELETE FROM " & Table & " WHERE ID = ?", id) > 0
         End Function
 
-        ''' jTable's page: n rows from row i (from 0) of those where Description contains q (and the condition holds); c gets all.
-        Protected Shared Function JtPage(where As String, q As String, i As Integer, n As Integer, o As String, ByRef c As Long, ParamArray values As Object()) As List(Of T)
+        ''' jTable's page: pageSize rows from row startIndex (from 0) of those where Description contains the search (and the condition holds); recordCount gets all.
+        Protected Shared Function JtPage(where As String, search As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long, ParamArray values As Object()) As List(Of T)
             Dim count As Integer
-            JtPage = DataHelper.Page(Of T)("SELECT * FROM " & Table & " WHERE Description LIKE ? AND " & where, i \ Math.Max(n, 1) + 1, n, count, o, {CObj(DataHelper.Contains(q))}.Concat(values).ToArray())
-            c = count
+            JtPage = DataHelper.Page(Of T)("SELECT * FROM " & Table & " WHERE Description LIKE ? AND " & where, startIndex \ Math.Max(pageSize, 1) + 1, pageSize, count, sorting, {CObj(DataHelper.Contains(search))}.Concat(values).ToArray())
+            recordCount = count
         End Function
     End Class
 End Namespace
