@@ -161,3 +161,11 @@ CREATE TABLE ProjectServices (ProjectServicesId INTEGER PRIMARY KEY, ProjectObje
 CREATE TABLE CoverageValues (CoverageValuesId INTEGER PRIMARY KEY, ProjectObjectId INTEGER, CoverageId INTEGER, Value TEXT);
 CREATE TABLE ProjectDocuments (ProjectDocumentsId INTEGER PRIMARY KEY, ProjectId INTEGER, ParentId INTEGER, DocumentName TEXT, FilePath TEXT);
 CREATE TABLE ProjectObjectDocuments (ProjectObjectDocumentsId INTEGER PRIMARY KEY, ProjectDocumentsId INTEGER, ProjectObjectId INTEGER);
+
+-- PropertyInspector part 3 (address types ... project attributes)
+
+-- PropertyInspector part 3 (service types and projects)
+
+-- PropertyInspector part 3 (report templates, entities, establishments)
+
+-- PropertyInspector part 3 (PropertyInspector.3.vb)
