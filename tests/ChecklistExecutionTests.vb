@@ -10,7 +10,7 @@ Public Class ChecklistExecutionTests
     ''' Inspection INS-1 by technician 1 of object Shop (project Acme), checklist 7: node 1 over questions 2, 3.
     Public Sub New()
         harness.Login()
-        PI.Data.DataHelper.Execute("INSERT INTO Checklist VALUES (7, 1, 'Hygiene', NULL); INSERT INTO CheckListConfig (ID, ID_PI_Checklist, ParentId) VALUES (1, 7, 0), (2, 7, 1), (3, 7, 1)")
+        PI.Data.DataHelper.Execute("INSERT INTO Checklist (checklistId, clientId, checklistName) VALUES (7, 1, 'Hygiene'); INSERT INTO CheckListConfig (ID, ID_PI_Checklist, ParentId) VALUES (1, 7, 0), (2, 7, 1), (3, 7, 1)")
         Dim e = Save(Function(c) c.SaveEntity(1, 1, 1, 1, New Entity With {.entityName = "Acme"}))
         obj = Save(Function(c) c.SaveObject(1, 1, 1, 1, New Establishment With {.entityId = e, .establishmentName = "Shop"}))
         sched = Save(Function(c) c.SaveQuickInspection(1, 1, 1, 1, New InspectionDetails With {.establishmentId = obj, .checklistId = 7, .inspectorId = 1, .scheduleCode = "INS-1"}))

@@ -30,5 +30,35 @@ Namespace PI.Business
         Public Function GetPagingEntityPopup(entityType As String, page As Integer, size As Integer, ByRef count As Integer, filter As String) As List(Of BLEntity)
             Return DataHelper.Page(Of BLEntity)("SELECT e.* FROM Entity e JOIN EntityType t USING (EntityTypeId) WHERE t.EntityType = ? AND entityName LIKE ?", page, size, count, "entityName", entityType, DataHelper.Contains(filter))
         End Function
+
+        Function GetEntityEmailbyId(entityId As Long) As String
+            Return DataHelper.Scalar("SELECT email FROM Entity WHERE entityId = ?", entityId)
+        End Function
+
+        Function GetEntitybyId(entityId As Long, clientId As Integer) As PI.Entity.Entity
+            Return DataHelper.QueryFirst(Of PI.Entity.Entity)("SELECT * FROM Entity WHERE entityId = ? AND clientId = ?", entityId, clientId)
+        End Function
+
+        ''' Another client's entity is not saved (0).
+        Function SaveEntity(entity As PI.Entity.Entity, clientId As Integer) As Long
+            If entity.entityId <> 0 AndAlso GetEntitybyId(entity.entityId, clientId) Is Nothing Then Return 0
+            entity.clientId = clientId
+            Return DataHelper.Save("Entity", entity)
+        End Function
+
+        ''' Ids of 0 take any value.
+        Function GetEntityProductSettingsPaging(productId As Integer, entityId As Long, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Integer) As List(Of PI.Entity.EntityProduct)
+            Return DataHelper.Page(Of PI.Entity.EntityProduct)("SELECT * FROM EntityProduct WHERE ? IN (0, ProductID) AND ? IN (0, EntityID)", startIndex \ pageSize + 1, pageSize, recordCount, sorting, productId, entityId)
+        End Function
+
+        ''' One setting per entity, product and user.
+        Function SaveEntityProductSetting(setting As PI.Entity.EntityProduct) As Long
+            If DataHelper.Scalar("SELECT count(*) FROM EntityProduct WHERE EntityID = ? AND ProductID = ? AND UserId = ? AND ID <> ?", setting.EntityID, setting.ProductID, setting.UserId, setting.ID) > 0 Then Return 0
+            Return DataHelper.Save("EntityProduct", setting)
+        End Function
+
+        Function DeleteEntityProductSetting(id As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM EntityProduct WHERE ID = ?", id) > 0
+        End Function
     End Class
 End Namespace

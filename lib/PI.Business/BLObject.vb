@@ -38,5 +38,9 @@ Namespace PI.Business
         Function DeleteObjectChecklistSetting(id As Long) As Boolean
             Return DataHelper.Execute("DELETE FROM ObjectChecklistSettings WHERE ID = ?", id)
         End Function
+
+        Function GetEstablishmentEmailbyId(establishmentId As Long) As String
+            Return DataHelper.Scalar("SELECT email FROM Establishment WHERE establishmentId = ?", establishmentId)
+        End Function
     End Class
 End Namespace

@@ -9,9 +9,10 @@ CREATE TABLE ServiceToken (Token TEXT PRIMARY KEY, UserName TEXT, IpAddress TEXT
 CREATE TABLE PILanguage (CultureInfo TEXT, ResourceKey TEXT, ResourceValue TEXT, PRIMARY KEY (CultureInfo, ResourceKey));
 CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIME, deviceType INTEGER, action TEXT, description TEXT);
 
-CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER);
-CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER);
-CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER);
+CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER,
+    ProjectStatus TEXT, ProjectDate DATETIME, GestorCommertialId INTEGER, TechnicoId INTEGER, InformcanoCliente TEXT, InformcanoTecnicos TEXT, Observation TEXT, Mobile TEXT, ProjectSyncStatus INTEGER, NIF TEXT);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME);
+CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER, PIServiceTypeId INTEGER, Carga NUMERIC, IsTemplate INTEGER, CreatedBy INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
     requestTypeId INTEGER, startTime DATETIME, endTime DATETIME, price NUMERIC, vatPercent NUMERIC, parentScheduleId INTEGER,
@@ -19,7 +20,7 @@ CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, vertica
 
 CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER,
     BookMark TEXT, ID_PI_FormulaHeader INTEGER, IsPositive INTEGER DEFAULT 0, IsNumeric INTEGER DEFAULT 0, IsDefault INTEGER DEFAULT 0,
-    AlterImage TEXT, PreAttachedImage TEXT, TemplateConfigId INTEGER);
+    AlterImage TEXT, PreAttachedImage TEXT, TemplateConfigId INTEGER, ObservationId INTEGER, IsActive INTEGER DEFAULT 1);
 CREATE TABLE CheckListConfiqObser (ID INTEGER PRIMARY KEY, ID_PI_ChecklistConfiguration INTEGER REFERENCES CheckListConfig, ColumnName TEXT, SortOrder INTEGER);
 CREATE TABLE RiskFactor (RiskFactorId INTEGER PRIMARY KEY, Code INTEGER, Description TEXT);
 CREATE TABLE RiskScale (RiskScaleId INTEGER PRIMARY KEY, RiskFactorId INTEGER REFERENCES RiskFactor, ScaleId INTEGER, ScaleValue TEXT);
@@ -71,7 +72,7 @@ INSERT INTO Language (languageId, languageName, CultureInfo) VALUES (1, 'English
 INSERT INTO Users (UserId, UserName, Password, clientId, verticalId, languageId, IsAdmin) VALUES (1, 'admin', 'admin', 1, 1, 1, 1);
 
 -- ChecklistProcess: question tree
-CREATE TABLE BookMarkMaster (BookMarkId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE BookMarkMaster (BookMarkId INTEGER PRIMARY KEY, Description TEXT, ClientId INTEGER);
 CREATE TABLE Observation (ObservationId INTEGER PRIMARY KEY, ID_Product INTEGER, Description TEXT);
 CREATE TABLE SpecificationManagement (SpecificationManagementId INTEGER PRIMARY KEY, ChecklistId INTEGER, Description TEXT);
 CREATE TABLE SynchronizationManagement (SynchronizationManagementId INTEGER PRIMARY KEY, ChecklistId INTEGER, SynchronizedDate DATETIME);
@@ -163,9 +164,26 @@ CREATE TABLE ProjectDocuments (ProjectDocumentsId INTEGER PRIMARY KEY, ProjectId
 CREATE TABLE ProjectObjectDocuments (ProjectObjectDocumentsId INTEGER PRIMARY KEY, ProjectDocumentsId INTEGER, ProjectObjectId INTEGER);
 
 -- PropertyInspector part 3 (address types ... project attributes)
+CREATE TABLE Scale (ScaleId INTEGER PRIMARY KEY, Description TEXT, ScaleValue NUMERIC);
+CREATE TABLE ImageTypeMaster (ImageTypeMasterId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE ImageMaster (ImageMasterId INTEGER PRIMARY KEY, ImageTypeMasterId INTEGER, Description TEXT, ImageName TEXT);
+CREATE TABLE ObservationDetails (ObservationDetailsId INTEGER PRIMARY KEY, ObservationId INTEGER, Description TEXT);
+CREATE TABLE CorrectiveActions (CorrectiveActionsId INTEGER PRIMARY KEY, CorrectiveActionsGroupId INTEGER, PIServiceTypesId INTEGER, TechnicianId INTEGER, Description TEXT);
+CREATE TABLE ProjectAttributes (ProjectAttributesId INTEGER PRIMARY KEY, Description TEXT);
 
 -- PropertyInspector part 3 (service types and projects)
+CREATE TABLE ProjectRelatarioType (ProjectRelatarioTypeId INTEGER PRIMARY KEY, ProjectId INTEGER, RelatorioTypeId INTEGER);
 
 -- PropertyInspector part 3 (report templates, entities, establishments)
+CREATE TABLE RelatorioTemplate (RelatorioTemplateId INTEGER PRIMARY KEY, Description TEXT, ProductId INTEGER, ChecklistId INTEGER DEFAULT 0, IsCustom INTEGER DEFAULT 0);
+CREATE TABLE Designation (DesignationId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE EntityProduct (ID INTEGER PRIMARY KEY, EntityID INTEGER, ProductID INTEGER, UserId INTEGER);
 
 -- PropertyInspector part 3 (PropertyInspector.3.vb)
+CREATE TABLE ContractAssets (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT, Email TEXT, ExpiryDate DATETIME, ServiceDate DATETIME);
+CREATE TABLE ServiceCommunicationTemplate (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, Description TEXT, Subject TEXT, Body TEXT);
+CREATE TABLE NotificationHistory (ID INTEGER PRIMARY KEY, JobId INTEGER, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, ContractAssetId INTEGER, ServiceTemplateId INTEGER, MailTo TEXT, Subject TEXT, Body TEXT, SentDate DATETIME);
+CREATE TABLE ChecklistResultType (ID INTEGER PRIMARY KEY, ServiceTypeId INTEGER, Description TEXT);
+CREATE TABLE CriticalCombinations (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
+CREATE TABLE CriticalCombinationsDetails (ID INTEGER PRIMARY KEY, CriticalCombinationsId INTEGER, ChecklistConfigId INTEGER, ResultTypeId INTEGER, Description TEXT);
+CREATE TABLE LookupValues (LookupValuesId INTEGER PRIMARY KEY, LookupMasterId INTEGER, Description TEXT);

@@ -23,5 +23,17 @@ Namespace TELTATRA.Business
         Shared Function DeletePIAddressType(pId As Long) As String
             Return DeleteRecord(pId)
         End Function
+
+        Shared Function FilterPIAddressType(pDescription As String) As List(Of BLPIAddressType)
+            Return Rows("Description LIKE ?", DataHelper.Contains(pDescription))
+        End Function
+
+        Shared Function CheckDuplicationPIAddressType(pDescription As String, pId As Integer) As Integer
+            Return CountOthers(pId, "Description = ?", pDescription)
+        End Function
+
+        Shared Function GetPagingAddressType(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, Sorting As String) As List(Of BLPIAddressType)
+            Return PageOf(pageIndex, pageSize, recordCount, Sorting, filterCondition)
+        End Function
     End Class
 End Namespace
