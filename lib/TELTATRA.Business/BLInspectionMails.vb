@@ -1,7 +1,3 @@
-Imports System.Configuration
-Imports System.Net.Configuration
-Imports System.Net.Mail
-
 Namespace TELTATRA.Business
     Public Class BLInspectionMails
         Property InspectionMailsId As Long
@@ -15,13 +11,7 @@ Namespace TELTATRA.Business
 
         Shared Function Send(inspectionMail As BLInspectionMails, Optional now As Boolean = True) As Boolean
             If now Then
-                Dim message As New MailMessage With {.Subject = inspectionMail.Subject, .Body = inspectionMail.Body}
-                message.To.Add(inspectionMail.MailTo)
-                Dim config = CType(ConfigurationManager.GetSection("system.net/mailSettings/smtp"), SmtpSection)
-                ''' Mono's SmtpClient does not read the delivery method and pickup folder from the configuration.
-                Using client As New SmtpClient() With {.DeliveryMethod = config.DeliveryMethod, .PickupDirectoryLocation = config.SpecifiedPickupDirectory.PickupDirectoryLocation}
-                    client.Send(message)
-                End Using
+                BaseBusiness.SendMail(inspectionMail.MailTo, inspectionMail.Subject, inspectionMail.Body)
                 inspectionMail.MailSentDate = Date.Now
             End If
             inspectionMail.MailStatus = If(now, "Sent", "NotSent")

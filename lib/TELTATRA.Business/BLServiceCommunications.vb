@@ -1,6 +1,3 @@
-Imports System.Configuration
-Imports System.Net.Configuration
-Imports System.Net.Mail
 Imports PI.Entity
 
 Namespace TELTATRA.Business
@@ -10,14 +7,10 @@ Namespace TELTATRA.Business
             Dim template = DataHelper.QueryFirst(Of ServiceCommunicationTemplate)("SELECT * FROM ServiceCommunicationTemplate WHERE ID = ?", serviceTemplateId)
             Dim assets = DataHelper.Query(Of ContractAssets)("SELECT * FROM ContractAssets WHERE ClientId = ? AND Email <> '' AND ID IN (SELECT value FROM json_each(?))", clientId, "[" & String.Join(",", contractAssetIds) & "]")
             Dim jobId = DataHelper.Scalar("SELECT ifnull(max(JobId), 0) + 1 FROM NotificationHistory")
-            Dim config = CType(ConfigurationManager.GetSection("system.net/mailSettings/smtp"), SmtpSection)
             For Each asset In If(template Is Nothing, New List(Of ContractAssets), assets)
                 Dim mail As New NotificationHistory With {.JobId = jobId, .ClientId = clientId, .VerticalId = verticalId, .LanguageId = languageId, .ContractAssetId = asset.ID, .ServiceTemplateId = serviceTemplateId,
                     .MailTo = asset.Email, .Subject = template.Subject, .Body = template.Body.Replace("{Description}", asset.Description), .SentDate = Date.Now}
-                ' Mono's SmtpClient ignores the configured delivery method.
-                Using client As New SmtpClient() With {.DeliveryMethod = config.DeliveryMethod, .PickupDirectoryLocation = config.SpecifiedPickupDirectory.PickupDirectoryLocation}
-                    client.Send(config.From, mail.MailTo, mail.Subject, mail.Body)
-                End Using
+                BaseBusiness.SendMail(mail.MailTo, mail.Subject, mail.Body)
                 DataHelper.Insert("NotificationHistory", mail)
             Next
             Return template IsNot Nothing AndAlso assets.Count > 0

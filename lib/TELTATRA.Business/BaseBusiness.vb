@@ -1,4 +1,6 @@
 Imports System.Configuration
+Imports System.Net.Configuration
+Imports System.Net.Mail
 
 Namespace TELTATRA.Business
     Public Class BaseBusiness
@@ -10,5 +12,13 @@ Namespace TELTATRA.Business
         Public Shared Function GetSetting(name As String) As String
             Return ConfigurationManager.AppSettings(name).Replace("|DataDirectory|", Convert.ToString(AppDomain.CurrentDomain.GetData("DataDirectory")))
         End Function
+
+        ''' Sends the mail as system.net/mailSettings say: Mono's SmtpClient does not read their delivery method and pickup folder itself.
+        Public Shared Sub SendMail(mailTo As String, subject As String, body As String)
+            Dim config = CType(ConfigurationManager.GetSection("system.net/mailSettings/smtp"), SmtpSection)
+            Using client As New SmtpClient() With {.DeliveryMethod = config.DeliveryMethod, .PickupDirectoryLocation = config.SpecifiedPickupDirectory.PickupDirectoryLocation}
+                client.Send(config.From, mailTo, subject, body)
+            End Using
+        End Sub
     End Class
 End Namespace

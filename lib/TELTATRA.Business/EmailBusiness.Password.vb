@@ -1,15 +1,7 @@
-Imports System.Configuration
-Imports System.Net.Configuration
-Imports System.Net.Mail
-
 Namespace TELTATRA.Business
     Partial Public Class EmailBusiness
         Function SendUserPassword(password As String, name As String, login As String, email As String, clientId As Integer, languageId As Integer) As Boolean
-            Dim config = CType(ConfigurationManager.GetSection("system.net/mailSettings/smtp"), SmtpSection)
-            ''' Mono's SmtpClient does not read the delivery method and pickup folder from the configuration.
-            Using smtp As New SmtpClient() With {.DeliveryMethod = config.DeliveryMethod, .PickupDirectoryLocation = config.SpecifiedPickupDirectory.PickupDirectoryLocation}
-                smtp.Send(config.From, email, "Password", $"Dear {name},{vbCrLf}Login: {login}{vbCrLf}Password: {password}")
-            End Using
+            BaseBusiness.SendMail(email, "Password", $"Dear {name},{vbCrLf}Login: {login}{vbCrLf}Password: {password}")
             Return True
         End Function
 
