@@ -78,9 +78,14 @@ Namespace PI.Data
         ''' Page pageIndex (from 1) of pageSize rows of the query, in the order sorting names ("Column" or "Column DESC")
         ''' or else the query's own; recordCount gets the number of all its rows.
         Public Shared Function Page(Of T As New)(sql As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, sorting As String, ParamArray values As Object()) As List(Of T)
+            Return PageFrom(Of T)(sql, (Math.Max(pageIndex, 1) - 1) * pageSize, pageSize, recordCount, sorting, values)
+        End Function
+
+        ''' As Page, the rows from the zero-based startIndex on.
+        Public Shared Function PageFrom(Of T As New)(sql As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, sorting As String, ParamArray values As Object()) As List(Of T)
             recordCount = Convert.ToInt32(Scalar("SELECT count(*) FROM (" & sql & ")", values))
             If sorting IsNot Nothing AndAlso Regex.IsMatch(sorting, "^\w+( (?i:asc|desc))?$") Then sql = "SELECT * FROM (" & sql & ") ORDER BY " & sorting
-            Return Query(Of T)(sql & " LIMIT ? OFFSET ?", values.Concat({pageSize, (Math.Max(pageIndex, 1) - 1) * pageSize}).ToArray())
+            Return Query(Of T)(sql & " LIMIT ? OFFSET ?", values.Concat({pageSize, startIndex}).ToArray())
         End Function
 
         ''' The LIKE pattern of the texts that contain the filter (every text where the filter is empty).

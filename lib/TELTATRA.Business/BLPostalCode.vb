@@ -41,7 +41,7 @@ Namespace TELTATRA.Business
         End Function
 
         Function GetAllDDPostalCode(filter As String, skip As Integer, size As Integer, ByRef count As Integer) As List(Of PostalcodeIpad)
-            Return DataHelper.Page(Of PostalcodeIpad)("SELECT * FROM PostalCode WHERE Code LIKE ? ORDER BY Code", 1, skip + size, count, Nothing, DataHelper.Contains(filter)).Skip(skip).ToList()
+            Return DataHelper.PageFrom(Of PostalcodeIpad)("SELECT * FROM PostalCode WHERE Code LIKE ? ORDER BY Code", skip, size, count, Nothing, DataHelper.Contains(filter))
         End Function
 
         Function GetLocalidebyPostalCode(id As Long) As String

@@ -34,7 +34,7 @@ Namespace TELTATRA.Business
 
         ''' Rows from the zero-based jtStartIndex on; pageCount gets the number of pages of jtPageSize rows.
         Shared Function GetPagingTechnicoTypes(jtStartIndex As Integer, jtPageSize As Integer, ByRef pageCount As Integer, name As String, jtSorting As String) As List(Of BLTechnicoType)
-            Dim result = PageOf(1, jtStartIndex + jtPageSize, pageCount, jtSorting, name).Skip(jtStartIndex).ToList()
+            Dim result = DataHelper.PageFrom(Of BLTechnicoType)("SELECT * FROM TechnicoType WHERE Description LIKE ?", jtStartIndex, jtPageSize, pageCount, jtSorting, DataHelper.Contains(name))
             pageCount = Math.Ceiling(pageCount / jtPageSize)
             Return result
         End Function
