@@ -5,6 +5,8 @@ set -e
 web=$(cd "$(dirname "$0")" && pwd)
 port=${PORT:-8080}
 dotnet build "$web/../src" -nologo -v q
+dotnet build "$web/../stubs/OutsideServices" -nologo -v q
+outside=$(sed -n 's#.*key="OutsideServicesURL" value="http://127.0.0.1:\([0-9]*\)/".*#\1#p' "$web/Web.config")
 run=$(mktemp -d)
 mkdir -p /tmp/teltatra-mail
 cat > "$run/nginx.conf" <<CONF
@@ -32,6 +34,8 @@ MONO_IOMAP=all fastcgi-mono-server4 --applications=/:"$web" --socket=unix --file
 fastcgi=$!
 nginx -c "$run/nginx.conf" -p "$run" &
 nginx=$!
-trap 'kill $nginx $fastcgi 2>/dev/null; wait; rm -rf "$run"; exit 0' INT TERM
+mono "$web/../stubs/OutsideServices/bin/Debug/net48/OutsideServices.exe" "$outside" &
+outsideServices=$!
+trap 'kill $nginx $fastcgi $outsideServices 2>/dev/null; wait; rm -rf "$run"; exit 0' INT TERM
 echo "Services at http://127.0.0.1:$port/ (Transactions.svc, Feedback.svc, FileTransfer.svc, Configuration.svc, ChecklistProcess.svc, PropertyInspector.svc)"
 wait
