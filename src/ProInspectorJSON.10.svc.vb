@@ -69,7 +69,7 @@ Partial Public Class ProInspectorJson
         End Try
     End Function
 
-    Public Function GetMSCARClients(userId As Integer, searchText As String, searchType As Integer, clientId As Integer) As List(Of BLEntity) Implements IProInspectorJson.GetMSCARClients
+    Public Function GetMSCARClients(userId As Integer, searchText As String, searchType As Integer, clientId As Integer) As List(Of Business.BLEntity) Implements IProInspectorJson.GetMSCARClients
         Try
             If IsValidateUserWithToken() Then
                 Dim oBLICarIntegration As New BLICarIntegration

@@ -48,7 +48,7 @@ Partial Public Class ProInspectorJson
                 End If
                 Return objemaildata.EmailPreview(loginUseId, "RPEM", executionId, pdfUrl, errorCode, client_ID:=clientId, verticalId:=verticalId, languageId:=languageId)
             Else
-                Throw ExceptionContainer.PIException(ErrorCode.ErrorType.FailedAuthenticate, "Authentication Failed", "ProjectReportEmailPreview")
+                Throw ExceptionContainer.PIException(Business.ErrorCode.ErrorType.FailedAuthenticate, "Authentication Failed", "ProjectReportEmailPreview")
             End If
         Catch pEx As System.ServiceModel.Web.WebFaultException(Of ExceptionContainer)
 
@@ -135,7 +135,7 @@ Partial Public Class ProInspectorJson
                 End If
                 Return email.SendMailReport(loginUseId, "RPEM", executionId, "", mailTo, mailCC, mailSubject, strmailbody, errorCode, client_ID:=clientId, verticalId:=verticalId, languageId:=languageId)
             Else
-                Throw ExceptionContainer.PIException(ErrorCode.ErrorType.FailedAuthenticate, "Authentication Failed", "ProjectReportSendEmail")
+                Throw ExceptionContainer.PIException(Business.ErrorCode.ErrorType.FailedAuthenticate, "Authentication Failed", "ProjectReportSendEmail")
             End If
         Catch pEx As System.ServiceModel.Web.WebFaultException
 
@@ -270,7 +270,7 @@ Partial Public Class ProInspectorJson
 
                 'get last sent date
                 Dim lastSent = BLAgendamentor.GetLastSentDate(scheduleId)
-                If (GetICarIntegrationAccess(ICarITGTypes.SendReportToERP, clientID)) Then  '3 = Report to ICAR
+                If (GetICarIntegrationAccess(ICarITGTypes.SendReportToERP, clientID, "")) Then  '3 = Report to ICAR
                     result = icar.SendDocument(userID, scheduleId, pdfURL, errorCode)
                 End If
                 Return result
@@ -531,12 +531,12 @@ Partial Public Class ProInspectorJson
 
 
             objBlSchedule.UnlockInspectionByScheduleID(scheduleId)
-            If (Not (errorCode = ErrorCode.ErrorType.FailedAuthenticate) AndAlso activityID <> 0) Then
+            If (Not (errorCode = Business.ErrorCode.ErrorType.FailedAuthenticate) AndAlso activityID <> 0) Then
                 objbpmrejection.updateDisgaree(0, technicianId, False, scheduleId)
             End If
 
             If (activityID <> 0) Then
-                If errorCode.Equals("0") OrElse errorCode.Equals(ErrorCode.ErrorType.SuccessWithInvalidResultmessage) Then
+                If errorCode.Equals("0") OrElse errorCode.Equals(Business.ErrorCode.ErrorType.SuccessWithInvalidResultmessage) Then
                     If (activityStatus = 8) Then ' when the activity is rejected by mediator then activity stauts is Rejected reported by Mediator (RRS)
                         statuscodetoupdate = "RRS"
                     End If
@@ -670,7 +670,7 @@ Partial Public Class ProInspectorJson
                 Dim status As Boolean = objBlCheckList.CloseInspection(userId, scheduleId, closeInspectionLifeCycle)
                 ClientId = objblAgendamentor.GetClientIdByScheduleId(scheduleId)
                 If (status = True) Then
-                    If (GetICarIntegrationAccess(ICarITGTypes.Dispacher, ClientId)) Then '1 = Dispacher
+                    If (GetICarIntegrationAccess(ICarITGTypes.Dispacher, ClientId, "")) Then '1 = Dispacher
                         Dim icar As New BLICarIntegration
                         Dim report As New BLReportGeneration
                         Dim SupplierNo As String = New BLAgendamentor().GetSupplierNoForICar(scheduleId)
@@ -682,7 +682,7 @@ Partial Public Class ProInspectorJson
 
                         filePath = report.GenerateReport(scheduleId, Nothing, Nothing, Nothing, "", Nothing, "PDF")
                         Dim arglastSentDate As Nullable(Of Date) = BLAgendamentor.GetLastSentDate(scheduleId)
-                        If (GetICarIntegrationAccess(ICarITGTypes.Reports, ClientId)) Then ' 3 - Reports
+                        If (GetICarIntegrationAccess(ICarITGTypes.Reports, ClientId, "")) Then ' 3 - Reports
                             If (arglastSentDate Is Nothing) Then
                                 icar.SendDocument(userId, scheduleId, filePath)
                             Else

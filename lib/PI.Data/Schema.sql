@@ -187,3 +187,13 @@ CREATE TABLE ChecklistResultType (ID INTEGER PRIMARY KEY, ServiceTypeId INTEGER,
 CREATE TABLE CriticalCombinations (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
 CREATE TABLE CriticalCombinationsDetails (ID INTEGER PRIMARY KEY, CriticalCombinationsId INTEGER, ChecklistConfigId INTEGER, ResultTypeId INTEGER, Description TEXT);
 CREATE TABLE LookupValues (LookupValuesId INTEGER PRIMARY KEY, LookupMasterId INTEGER, Description TEXT);
+
+-- ProInspectorJson part 1 (ProInspectorIOSAsyncService.svc.vb)
+
+-- ProInspectorJson part 1 (ProInspectorJson.2.svc.vb)
+
+-- ProInspectorJson part 1 (ProInspectorJson.4.svc.vb)
+
+-- ProInspectorJson part 1 (ProInspectorJSON.10.svc.vb)
+
+-- TaskManager (TaskManager.svc.vb)

@@ -4,6 +4,12 @@ Imports System.Net.Mail
 
 Namespace TELTATRA.Business
     Public Class BaseBusiness
+        ''' The product modules a client can have enabled (table Modules, key ModulesId).
+        Public Enum Modules
+            TaskManager = 1
+            TaskManagement = 2
+        End Enum
+
         Public Shared Function GetCurrentDateTime(Optional value As DateTime? = Nothing, Optional offsetMinutes As Integer = 0) As DateTime
             Return If(value.HasValue AndAlso value.Value <> DateTime.MinValue, value.Value, DateTime.Now).AddMinutes(offsetMinutes)
         End Function

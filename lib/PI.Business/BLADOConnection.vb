@@ -1,0 +1,5 @@
+Namespace PI.Business
+    Public Class BLADOConnection
+
+    End Class
+End Namespace

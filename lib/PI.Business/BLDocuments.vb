@@ -1,0 +1,5 @@
+Namespace PI.Business
+    Public Class BLDocuments
+
+    End Class
+End Namespace

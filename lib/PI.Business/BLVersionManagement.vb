@@ -1,0 +1,5 @@
+Namespace PI.Business
+    Public Class BLVersionManagement
+
+    End Class
+End Namespace

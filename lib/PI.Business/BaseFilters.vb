@@ -1,0 +1,5 @@
+Namespace PI.Business
+    Public Class BaseFilters
+
+    End Class
+End Namespace

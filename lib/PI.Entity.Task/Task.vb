@@ -1,0 +1,5 @@
+Namespace PI.Entity.Task
+    Public Class Task
+
+    End Class
+End Namespace

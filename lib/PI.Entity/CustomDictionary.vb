@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class CustomDictionary
+
+    End Class
+End Namespace

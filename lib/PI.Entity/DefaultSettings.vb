@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class DefaultSettings
+
+    End Class
+End Namespace

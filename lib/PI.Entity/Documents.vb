@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Documents
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ExternalUser
+
+    End Class
+End Namespace

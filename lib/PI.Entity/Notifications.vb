@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Notifications
+
+    End Class
+End Namespace

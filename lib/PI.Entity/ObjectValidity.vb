@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ObjectValidity
+
+    End Class
+End Namespace

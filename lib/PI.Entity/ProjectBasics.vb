@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ProjectBasics
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ProjectDocuments
+
+    End Class
+End Namespace

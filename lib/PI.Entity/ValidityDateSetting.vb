@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ValidityDateSetting
+
+    End Class
+End Namespace

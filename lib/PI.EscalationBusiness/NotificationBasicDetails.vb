@@ -1,0 +1,5 @@
+Namespace PI.EscalationBusiness
+    Public Class NotificationBasicDetails
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.EscalationBusiness
+    Public Class NotificationSetting
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class AdvanceSchedule
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLActivityTracker
+
+    End Class
+End Namespace

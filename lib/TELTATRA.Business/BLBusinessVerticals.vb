@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLBusinessVerticals
+
+    End Class
+End Namespace

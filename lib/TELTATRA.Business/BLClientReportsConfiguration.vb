@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLClientReportsConfiguration
+
+    End Class
+End Namespace

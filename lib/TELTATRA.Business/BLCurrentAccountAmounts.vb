@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLCurrentAccountAmounts
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLDocumentsList
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLEmployeeDetails
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLFOSyncTables
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLFormulaConfigDetails
+
+    End Class
+End Namespace

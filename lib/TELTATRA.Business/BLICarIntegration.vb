@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLICarIntegration
+
+    End Class
+End Namespace

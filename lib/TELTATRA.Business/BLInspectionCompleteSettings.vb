@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInspectionCompleteSettings
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLModules
+
+    End Class
+End Namespace

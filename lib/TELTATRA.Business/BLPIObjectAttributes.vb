@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLPIObjectAttributes
+
+    End Class
+End Namespace

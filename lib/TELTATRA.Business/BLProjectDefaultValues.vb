@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLProjectDefaultValues
+
+    End Class
+End Namespace

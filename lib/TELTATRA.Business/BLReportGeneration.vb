@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLReportGeneration
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLStatusMaintenance
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLTransaction
+
+    End Class
+End Namespace

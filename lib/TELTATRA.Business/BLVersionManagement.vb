@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLVersionManagement
+
+    End Class
+End Namespace

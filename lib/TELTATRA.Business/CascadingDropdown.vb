@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class CascadingDropdown
+
+    End Class
+End Namespace

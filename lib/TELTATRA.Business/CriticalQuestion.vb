@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class CriticalQuestion
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class Device
+
+    End Class
+End Namespace

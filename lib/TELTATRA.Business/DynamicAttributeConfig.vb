@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class DynamicAttributeConfig
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ExecutionDetailsList
+
+    End Class
+End Namespace

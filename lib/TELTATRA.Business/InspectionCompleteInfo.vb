@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class InspectionCompleteInfo
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class InspectionStatistics
+
+    End Class
+End Namespace

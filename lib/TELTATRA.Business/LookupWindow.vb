@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class LookupWindow
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class MobilityThemeConfiguration
+
+    End Class
+End Namespace

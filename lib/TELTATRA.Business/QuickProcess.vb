@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class QuickProcess
+
+    End Class
+End Namespace

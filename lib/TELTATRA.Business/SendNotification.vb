@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class SendNotification
+
+    End Class
+End Namespace

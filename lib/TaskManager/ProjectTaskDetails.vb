@@ -1,0 +1,5 @@
+Namespace TaskManager
+    Public Class ProjectTaskDetails
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TaskManager
+    Public Class Task
+
+    End Class
+End Namespace

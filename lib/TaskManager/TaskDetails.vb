@@ -1,0 +1,5 @@
+Namespace TaskManager
+    Public Class TaskDetails
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TaskManager
+    Public Class TaskHeader
+
+    End Class
+End Namespace
