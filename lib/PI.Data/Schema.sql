@@ -160,7 +160,7 @@ CREATE TABLE ProjectObjectAttributes (ProjectObjectAttributesId INTEGER PRIMARY 
 CREATE TABLE ProjectOutrosElements (ProjectOutrosElementsId INTEGER PRIMARY KEY, ProjectObjectId INTEGER, Description TEXT);
 CREATE TABLE ProjectServices (ProjectServicesId INTEGER PRIMARY KEY, ProjectObjectId INTEGER, ServiceId INTEGER, IsRelatorio INTEGER);
 CREATE TABLE CoverageValues (CoverageValuesId INTEGER PRIMARY KEY, ProjectObjectId INTEGER, CoverageId INTEGER, Value TEXT);
-CREATE TABLE ProjectDocuments (ProjectDocumentsId INTEGER PRIMARY KEY, ProjectId INTEGER, ParentId INTEGER, DocumentName TEXT, FilePath TEXT);
+CREATE TABLE ProjectDocuments (ProjectDocumentsId INTEGER PRIMARY KEY, ProjectId INTEGER, ParentId INTEGER, DocumentName TEXT, FilePath TEXT, ProjectObjectId INTEGER DEFAULT 0, ObjectId INTEGER DEFAULT 0, EntityId INTEGER DEFAULT 0, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, ValidatedBy INTEGER, ValidatedOn DATETIME);
 CREATE TABLE ProjectObjectDocuments (ProjectObjectDocumentsId INTEGER PRIMARY KEY, ProjectDocumentsId INTEGER, ProjectObjectId INTEGER);
 
 -- PropertyInspector part 3 (address types ... project attributes)

@@ -41,6 +41,25 @@ Namespace TELTATRA.Business
             Next
             Return documentId
         End Function
+
+        ''' The documents of a project, project object, object and entity (each where not 0) whose name contains search.
+        Function GetProjectDocumentList(projectId As Long, projectObjectId As Long, objectId As Long, entityId As Long, search As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Long) As List(Of PI.Entity.ProjectDocuments)
+            Return DataHelper.PageFrom(Of PI.Entity.ProjectDocuments)("SELECT * FROM ProjectDocuments WHERE ? IN (0, ProjectId) AND ? IN (0, ProjectObjectId) AND ? IN (0, ObjectId) AND ? IN (0, EntityId) AND DocumentName LIKE ?", startIndex, pageSize, recordCount, Nothing, projectId, projectObjectId, objectId, entityId, DataHelper.Contains(search))
+        End Function
+
+        Function GetProjectdocuments(id As Long) As PI.Entity.ProjectDocuments
+            Return DataHelper.QueryFirst(Of PI.Entity.ProjectDocuments)("SELECT * FROM ProjectDocuments WHERE ProjectDocumentsId = ?", id)
+        End Function
+
+        ''' Adds the document, or updates it when its id is set; returns the id.
+        Function SaveProjectDocuments(clientId As Integer, verticalId As Integer, languageId As Integer, document As PI.Entity.ProjectDocuments) As Integer
+            document.ClientId = clientId : document.VerticalId = verticalId : document.LanguageId = languageId
+            Return DataHelper.Save("ProjectDocuments", document)
+        End Function
+
+        Function DeleteProjectdocuments(id As Long) As Boolean
+            Return DataHelper.Execute("DELETE FROM ProjectDocuments WHERE ProjectDocumentsId = ?", id) > 0
+        End Function
     End Class
 
     Public Class BLProjectObjectDocuments
