@@ -338,7 +338,7 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
                 Else
                     resultFileId = objUpload.UploadFile(bytes, String.Format(signatureFor + "_{0}.png", checkListExecution), 4)
                 End If
-                If resultFileId = 1 Then
+                If resultFileId = 0 Then
                     Dim objCED_Singanture As New BLCED_Signatures
                     objCED_Singanture.dbID = 0
                     objCED_Singanture.dbImageType = signatureFor

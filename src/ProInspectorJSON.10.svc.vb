@@ -83,7 +83,7 @@ Partial Public Class ProInspectorJson
                     Case BLICarIntegration.EntitySearchType.ccdic_DCLFieldTaxPayerNumber
                         Return oBLICarIntegration.GetEntitiesDetails(userId, searchText, BLICarIntegration.EntitySearchType.ccdic_DCLFieldTaxPayerNumber, clientId)
                     Case Else
-                        Return New List(Of BLEntity)
+                        Return New List(Of Business.BLEntity)
                 End Select
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "GetMSCARClients")

@@ -432,7 +432,7 @@ Partial Public Class ProInspectorJson
     <Obsolete("This method is obsolete, it has been replaced by GetConfigurationParameters in BLConfigurationParameters, It is not useing after ipad version 2.6.3.14")>
     Public Function GetInspectionResultType(checklistId As Integer) As String Implements IProInspectorJson.GetInspectionResultType
         If (IsValidateUserWithToken()) Then
-            Dim objblPIServiceTypes As New BLPIServiceTypes
+            Dim objblPIServiceTypes As New PI.Business.BLPIServiceTypes
             Return (objblPIServiceTypes.GetInspectionResultType(checklistId))
         Else
             Throw ExceptionContainer.PIException("Authentication Failed", "GetInspectionResultType")

@@ -246,7 +246,7 @@ Partial Public Class ProInspectorJson
 
     Public Function GetNotificationCount(ByVal UserID As Long, ByVal Deviceid As String) As Long Implements ServiceContract.IProInspectorJson.GetNotificationCount
         If IsValidateUserWithToken() Then
-            Return New BLNotifications().GetNotificationCount(UserID, Deviceid)
+            Return New PI.Business.BLNotifications().GetNotificationCount(UserID, Deviceid)
         Else
             Throw ExceptionContainer.PIException("Authentication Failed", "GetNotificationCount")
         End If
@@ -254,7 +254,7 @@ Partial Public Class ProInspectorJson
 
     Public Function GetNotificationList(ByVal UserID As Long, ByVal Deviceid As String) As System.Collections.Generic.List(Of SendNotification) Implements ServiceContract.IProInspectorJson.GetNotificationList
         If IsValidateUserWithToken() Then
-            Return New BLNotifications().GetNotificationList(UserID, Deviceid)
+            Return New PI.Business.BLNotifications().GetNotificationList(UserID, Deviceid)
         Else
             Throw ExceptionContainer.PIException("Authentication Failed", "GetNotificationList")
         End If
@@ -269,7 +269,7 @@ Partial Public Class ProInspectorJson
                                            ByVal pageSize As Integer, _
                                            ByRef recordCount As Integer) As System.Collections.Generic.List(Of SendNotification) Implements ServiceContract.IProInspectorJson.GetAllNotificationList
         If IsValidateUserWithToken() Then
-            Return New BLNotifications().GetAllNotificationList(UserID, NotificationID, dateFrom, dateTo, Status, startIndex, pageSize, recordCount)
+            Return New PI.Business.BLNotifications().GetAllNotificationList(UserID, NotificationID, dateFrom, dateTo, Status, startIndex, pageSize, recordCount)
         Else
             Throw ExceptionContainer.PIException("Authentication Failed", "GetAllNotificationList")
         End If
@@ -277,7 +277,7 @@ Partial Public Class ProInspectorJson
 
     Public Function UpdateNotificationStatus(ByVal UserID As Long, ByVal ID_Notification As Long) As Boolean Implements ServiceContract.IProInspectorJson.UpdateNotificationStatus
         If IsValidateUserWithToken() Then
-            Return New BLNotifications().UpdateNotificationStatus(UserID, ID_Notification)
+            Return New PI.Business.BLNotifications().UpdateNotificationStatus(UserID, ID_Notification)
         Else
             Throw ExceptionContainer.PIException("Authentication Failed", "UpdateNotificationStatus")
         End If
@@ -286,7 +286,7 @@ Partial Public Class ProInspectorJson
     Public Function DeleteNotification(ByVal Id As Long) As Boolean Implements ServiceContract.IProInspectorJson.DeleteNotification
         Try
             If IsValidateUserWithToken() Then
-                Dim objNotification As New BLNotifications
+                Dim objNotification As New PI.Business.BLNotifications
                 Return objNotification.DeleteNotification(Id)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "DeleteNotification")
@@ -485,7 +485,7 @@ Partial Public Class ProInspectorJson
 
             If BaseBusiness.IsEnabledModule(objBL.GetClientIdbyExecutionDetailId(pExecutionDetailsId), BaseBusiness.Modules.TaskManager) Then
                 Dim objBLtaskManager As New TaskManager
-                objBLtaskManager.LoginToken = LoginToken
+                objBLtaskManager.LoginToken = Nothing
                 objBLtaskManager.DeleteTaskManager(0, pExecutionDetailsId)
             End If
 

@@ -35,6 +35,11 @@ Namespace PI.Business
             Return DataHelper.Save("ObjectChecklistSettings", setting)
         End Function
 
+        ''' For a user of the client.
+        Function GetAllObjectChecklistSetting(clientId As Integer, verticalId As Long, userId As Long) As List(Of PI.Entity.ObjectChecklistSettings)
+            Return DataHelper.Query(Of PI.Entity.ObjectChecklistSettings)("SELECT s.* FROM ObjectChecklistSettings s JOIN Establishment o ON o.establishmentId = s.ObjectID JOIN Users u ON u.UserId = ? AND u.clientId = o.clientId WHERE o.clientId = ? AND o.verticalId = ?", userId, clientId, verticalId)
+        End Function
+
         Function DeleteObjectChecklistSetting(id As Long) As Boolean
             Return DataHelper.Execute("DELETE FROM ObjectChecklistSettings WHERE ID = ?", id)
         End Function

@@ -9,6 +9,11 @@ Namespace PI.Business
             Return SaveRecord(item, CheckDuplicationForPIServiceType(item.ClientId, item.Description, item.PIServiceTypesId, Nothing).Item1, Nothing)
         End Function
 
+        ''' The first result type (boolean, verification, decision ...) of the checklist's product.
+        Function GetInspectionResultType(checklistId As Integer) As String
+            Return Convert.ToString(DataHelper.Scalar("SELECT Description FROM ChecklistResultType WHERE ServiceTypeId = (SELECT PIServiceTypeId FROM Checklist WHERE checklistId = ?) ORDER BY ID", checklistId))
+        End Function
+
         Function GetPIServiceType(clientId As Integer, PIServiceTypeId As Long) As List(Of PI.Entity.BLPIServiceTypes)
             Return Rows("ClientId = ? AND PIServiceTypesId = ?", clientId, PIServiceTypeId)
         End Function

@@ -1,5 +1,12 @@
 Namespace PI.Business
     Public Class BLUsers
+        ''' The members of the group in the caller's client; where productId is not 0, those whose settings hold the product.
+        Function GetUsersForUserGroup(userId As Integer, userGroupId As Long, productId As Long) As List(Of PI.Entity.Lookup)
+            Return DataHelper.Query(Of PI.Entity.Lookup)("SELECT u.UserId AS Id, IFNULL(u.EmployeeName, u.UserName) AS Name FROM Users u JOIN UserGroupUsers g ON g.UserId = u.UserId " &
+                "WHERE g.UserGroupId = ? AND u.clientId = (SELECT clientId FROM Users WHERE UserId = ?) AND (? = 0 OR u.UserId IN (SELECT UserId FROM UserSettingsDetails WHERE ProductId = ?)) ORDER BY Name",
+                userGroupId, userId, productId, productId)
+        End Function
+
         Friend Shared Function RandomPassword() As String
             Return Guid.NewGuid().ToString("N").Substring(0, 10)
         End Function

@@ -10,13 +10,15 @@ CREATE TABLE PILanguage (CultureInfo TEXT, ResourceKey TEXT, ResourceValue TEXT,
 CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIME, deviceType INTEGER, action TEXT, description TEXT);
 
 CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER,
-    ProjectStatus TEXT, ProjectDate DATETIME, GestorCommertialId INTEGER, TechnicoId INTEGER, InformcanoCliente TEXT, InformcanoTecnicos TEXT, Observation TEXT, Mobile TEXT, ProjectSyncStatus INTEGER, NIF TEXT);
-CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME);
+    ProjectStatus TEXT, ProjectDate DATETIME, GestorCommertialId INTEGER, TechnicoId INTEGER, InformcanoCliente TEXT, InformcanoTecnicos TEXT, Observation TEXT, Mobile TEXT, ProjectSyncStatus INTEGER, NIF TEXT,
+    ID_PI_BPMDefinition INTEGER, ReportMailSentDate DATETIME, ReportMailSentBy INTEGER);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME, objectTypeId INTEGER);
 CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER, PIServiceTypeId INTEGER, Carga NUMERIC, IsTemplate INTEGER, CreatedBy INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
     requestTypeId INTEGER, startTime DATETIME, endTime DATETIME, price NUMERIC, vatPercent NUMERIC, parentScheduleId INTEGER,
-    reInspectionComment TEXT, CertificateStatus TEXT, InspectionResult TEXT, ApprovedDate DATETIME, LastMailedDate DATETIME, LastPrintedDate DATETIME, PaperOrEmail TEXT, IsAllowToShareCertificate INTEGER);
+    reInspectionComment TEXT, CertificateStatus TEXT, InspectionResult TEXT, ApprovedDate DATETIME, LastMailedDate DATETIME, LastPrintedDate DATETIME, PaperOrEmail TEXT, IsAllowToShareCertificate INTEGER, cancelReason TEXT, cancelledBy INTEGER, cancelledDate DATETIME, priceWithVat NUMERIC, IsDownloaded INTEGER DEFAULT 0, DownloadedBy INTEGER, invoiceObjectId INTEGER,
+    Observation TEXT, Lifecycle INTEGER, ClosedDate DATETIME, StatusID INTEGER, PinColorCode TEXT, LockedBy INTEGER, LastSentDate DATETIME, SupplierNo TEXT, UpdatedBy INTEGER);
 
 CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER,
     BookMark TEXT, ID_PI_FormulaHeader INTEGER, IsPositive INTEGER DEFAULT 0, IsNumeric INTEGER DEFAULT 0, IsDefault INTEGER DEFAULT 0,
@@ -30,7 +32,7 @@ CREATE TABLE ChecklistExecutionDetails (ID INTEGER PRIMARY KEY, ID_PI_ChecklistE
     Scale INTEGER, Observations TEXT, ID_PI_tblMastRiskFactor INTEGER, CorrectiveAction TEXT, ID_PI_FormulaResultsHeader INTEGER, NonConfirmation TEXT, UserID INTEGER,
     Longitude TEXT, Lattitude TEXT);
 CREATE TABLE CheckListExeImages (dbID INTEGER PRIMARY KEY, dbID_PI_ChecklistExecutionDetails INTEGER REFERENCES ChecklistExecutionDetails, dbImageName TEXT,
-    dbObservationText TEXT, dbLongitude TEXT, dbLattitude TEXT);
+    dbObservationText TEXT, dbLongitude TEXT, dbLattitude TEXT, dbImageReferenceNo INTEGER, dbDocumentName TEXT, dbUploadDocumentTo TEXT, dbIsResponseImage INTEGER DEFAULT 0, dbObserId_PI_TblMastObservation INTEGER, dbRowNumber INTEGER);
 
 CREATE TABLE Feedback (feedbackId INTEGER PRIMARY KEY, agendamentorGuid TEXT UNIQUE, publicGuid TEXT, scheduleId INTEGER REFERENCES Schedule, userId INTEGER, createdDate DATETIME);
 CREATE TABLE FeedbackAnswer (feedbackAnswerId INTEGER PRIMARY KEY, agendamentorGuid TEXT REFERENCES Feedback (agendamentorGuid), questionId INTEGER, answerId INTEGER,
@@ -116,7 +118,7 @@ CREATE TABLE PIAddressType (PIAddressTypeId INTEGER PRIMARY KEY, Description TEX
 CREATE TABLE PaymentMethod (PaymentMethodId INTEGER PRIMARY KEY, PICode TEXT, ERPCode TEXT, INTCode TEXT, Description TEXT);
 CREATE TABLE District (DistrictId INTEGER PRIMARY KEY, CountryId INTEGER, Description TEXT);
 CREATE TABLE InspectionMails (InspectionMailsId INTEGER PRIMARY KEY, AgendamentorId INTEGER, MailTo TEXT, Subject TEXT, Body TEXT, MailSentDate DATETIME, MailStatus TEXT, API_MailStatus TEXT);
-CREATE TABLE ExternalUser (ExternalUserId INTEGER PRIMARY KEY, EntityId INTEGER, Name TEXT, EmailId TEXT);
+CREATE TABLE ExternalUser (ExternalUserId INTEGER PRIMARY KEY, EntityId INTEGER, Name TEXT, EmailId TEXT, Password TEXT, UserType TEXT);
 CREATE TABLE RelatorioTemplateUsers (RelatorioTemplateUsersId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, UserId INTEGER);
 CREATE TABLE DocNo_ProductMapping (DocNo_ProductMappingId INTEGER PRIMARY KEY, DocNoId INTEGER, ProductId INTEGER);
 CREATE TABLE CompanyAddressRegions (CompanyAddressRegionsId INTEGER PRIMARY KEY, ClientId INTEGER, ClientAddressId INTEGER, RegionId INTEGER);
@@ -189,11 +191,53 @@ CREATE TABLE CriticalCombinationsDetails (ID INTEGER PRIMARY KEY, CriticalCombin
 CREATE TABLE LookupValues (LookupValuesId INTEGER PRIMARY KEY, LookupMasterId INTEGER, Description TEXT);
 
 -- ProInspectorJson part 1 (ProInspectorIOSAsyncService.svc.vb)
+CREATE TABLE Notifications (NotificationId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, UserId INTEGER REFERENCES Users, DeviceId TEXT, Title TEXT, Message TEXT, Status TEXT DEFAULT 'Unread', CreatedDate DATETIME, ReadDate DATETIME);
+CREATE TABLE BusinessVerticals (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, QRScanner INTEGER, LPRScanner INTEGER, IsScannerEnable INTEGER, EnableFeedbackModule INTEGER, FeedbackGUIDKey TEXT, PortalLoginLink TEXT, UNIQUE (ClientId, VerticalId));
+CREATE TABLE Documents (DocumentsId INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER, Description TEXT, FileName TEXT);
+CREATE TABLE DynamicAttributeConfig (DynamicAttributeConfigId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER DEFAULT 0, ObjectTypeId INTEGER, AttributeName TEXT, Label TEXT, DataType TEXT, SortOrder INTEGER);
+CREATE TABLE DynamicAttributes (DynamicAttributesId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, ObjectId INTEGER, AttributeName TEXT, AttributeValue TEXT, UpdatedBy INTEGER, UNIQUE (ClientId, VerticalId, ObjectId, AttributeName));
+CREATE TABLE ValidityDateSetting (ID INTEGER PRIMARY KEY, ChecklistId INTEGER, InspectionResult TEXT, ValidityIntervalType TEXT, ValidityInterval INTEGER);
+CREATE TABLE CED_Signatures (dbID INTEGER PRIMARY KEY, dbID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, dbImageType TEXT, dbSignFileName TEXT, dbName TEXT, dbActivityExecutionId INTEGER, dbUserId INTEGER);
+CREATE TABLE BPMActivitySignatureImages (ID INTEGER PRIMARY KEY, ActivityExecutionId INTEGER, FileName TEXT, UserId INTEGER);
 
 -- ProInspectorJson part 1 (ProInspectorJson.2.svc.vb)
+CREATE TABLE ProjectDefaultValues (ProjectDefaultValuesId INTEGER PRIMARY KEY, UserId INTEGER DEFAULT 0, State TEXT, Country TEXT, Distance NUMERIC);
+CREATE TABLE DefaultSettings (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, ComponentId INTEGER, State TEXT, Country TEXT, RangeKm NUMERIC);
+CREATE TABLE PI_ResultDescription (ID INTEGER PRIMARY KEY, ChecklistId INTEGER, Result TEXT, Description TEXT, EnableValidityDate INTEGER, MandatoryValidityDate INTEGER);
+CREATE TABLE BPMActivity (ID INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, StatusCode TEXT, Comments TEXT, Disagree INTEGER DEFAULT 0, IsActive INTEGER DEFAULT 1, UpdatedBy INTEGER, UpdatedDate DATETIME);
+CREATE TABLE ClientReportsConfiguration (ClientReportsConfigurationId INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER, CheckListId INTEGER, ID_ReportFormats INTEGER, IsDefault INTEGER DEFAULT 0);
+CREATE TABLE DocumentsList (DocumentsListId INTEGER PRIMARY KEY, ProductId INTEGER, Title TEXT, DocumentName TEXT);
+CREATE TABLE Transactions (TransactionId INTEGER PRIMARY KEY, EmployeeId INTEGER, ScheduleId INTEGER, TransactionTypeId INTEGER, PIServiceTypeID INTEGER, TransactionDate DATETIME, Amount NUMERIC, Description TEXT);
+CREATE TABLE DeviceTracking (DeviceTrackingId INTEGER PRIMARY KEY, UDID TEXT, UserId INTEGER, Longitude TEXT, Lattitude TEXT, LogText TEXT, AppVersion TEXT, InspectionCode TEXT, TrackedDate DATETIME);
 
 -- ProInspectorJson part 1 (ProInspectorJson.4.svc.vb)
+CREATE TABLE Device (ID INTEGER PRIMARY KEY, DeviceId TEXT UNIQUE, DeviceFamily TEXT, UserId INTEGER REFERENCES Users, AppVersion TEXT, IsLoggedIn INTEGER DEFAULT 0, LogoutDate DATETIME);
+CREATE TABLE VersionManagement (VersionManagementId INTEGER PRIMARY KEY, DeviceType TEXT, Version TEXT, Description TEXT, DownloadUrl TEXT, IsMandatory INTEGER DEFAULT 0, ReleaseDate DATETIME);
+CREATE TABLE FormulaConfigDetails (FormulaConfigDetailsId INTEGER PRIMARY KEY, FormulaHeaderId INTEGER, SortOrder INTEGER, Expression TEXT, IsDynamic INTEGER DEFAULT 0, ChecklistConfigId INTEGER REFERENCES CheckListConfig);
+CREATE TABLE Modules (ModulesId INTEGER PRIMARY KEY, ClientId INTEGER REFERENCES Client, ModuleCode INTEGER, UNIQUE (ClientId, ModuleCode));
+CREATE TABLE _WELMERIA_UI_AccessLevels (Id INTEGER PRIMARY KEY, ClientId INTEGER, UIType INTEGER, UIName TEXT, GroupId INTEGER, CanView INTEGER DEFAULT 0, CanEdit INTEGER DEFAULT 0);
+CREATE TABLE InspectionCompleteSettings (InspectionCompleteSettingsId INTEGER PRIMARY KEY, ProductId INTEGER, Code TEXT, Description TEXT, IsEnabled INTEGER DEFAULT 0, SortOrder INTEGER);
+CREATE TABLE DocumentHeader (DocumentHeaderId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, DocumentType TEXT, DocumentNumber TEXT, PrintCount INTEGER DEFAULT 0, LastPrintedDate DATETIME);
 
 -- ProInspectorJson part 1 (ProInspectorJSON.10.svc.vb)
+CREATE TABLE Setup (SetupId INTEGER PRIMARY KEY, dbClientID_CH_TblClientBasic INTEGER);
+CREATE TABLE ICarIntegration (ICarIntegrationId INTEGER PRIMARY KEY, ClientId INTEGER UNIQUE, SearchProcess INTEGER DEFAULT 0, ModifyClientAccess INTEGER DEFAULT 0, UploadDocument INTEGER DEFAULT 0, SearchClientAccess INTEGER DEFAULT 0, SearchAsseteAccess INTEGER DEFAULT 0);
+CREATE TABLE CascadingDropdown (ID INTEGER PRIMARY KEY, CascadingMasterID INTEGER, ParentID INTEGER DEFAULT 0, Description TEXT);
+CREATE TABLE PIObjectAttributes (PIObjectAttributesId INTEGER PRIMARY KEY, ObjectId INTEGER UNIQUE REFERENCES Establishment, BrandId INTEGER, ModelId INTEGER, LicensePlate TEXT, UpdatedBy INTEGER);
+CREATE TABLE FOSyncTables (FOSyncTablesId INTEGER PRIMARY KEY, ClientId INTEGER, TableCode TEXT, ReferenceId INTEGER, UpdatedDate DATETIME);
+CREATE TABLE MobilityThemeConfiguration (MobilityThemeConfigurationId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, ComponentId INTEGER, BackgroundColor TEXT, FontColor TEXT, FontSize INTEGER);
+CREATE TABLE ActivityTracker (ActivityTrackerId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, UserId INTEGER, ActivityDate DATETIME, BreakTime TEXT, BreakDescription TEXT, LookupId INTEGER);
+CREATE TABLE UserGroupUsers (UserGroupUsersId INTEGER PRIMARY KEY, UserGroupId INTEGER, UserId INTEGER REFERENCES Users);
 
 -- TaskManager (TaskManager.svc.vb)
+CREATE TABLE TM_Task (ID INTEGER PRIMARY KEY, ParentId INTEGER DEFAULT 0, BusinessVerticalsId INTEGER, ID_PI_ChecklistExecutionDetails INTEGER, AgendamentorId_CH_tblAgendamentor INTEGER, EntityId INTEGER, ProductId INTEGER,
+    Title TEXT, Description TEXT, StatusType TEXT, TaskStatus INTEGER, TaskType TEXT, ID_User_Internal_Owner INTEGER, isShowContactUsers INTEGER, DueDate DATETIME, Latitude NUMERIC, Longitude NUMERIC,
+    CreatedBy INTEGER, CreatedDate DATETIME, UpdatedBy INTEGER, UpdatedDate DATETIME);
+CREATE TABLE TM_TaskDetails (ID INTEGER PRIMARY KEY, ID_TM_Task INTEGER REFERENCES TM_Task, ParentId INTEGER DEFAULT 0, Description TEXT, ImagePath TEXT, ImageId TEXT, CreatedBy INTEGER, CreatedDate DATETIME);
+CREATE VIEW TM_TaskView AS SELECT t.*, s.scheduleCode AS ScheduleCode, s.establishmentId AS ObjectId, o.establishmentName AS ObjectName, ifnull(nullif(t.EntityId, 0), o.entityId) AS ProjectId, e.entityName AS EntityName,
+    s.productId AS ScheduleProductId, CASE WHEN t.isShowContactUsers THEN (SELECT dbContactName FROM Contacts WHERE dbID = t.ID_User_Internal_Owner) ELSE u.UserName END AS OwnerName, q.Description AS Question
+    FROM TM_Task t LEFT JOIN Schedule s ON s.scheduleId = t.AgendamentorId_CH_tblAgendamentor LEFT JOIN Establishment o ON o.establishmentId = s.establishmentId
+    LEFT JOIN Entity e ON e.entityId = ifnull(nullif(t.EntityId, 0), o.entityId) LEFT JOIN Users u ON u.UserId = t.ID_User_Internal_Owner
+    LEFT JOIN ChecklistExecutionDetails d ON d.ID = t.ID_PI_ChecklistExecutionDetails LEFT JOIN CheckListConfig q ON q.ID = d.ID_PI_ChecklistConfiguration;
+CREATE TABLE NotificationSetting (NotificationSettingId INTEGER PRIMARY KEY, ProductID INTEGER, ObjectMainContact INTEGER, ObjectContact INTEGER, Inspector INTEGER);
+CREATE TABLE Lookup (Id INTEGER PRIMARY KEY, LookupType INTEGER, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, Name TEXT, Description TEXT, SubDescription TEXT);

@@ -1,5 +1,9 @@
 Namespace PI.Entity
     Public Class Documents
-
+        Property DocumentsId As Long
+        Property ClientId As Integer
+        Property ProductId As Integer
+        Property Description As String
+        Property FileName As String
     End Class
 End Namespace

@@ -1,5 +1,12 @@
 Namespace TELTATRA.Business
     Public Class BLCheckListExecution
+        ''' Numbered as the result the callers pass (3 approved, 2 partially approved, else reproved); stored in Schedule.InspectionResult as A, P or F.
+        Public Enum InspectionResult
+            Reprovado = 1
+            AprovadoParcial = 2
+            Aprovado = 3
+        End Enum
+
         Property ID As Long
         Property ID_CH_tblAgendamentor As Long
         Property ID_Project As Long
@@ -10,6 +17,10 @@ Namespace TELTATRA.Business
 
         Function GetExecutiondata(questionId As Long, checklistId As Long, executionId As Long, projectId As Integer, projectServiceId As Integer, scheduleId As Integer) As List(Of BLCheckListExecution)
             Return DataHelper.Query(Of BLCheckListExecution)("SELECT DISTINCT e.*" & BLCheckListExecutionDetails.Filter, questionId, checklistId, 0, executionId, scheduleId, projectId, projectServiceId)
+        End Function
+
+        Function GetAgendamentorExecution(scheduleId As Long) As Integer
+            Return Convert.ToInt32(DataHelper.Scalar("SELECT min(ID) FROM ChecklistExecution WHERE ID_CH_tblAgendamentor = ?", scheduleId))
         End Function
 
         Function GetAgendamentorChecklistExecution(objectId As Integer, checklistId As Integer) As List(Of BLCheckListExecution)
@@ -35,6 +46,41 @@ Namespace TELTATRA.Business
 
         Function UpdateChecklistExecutionEndDate(scheduleId As Integer, Optional endDate As Date? = Nothing, Optional checklistId As Long = 0, Optional onlyOpen As Boolean = False) As Boolean
             Return DataHelper.Execute("UPDATE ChecklistExecution SET EndDate = ? WHERE ID_CH_tblAgendamentor = ? AND ? IN (0, ID_PI_Checklist) AND (? = 0 OR EndDate IS NULL)", If(endDate, Date.Now), scheduleId, checklistId, onlyOpen) > 0
+        End Function
+
+        ''' The questions not answered yet; errorCode 4 where there is no such inspection.
+        Function InspectionComplete(scheduleId As Integer, ByRef ExecutedQuestionCount As Integer, ByRef ExecutedCriticalNegativeCount As Integer, ByRef ExecutedNonCriticalNegativeCount As Integer, ByRef price As Decimal, ByRef observation As String, ByRef systemResult As String, ByRef inspectionDate As Date, ByRef errorCode As String) As List(Of LookupData)
+            Call New InspectionStatistics().GetInspectionResult(scheduleId, ExecutedQuestionCount, ExecutedCriticalNegativeCount, ExecutedNonCriticalNegativeCount, price, observation, systemResult, inspectionDate)
+            errorCode = If(systemResult Is Nothing, Business.ErrorCode.ErrorType.ObjectNotExists, 0)
+            Return DataHelper.Query(Of LookupData)("SELECT ID AS Id, Description AS Name FROM CheckListConfig WHERE ID_PI_Checklist = (SELECT checklistId FROM Schedule WHERE scheduleId = ?) AND ID NOT IN (SELECT ifnull(ParentId, 0) FROM CheckListConfig) " &
+                "AND ID NOT IN (SELECT ID_PI_ChecklistConfiguration FROM ChecklistExecutionDetails JOIN ChecklistExecution e ON e.ID = ID_PI_ChecklistExecution WHERE ID_CH_tblAgendamentor = ?) ORDER BY SortOrder", scheduleId, scheduleId)
+        End Function
+
+        ''' Ends the technician's executions of the inspection (of the client, 0: any); keepEndDate keeps an end date already set.
+        ''' errorCode: 4 no execution ended, 5 ended with questions unanswered, else 0.
+        Function InspectionCompleted(technicianId As Integer, scheduleId As Integer, startDate As Date?, endDate As Date?, ByRef errorCode As String, keepEndDate As Boolean, clientId As Integer) As InspectionCompleteInfo
+            Dim ended = DataHelper.Execute("UPDATE ChecklistExecution SET StartDate = coalesce(?, StartDate), EndDate = CASE WHEN ? AND EndDate NOT NULL THEN EndDate ELSE ? END WHERE ID_CH_tblAgendamentor IN (SELECT scheduleId FROM Schedule WHERE scheduleId = ? AND inspectorId = ? AND ? IN (0, clientId))",
+                                           startDate, keepEndDate, BaseBusiness.GetCurrentDateTime(endDate), scheduleId, technicianId, clientId)
+            Dim info = If(InspectionStatistics.Read(Of InspectionCompleteInfo)(scheduleId), New InspectionCompleteInfo)
+            info.IsAllowClone = info.Result <> "A"
+            errorCode = If(ended = 0, Business.ErrorCode.ErrorType.ObjectNotExists, If(info.ExecutedQuestionCount < info.QuestionCount, Business.ErrorCode.ErrorType.SuccessWithInvalidResultmessage, 0))
+            Return info
+        End Function
+
+        ''' No date: now. errorCode 4 where there is no such inspection.
+        Function CommitInspectionResult(technicianId As Integer, scheduleId As Integer, result As InspectionResult, observation As String, newPrice As Decimal, inspectionDate As Date, ByRef errorCode As String) As Boolean
+            CommitInspectionResult = DataHelper.Execute("UPDATE Schedule SET InspectionResult = ?, Observation = ?, price = ?, ApprovedDate = ?, UpdatedBy = ? WHERE scheduleId = ?",
+                                                        "FPA".Substring(result - 1, 1), observation, newPrice, BaseBusiness.GetCurrentDateTime(inspectionDate), technicianId, scheduleId) > 0
+            errorCode = If(CommitInspectionResult, 0, Business.ErrorCode.ErrorType.ObjectNotExists)
+        End Function
+
+        ''' Closes an open inspection in the lifecycle state given; False where it is closed already or missing.
+        Function CloseInspection(userId As Integer, scheduleId As Integer, closeInspectionLifeCycle As Integer) As Boolean
+            Return DataHelper.Execute("UPDATE Schedule SET status = 'Completed', Lifecycle = ?, ClosedDate = ?, UpdatedBy = ? WHERE scheduleId = ? AND status IS NOT 'Completed'", closeInspectionLifeCycle, BaseBusiness.GetCurrentDateTime(), userId, scheduleId) > 0
+        End Function
+
+        Function UpdateStatusInAgendamento(scheduleId As Integer, statusId As Integer) As Boolean
+            Return DataHelper.Execute("UPDATE Schedule SET StatusID = ? WHERE scheduleId = ?", statusId, scheduleId) > 0
         End Function
 
         Shared Function DeleteAllExecutions(scheduleId As Long, projectServiceId As Long, projectId As Long, checklistId As Long) As Integer

@@ -1,5 +1,10 @@
 Namespace TELTATRA.Business
     Public Class BLClients
+        ''' The lifecycle states of a closed inspection (Schedule.Lifecycle).
+        Public Enum ClosedInspectionLifecycle
+            Concluído = 4
+        End Enum
+
         Property ClientId As Long
         Property ClientCode As String
         Property ClientName As String

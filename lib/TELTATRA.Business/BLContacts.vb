@@ -6,6 +6,10 @@ Namespace TELTATRA.Business
         Property dbContactName As String
         Property dbEmail As String
 
+        Function GetContact() As List(Of BLContacts)
+            Return DataHelper.Query(Of BLContacts)("SELECT * FROM Contacts ORDER BY dbContactName")
+        End Function
+
         Function InsertContact(contact As BLContacts) As Long
             If CheckDuplicationPIContact(contact.dbContactName, contact.dbID, contact.dbType, contact.dbParentId) Then Return 0
             Return DataHelper.Save("Contacts", contact)

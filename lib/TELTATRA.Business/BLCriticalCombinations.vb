@@ -57,5 +57,9 @@ Namespace TELTATRA.Business
         Function DeleteResultType(resultTypeId As Long) As Boolean
             Return Delete(resultTypeId)
         End Function
+
+        Function GetResultDescriptionDetails(checklistId As Long, result As String) As PI_ResultDescription
+            Return DataHelper.QueryFirst(Of PI_ResultDescription)("SELECT * FROM PI_ResultDescription WHERE ChecklistId = ? AND Result = ?", checklistId, result)
+        End Function
     End Class
 End Namespace

@@ -3,6 +3,10 @@ Namespace TELTATRA.Business
     Public Class BLDefaultSettings
         Inherits IdRecord(Of UserSettingsDetails)
 
+        Function GetDefaultSettings(clientId As Integer, verticalId As Long, ComponentId As Integer) As PI.Entity.DefaultSettings
+            Return DataHelper.QueryFirst(Of PI.Entity.DefaultSettings)("SELECT * FROM DefaultSettings WHERE ClientId = ? AND VerticalId = ? AND ComponentId = ?", clientId, verticalId, ComponentId)
+        End Function
+
         Function GetUserSettings(clientId As Integer, verticalId As Long, userId As Integer) As UserSettingsDetails
             Return Rows("ClientId = ? AND VerticalId = ? AND UserId = ?", clientId, verticalId, userId).FirstOrDefault()
         End Function

@@ -20,6 +20,16 @@ Namespace TELTATRA.Business
             Return DataHelper.Query(Of BLEstablishment)("SELECT * FROM Establishment WHERE " & condition, values)
         End Function
 
+        ''' The object whose code (asset number) it is; Nothing where none.
+        Function GetEstablishmentByCode(code As String) As BLEstablishment
+            Return Rows("establishmentCode = ?", code).FirstOrDefault()
+        End Function
+
+        ''' A failed result (F) takes away the inspected object's validity date.
+        Function RemoveValidityDate(technicianId As Integer, scheduleId As Integer, resultStatus As String) As Boolean
+            Return resultStatus = "F" AndAlso DataHelper.Execute("UPDATE Establishment SET validityDate = NULL WHERE establishmentId = (SELECT establishmentId FROM Schedule WHERE scheduleId = ?)", scheduleId) > 0
+        End Function
+
         Function GetAllEstablishment() As List(Of BLEstablishment)
             Return Rows("1 ORDER BY establishmentName")
         End Function

@@ -3,7 +3,8 @@ Namespace TELTATRA.Business
     Public Class BLFile
         Public Enum FileType
             None = -1
-            Inspection
+            Inspection = 3
+            Signatures = 4
         End Enum
 
         Public Shared Function GetFilePath(fileName As String, fileType As Integer) As String
@@ -17,6 +18,13 @@ Namespace TELTATRA.Business
         Public Function UploadFile(fileBytes As Byte(), fileName As String, fileType As Integer) As Integer
             File.WriteAllBytes(GetFilePath(fileName, fileType), fileBytes)
             Return 0
+        End Function
+
+        ''' Keeps an image for plate recognition; returns the bytes written (none for an empty image).
+        Public Function UploadLPRImage(imageBytes As Byte(), fileName As String, ByRef fileFullPath As String) As Integer
+            fileFullPath = GetFilePath(fileName, FileType.None)
+            If imageBytes.Length > 0 Then File.WriteAllBytes(fileFullPath, imageBytes)
+            Return imageBytes.Length
         End Function
 
         Public Function DownloadFile(fileName As String, fileType As FileType, filesProperty As List(Of BLFileProperty)) As Byte()

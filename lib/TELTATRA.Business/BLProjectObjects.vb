@@ -14,6 +14,11 @@ Namespace TELTATRA.Business
             Return DataHelper.Query(Of BLProjectObjects)("SELECT * FROM Establishment WHERE entityId = ? AND " & where & " ORDER BY establishmentName", values)
         End Function
 
+        ''' True where the object is already held by an establishment (group object) other than the one given.
+        Function ObjectAlreadyInUse(projectObjectId As Long, establishmentId As Long) As Boolean
+            Return DataHelper.Scalar("SELECT 1 FROM Establishment WHERE establishmentId = ? AND ifnull(parentId, 0) NOT IN (0, ?)", projectObjectId, establishmentId) IsNot Nothing
+        End Function
+
         Shared Function GetNaturezaId(projectid As Integer) As Long
             Return CLng(If(DataHelper.Scalar("SELECT naturezaId FROM Entity WHERE entityId = ?", projectid), 0))
         End Function

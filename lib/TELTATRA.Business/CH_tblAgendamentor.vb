@@ -12,6 +12,8 @@ Namespace TELTATRA.Business
         Property ScheduleDate As Date?
         Property Status As String
         Property Technician As String
+        Property StatusID As Integer
+        Property ProjectID As Long
     End Class
 
     Public Class UnscheduleInspection
