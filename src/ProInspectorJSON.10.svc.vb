@@ -69,7 +69,7 @@ Partial Public Class ProInspectorJson
         End Try
     End Function
 
-    Public Function GetMSCARClients(userId As Integer, searchText As String, searchType As Integer, clientId As Integer) As List(Of BLEntity) Implements IProInspectorJson.GetMSCARClients
+    Public Function GetMSCARClients(userId As Integer, searchText As String, searchType As Integer, clientId As Integer) As List(Of Business.BLEntity) Implements IProInspectorJson.GetMSCARClients
         Try
             If IsValidateUserWithToken() Then
                 Dim oBLICarIntegration As New BLICarIntegration
@@ -83,7 +83,7 @@ Partial Public Class ProInspectorJson
                     Case BLICarIntegration.EntitySearchType.ccdic_DCLFieldTaxPayerNumber
                         Return oBLICarIntegration.GetEntitiesDetails(userId, searchText, BLICarIntegration.EntitySearchType.ccdic_DCLFieldTaxPayerNumber, clientId)
                     Case Else
-                        Return New List(Of BLEntity)
+                        Return New List(Of Business.BLEntity)
                 End Select
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "GetMSCARClients")

@@ -4,6 +4,12 @@ Imports System.Net.Mail
 
 Namespace TELTATRA.Business
     Public Class BaseBusiness
+        ''' The product modules a client can have enabled (table Modules, key ModulesId).
+        Public Enum Modules
+            TaskManager = 1
+            TaskManagement = 2
+        End Enum
+
         Public Shared Function GetCurrentDateTime(Optional value As DateTime? = Nothing, Optional offsetMinutes As Integer = 0) As DateTime
             Return If(value.HasValue AndAlso value.Value <> DateTime.MinValue, value.Value, DateTime.Now).AddMinutes(offsetMinutes)
         End Function
@@ -14,10 +20,12 @@ Namespace TELTATRA.Business
         End Function
 
         ''' Sends the mail as system.net/mailSettings say: Mono's SmtpClient does not read their delivery method and pickup folder itself.
-        Public Shared Sub SendMail(mailTo As String, subject As String, body As String)
+        Public Shared Sub SendMail(mailTo As String, subject As String, body As String, Optional mailFrom As String = Nothing, Optional mailCC As String = Nothing)
             Dim config = CType(ConfigurationManager.GetSection("system.net/mailSettings/smtp"), SmtpSection)
-            Using client As New SmtpClient() With {.DeliveryMethod = config.DeliveryMethod, .PickupDirectoryLocation = config.SpecifiedPickupDirectory.PickupDirectoryLocation}
-                client.Send(config.From, mailTo, subject, body)
+            Using client As New SmtpClient() With {.DeliveryMethod = config.DeliveryMethod, .PickupDirectoryLocation = config.SpecifiedPickupDirectory.PickupDirectoryLocation},
+                  message As New MailMessage(If(String.IsNullOrEmpty(mailFrom), config.From, mailFrom), mailTo, subject, body)
+                If Not String.IsNullOrEmpty(mailCC) Then message.CC.Add(mailCC)
+                client.Send(message)
             End Using
         End Sub
     End Class
