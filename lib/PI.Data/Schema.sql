@@ -187,3 +187,9 @@ CREATE TABLE ChecklistResultType (ID INTEGER PRIMARY KEY, ServiceTypeId INTEGER,
 CREATE TABLE CriticalCombinations (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
 CREATE TABLE CriticalCombinationsDetails (ID INTEGER PRIMARY KEY, CriticalCombinationsId INTEGER, ChecklistConfigId INTEGER, ResultTypeId INTEGER, Description TEXT);
 CREATE TABLE LookupValues (LookupValuesId INTEGER PRIMARY KEY, LookupMasterId INTEGER, Description TEXT);
+
+-- PropertyInspector part 4 (PropertyInspector.3.svc.vb)
+
+-- PropertyInspector part 4 (PropertyInspector.16.svc.vb)
+
+-- PropertyInspector part 4 (PropertyInspector.17.svc.vb)

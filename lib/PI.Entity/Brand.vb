@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Brand
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class BusinessVerticals
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class CertificationLevel
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Complaints
+
+    End Class
+End Namespace

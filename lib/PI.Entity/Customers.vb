@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Customers
+
+    End Class
+End Namespace

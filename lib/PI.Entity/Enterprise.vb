@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Enterprise
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EnterpriseAddress
+
+    End Class
+End Namespace

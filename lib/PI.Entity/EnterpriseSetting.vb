@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EnterpriseSetting
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EntityRegistration
+
+    End Class
+End Namespace

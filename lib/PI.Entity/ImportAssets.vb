@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ImportAssets
+
+    End Class
+End Namespace

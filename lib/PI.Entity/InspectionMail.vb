@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class InspectionMail
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ListsFilter
+
+    End Class
+End Namespace

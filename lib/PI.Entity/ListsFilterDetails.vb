@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ListsFilterDetails
+
+    End Class
+End Namespace

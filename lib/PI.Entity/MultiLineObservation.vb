@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class MultiLineObservation
+
+    End Class
+End Namespace

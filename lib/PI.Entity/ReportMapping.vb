@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ReportMapping
+
+    End Class
+End Namespace

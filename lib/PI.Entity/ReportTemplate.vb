@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ReportTemplate
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ServiceCommunication
+
+    End Class
+End Namespace

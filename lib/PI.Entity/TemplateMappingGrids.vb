@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class TemplateMappingGrids
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.TranslationLayer.Business
+    Public Class Translation
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLFilterInternalMessage
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLFilterSentMessage
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLGetElementsForMappping
+
+    End Class
+End Namespace

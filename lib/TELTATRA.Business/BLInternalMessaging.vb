@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInternalMessaging
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInternalMessagingGroupMembers
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLMastTemplateMerge
+
+    End Class
+End Namespace

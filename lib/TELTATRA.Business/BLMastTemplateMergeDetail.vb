@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLMastTemplateMergeDetail
+
+    End Class
+End Namespace

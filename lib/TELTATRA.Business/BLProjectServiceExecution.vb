@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLProjectServiceExecution
+
+    End Class
+End Namespace

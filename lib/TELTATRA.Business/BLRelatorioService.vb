@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLRelatorioService
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLRelatorioSubTemplate
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLRelatorioSubTemplateVersion
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLRelatorioTemplateVersion
+
+    End Class
+End Namespace

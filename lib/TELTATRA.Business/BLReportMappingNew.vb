@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLReportMappingNew
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLServiceTypesPI
+
+    End Class
+End Namespace

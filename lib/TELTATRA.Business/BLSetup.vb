@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLSetup
+
+    End Class
+End Namespace

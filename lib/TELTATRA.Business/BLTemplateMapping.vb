@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLTemplateMapping
+
+    End Class
+End Namespace

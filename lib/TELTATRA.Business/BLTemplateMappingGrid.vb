@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLTemplateMappingGrid
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class CustomReport
+
+    End Class
+End Namespace
