@@ -50,7 +50,7 @@ Public Class PropertyInspectorCatalogueTests
             Assert.Equal({Saved, False, Saved, Exists, Saved, 1, 2, Deleted, 0},
                 {service.InsertObservation(New BLObservation With {.Description = "Leak"}), service.IDExistInCheckListConfiquration(1), service.InsertObservationDetails(minor), service.InsertObservationDetails(minor),
                 service.InsertObservationDetails(New BLObservationDetails With {.ObservationId = 1, .Description = "Major"}), service.GetPagingObservationDetail(1, 1, 1, recordCount, "").Count, recordCount,
-                service.DeleteObservation(1), service.GetAllObservationDetails(1).Count})
+                service.DeleteObservation(1L), service.GetAllObservationDetails(1).Count})
         End Sub)
     End Sub
 

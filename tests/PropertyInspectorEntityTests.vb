@@ -15,7 +15,7 @@ Public Class PropertyInspectorEntityTests
 
     <Fact>
     Sub ReportTemplates()
-        Run("INSERT INTO Schedule (productId, checklistId) VALUES (3, 5); INSERT INTO RelatorioTemplateUsers (RelatorioTemplateId) VALUES (1); INSERT INTO RelatorioTemplate VALUES (1, 'Own', 3, 5, 1), (2, 'Base', 3, 0, 0)", Sub(service)
+        Run("INSERT INTO Schedule (productId, checklistId) VALUES (3, 5); INSERT INTO RelatorioTemplateUsers (RelatorioTemplateId) VALUES (1); INSERT INTO RelatorioTemplate (RelatorioTemplateId, Description, ProductId, ChecklistId, IsCustom) VALUES (1, 'Own', 3, 5, 1), (2, 'Base', 3, 0, 0)", Sub(service)
         With service
             Assert.Equal({1, "Own", 0, 2, "Base", 2, True}, {.GetAllRelatorioTemplatesIfCustom().Count, .GetRelatorioTemplatesIfCustom(3, 5)(0).Description,
             .GetRelatorioTemplatesIfCustom(3, 6).Count, .GetRelatorioTemplateByPIServiceTypeId(3).Count, .GetReportTemplates(3, 5)(0).Name,

@@ -60,5 +60,10 @@ Namespace PI.Business
         Function DeleteEntityProductSetting(id As Long) As Boolean
             Return DataHelper.Execute("DELETE FROM EntityProduct WHERE ID = ?", id) > 0
         End Function
+
+        ''' The client's entity with the NIF (Nothing: the NIF is free to register).
+        Function ValidateEntityRegistrationNIF(clientId As Integer, verticalId As Integer, languageId As Integer, nif As String) As PI.Entity.Entity
+            Return DataHelper.QueryFirst(Of PI.Entity.Entity)("SELECT * FROM Entity WHERE clientId = ? AND NIF = ?", clientId, nif)
+        End Function
     End Class
 End Namespace

@@ -1,5 +1,5 @@
 -- Applied to a new, empty database. Seed: what a first login needs (see README).
-CREATE TABLE Client (clientId INTEGER PRIMARY KEY, clientName TEXT NOT NULL, imageURL TEXT, ClientCode TEXT, NIF TEXT, Phone TEXT, Mobile TEXT, Fax TEXT, Email TEXT, EmployeeId INTEGER, ClientTypeId INTEGER, PerfilOfClientId INTEGER);
+CREATE TABLE Client (clientId INTEGER PRIMARY KEY, clientName TEXT NOT NULL, imageURL TEXT, ClientCode TEXT, NIF TEXT, Phone TEXT, Mobile TEXT, Fax TEXT, Email TEXT, EmployeeId INTEGER, ClientTypeId INTEGER, PerfilOfClientId INTEGER, UpdatedBy INTEGER);
 CREATE TABLE Vertical (verticalId INTEGER PRIMARY KEY, verticalName TEXT NOT NULL);
 CREATE TABLE Language (languageId INTEGER PRIMARY KEY, languageName TEXT NOT NULL, CultureInfo TEXT NOT NULL, PICode TEXT, ERPCode TEXT, INTCode TEXT);
 CREATE TABLE Users (UserId INTEGER PRIMARY KEY, UserName TEXT NOT NULL UNIQUE, Password TEXT NOT NULL, clientId INTEGER, verticalId INTEGER, languageId INTEGER, IsAdmin INTEGER NOT NULL DEFAULT 0, Email TEXT,
@@ -189,7 +189,50 @@ CREATE TABLE CriticalCombinationsDetails (ID INTEGER PRIMARY KEY, CriticalCombin
 CREATE TABLE LookupValues (LookupValuesId INTEGER PRIMARY KEY, LookupMasterId INTEGER, Description TEXT);
 
 -- PropertyInspector part 4 (PropertyInspector.3.svc.vb)
+ALTER TABLE ProjectServices ADD COLUMN Carga NUMERIC;
+ALTER TABLE RelatorioTemplate ADD COLUMN Document TEXT;
+ALTER TABLE RelatorioTemplate ADD COLUMN Resumo TEXT;
+ALTER TABLE RelatorioTemplate ADD COLUMN Type TEXT;
+ALTER TABLE RelatorioTemplate ADD COLUMN TechnicianId INTEGER DEFAULT 0;
+ALTER TABLE RelatorioTemplate ADD COLUMN ClientId INTEGER;
+ALTER TABLE RelatorioTemplate ADD COLUMN IsDefaultCertificate INTEGER DEFAULT 0;
+CREATE TABLE RelatorioService (RelatorioServiceId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, ServiceId INTEGER);
+CREATE TABLE RelatorioTemplateVersion (RelatorioTemplateVersionId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, Document TEXT);
+CREATE TABLE RelatorioSubTemplate (RelatorioSubTemplateId INTEGER PRIMARY KEY, Description TEXT, RelatorioTypeId INTEGER, ServiceId INTEGER DEFAULT 0, Document TEXT);
+CREATE TABLE RelatorioSubTemplateVersion (RelatorioSubTemplateVersionId INTEGER PRIMARY KEY, RelatorioSubTemplateId INTEGER, Document TEXT);
+CREATE TABLE TemplateMapping (TemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, BookMark TEXT, ViewName TEXT, ColumnName TEXT);
+CREATE TABLE ProjectRelatorio (ProjectRelatorioId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, RelatorioTemplateId INTEGER, ReportName TEXT);
+CREATE TABLE MastTemplateMerge (MastTemplateMergeId INTEGER PRIMARY KEY, Description TEXT, CreatedBy INTEGER);
+CREATE TABLE MastTemplateMergeDetail (MastTemplateMergeDetailId INTEGER PRIMARY KEY, MastTemplateMergeId INTEGER, RelatorioTemplateId INTEGER, SortOrder INTEGER);
+CREATE TABLE ProjectServiceExecution (ProjectServiceExecutionId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, ProjectServiceId INTEGER, AgendamentorId INTEGER, TechnicoId INTEGER, ElementId INTEGER,
+    ZonaId INTEGER, Type TEXT, GrauAnomalia TEXT, Analises TEXT, Observacoes TEXT, MedidaCorrectivas TEXT, Photos TEXT, Attachment TEXT);
+CREATE TABLE PhotoManagement (PhotoManagementId INTEGER PRIMARY KEY, ProjectServiceExecutionId INTEGER, AgendamentorId INTEGER, ProjectServiceId INTEGER, ElementId INTEGER, ZonaId INTEGER, PhotoAttachement TEXT);
+CREATE TABLE InternalMessaging (InternalMessagingId INTEGER PRIMARY KEY, SenderId INTEGER, ClientId INTEGER, ProjectId INTEGER, Subject TEXT, Message TEXT, SentDate DATETIME, IsSenderDelete INTEGER DEFAULT 0);
+CREATE TABLE InternalMessagingGroupMembers (InternalMessagingGroupMembersId INTEGER PRIMARY KEY, InternalMessagingId INTEGER, EmployeeId INTEGER, IsMessageRead INTEGER DEFAULT 0, IsReceiverDelete INTEGER DEFAULT 0, Status TEXT);
+CREATE TABLE Setup (SetupId INTEGER PRIMARY KEY, dbClientID_CH_TblClientBasic INTEGER, CompanyName TEXT);
+CREATE VIEW RelatorioMappingView AS SELECT entityName, establishmentName, o.address, x.* FROM ProjectServiceExecution x JOIN Establishment o ON establishmentId = ProjectObjectId JOIN Entity USING (entityId);
+CREATE VIEW CertificateMappingView AS SELECT * FROM ScheduleView;
+CREATE VIEW InvoiceMappingView AS SELECT clientName, InvoiceNumber, InvoiceDate, InvoiceAmount, price, vatPercent FROM Schedule JOIN Client USING (clientId);
 
 -- PropertyInspector part 4 (PropertyInspector.16.svc.vb)
+CREATE TABLE ReportTemplate (ID INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER, ReportType TEXT, Description TEXT);
+CREATE TABLE ReportTemplateVersion (ID INTEGER PRIMARY KEY, ReportTemplateId INTEGER, TemplateDocument TEXT, VersionDate DATETIME);
+CREATE TABLE ReportMapping (ID INTEGER PRIMARY KEY, ReportTemplateId INTEGER, Placeholder TEXT, FieldName TEXT, GroupName TEXT);
+CREATE TABLE MultiLineObservation (ID INTEGER PRIMARY KEY, ClientId INTEGER, ServiceConfigId INTEGER, Description TEXT, ObservationText TEXT);
+CREATE TABLE Brand (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, EntityId INTEGER, Description TEXT, UserId INTEGER);
+CREATE TABLE CertificationLevel (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT, IsExtendedDescriptionMandatory INTEGER DEFAULT 0);
+CREATE TABLE ImportAssets (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, FileName TEXT, SavedFileName TEXT, ImportDate DATETIME, ImportedBy INTEGER, RecordCount INTEGER);
+CREATE TABLE EntityRegistration (ID INTEGER PRIMARY KEY, ClientId INTEGER, Guid TEXT, NIF TEXT, EntityName TEXT, ContactName TEXT, Email TEXT, Phone TEXT, Address TEXT, RegistrationDate DATETIME, EntityId INTEGER, ContactId INTEGER);
+CREATE TABLE PI_Subjects (ID INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE Complaints (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, SubjectId INTEGER, Name TEXT, Email TEXT, Message TEXT, ShowIn TEXT, CreatedDate DATETIME);
+CREATE TABLE ServiceCommunication (ID INTEGER PRIMARY KEY, EntityId INTEGER, MailTo TEXT, Subject TEXT, Body TEXT, SentDate DATETIME, ReadStatus INTEGER DEFAULT 0);
 
 -- PropertyInspector part 4 (PropertyInspector.17.svc.vb)
+CREATE TABLE BusinessVerticals (BusinessVerticalsId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, CreatedBy INTEGER, QRScanner INTEGER DEFAULT 0, LPRScanner INTEGER DEFAULT 0,
+    IsScannerEnable INTEGER DEFAULT 0, EnableFeedbackModule INTEGER DEFAULT 0, FeedbackGUIDKey TEXT, PortalLoginLink TEXT);
+CREATE TABLE EnterpriseSetting (EnterpriseSettingId INTEGER PRIMARY KEY, ClientId INTEGER, DefaultLanguageId INTEGER, WebHomeScreenId INTEGER, MobileHomeScreenId INTEGER);
+CREATE TABLE ClientLanguage (ClientLanguageId INTEGER PRIMARY KEY, ClientId INTEGER, LanguageId INTEGER);
+CREATE TABLE ListsFilter (ListsFilterId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, UserId INTEGER, ListCode TEXT);
+CREATE TABLE ListsFilterDetails (ListsFilterDetailsId INTEGER PRIMARY KEY, ListsFilterId INTEGER REFERENCES ListsFilter, ColumnName TEXT, Value TEXT);
+CREATE TABLE Translation (Id INTEGER PRIMARY KEY, ClientId INTEGER DEFAULT 0, VerticalId INTEGER, LanguageId INTEGER, IsMobile INTEGER DEFAULT 0, DeviceType TEXT, ResourceKey TEXT, ResourceValue TEXT);
+CREATE TABLE ImportTranslation (ImportTranslationId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, Description TEXT, UploadType INTEGER, FileName TEXT, CreatedBy INTEGER, ImportDate DATETIME);

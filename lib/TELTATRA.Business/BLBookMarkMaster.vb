@@ -25,5 +25,42 @@ Namespace TELTATRA.Business
         Function DeleteBookmarkMaster(id As Integer) As Boolean
             Return DataHelper.Execute("DELETE FROM BookMarkMaster WHERE BookMarkId = ?", id) > 0
         End Function
+
+        Private Shared Function Find(condition As String, ParamArray values As Object()) As List(Of BLBookMarkMaster)
+            Return DataHelper.Query(Of BLBookMarkMaster)("SELECT * FROM BookMarkMaster WHERE " & condition, values)
+        End Function
+
+        Function GetAllBookMark() As List(Of BLBookMarkMaster)
+            Return Find("1")
+        End Function
+
+        Function InsertBookMark(bookMark As BLBookMarkMaster) As String
+            If CheckDuplicationForBookMark(bookMark.Description, bookMark.BookMarkId) > 0 Then Return "RecordAlreadyExists"
+            Return If(DataHelper.Save("BookMarkMaster", bookMark) = 0, "RecordNotFound", "RecordSavedSuccessfully")
+        End Function
+
+        Function UpdateBookMark(bookMark As BLBookMarkMaster) As String
+            Return InsertBookMark(bookMark)
+        End Function
+
+        Function GetBookMark(pBookMarkId As Long) As List(Of BLBookMarkMaster)
+            Return Find("BookMarkId = ?", pBookMarkId)
+        End Function
+
+        Function DeleteBookMark(pBookMarkId As Long) As String
+            Return If(DataHelper.Execute("DELETE FROM BookMarkMaster WHERE BookMarkId = ?", pBookMarkId) > 0, "RecordDeletedSuccessfully", "RecordNotFound")
+        End Function
+
+        Function FilterBookMark(pDescription As String) As List(Of BLBookMarkMaster)
+            Return Find("Description LIKE ?", DataHelper.Contains(pDescription))
+        End Function
+
+        Function CheckDuplicationForBookMark(pDescription As String, pBookMarkId As Integer) As Integer
+            Return Find("Description = ? AND BookMarkId <> ?", pDescription, pBookMarkId).Count
+        End Function
+
+        Function GetBookMarkMasterPagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterContition As String, sorting As String) As List(Of BLBookMarkMaster)
+            Return DataHelper.Page(Of BLBookMarkMaster)("SELECT * FROM BookMarkMaster WHERE Description LIKE ?", pageIndex, pageSize, recordCount, sorting, DataHelper.Contains(filterContition))
+        End Function
     End Class
 End Namespace

@@ -1,3 +1,6 @@
+Imports DocumentFormat.OpenXml.Packaging
+Imports DocumentFormat.OpenXml.Spreadsheet
+
 Namespace TELTATRA.Business
     Public Class BLDynamicList
         ''' listCode: table, searched column, the column of the user whose rows show unless isViewAll.
@@ -19,6 +22,32 @@ Namespace TELTATRA.Business
             GetDynamicListPagingData = New DataSet()
             GetDynamicListPagingData.Tables.Add(DataHelper.Table(sql & " ORDER BY " & String.Join(", ", order) & " LIMIT ? OFFSET ?", values.ToArray()))
             GetDynamicListPagingData.Tables(0).TableName = listCode
+        End Function
+
+        ''' An external user sees his own rows, others all.
+        Function GetDynamicListPagingArchiveData(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Long, listCode As String, strCommonFilter As String, lstFilter As List(Of BLListFilterColumns), sorting As String, groupBy As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, isExternalUser As Boolean) As DataSet
+            Return GetDynamicListPagingData(clientId, languageId, verticalId, userId, listCode, strCommonFilter, lstFilter, sorting, groupBy, pageIndex, pageSize, recordCount, 1, isExternalUser, 0, False, 0)
+        End Function
+
+        Function GetDynamicListAsync(clientId As Integer, userId As Long, listCode As String, strCommonFilter As String, lstFilter As List(Of BLListFilterColumns), Optional verticalId As Integer = 0, Optional sorting As String = Nothing, Optional groupBy As String = Nothing) As DataSet
+            Return GetDynamicListPagingData(clientId, 0, verticalId, userId, listCode, strCommonFilter, lstFilter, sorting, groupBy, 1, 0, 0, 1, False, 0, True, 0)
+        End Function
+
+        Function GetDynamicListExportToExcel(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Long, listCode As String, strCommonFilter As String, lstFilter As List(Of BLListFilterColumns), sorting As String, groupBy As String) As String
+            Dim list = GetDynamicListAsync(clientId, userId, listCode, strCommonFilter, lstFilter, verticalId, sorting, groupBy).Tables(0)
+            Dim path = Directory.CreateDirectory(BaseBusiness.GetSetting("FileFolder")).FullName & "/" & listCode & Guid.NewGuid().ToString() & ".xlsx"
+            Using document = SpreadsheetDocument.Create(path, DocumentFormat.OpenXml.SpreadsheetDocumentType.Workbook)
+                Dim workbook = document.AddWorkbookPart()
+                Dim sheet = workbook.AddNewPart(Of WorksheetPart)()
+                Dim rows = {list.Columns.Cast(Of DataColumn).Select(Function(column) CObj(column.ColumnName)).ToArray()}.Concat(list.Rows.Cast(Of DataRow).Select(Function(row) row.ItemArray))
+                sheet.Worksheet = New Worksheet(New SheetData(rows.Select(Function(row) New Row(row.Select(Function(value) New Cell With {.DataType = CellValues.InlineString, .InlineString = New InlineString(New Text(Convert.ToString(value)))})))))
+                workbook.Workbook = New Workbook(New Sheets(New Sheet With {.Id = workbook.GetIdOfPart(sheet), .SheetId = 1, .Name = listCode}))
+            End Using
+            Return path
+        End Function
+
+        Shared Function ListColumns(listCode As String) As List(Of String)
+            Return DataHelper.Table("SELECT name FROM pragma_table_info(?)", Lists(listCode)(0)).Rows.Cast(Of DataRow).Select(Function(row) CStr(row(0))).ToList()
         End Function
     End Class
 End Namespace

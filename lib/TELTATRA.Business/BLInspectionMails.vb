@@ -27,5 +27,17 @@ Namespace TELTATRA.Business
         Shared Function GetInspectionMailsById(id As Long) As BLInspectionMails
             Return DataHelper.QueryFirst(Of BLInspectionMails)("SELECT * FROM InspectionMails WHERE InspectionMailsId = ?", id)
         End Function
+
+        Function GetInspectionMailList(clientId As Integer, projectId As Integer, productId As Integer, agendamentorId As Integer, fromDate As DateTime?, toDate As DateTime?, objectId As Long, search As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Long) As List(Of PI.Entity.InspectionMail)
+            Return DataHelper.PageFrom(Of PI.Entity.InspectionMail)(MailsOfInspections & " WHERE clientId = ? AND ? IN (0, entityId) AND ? IN (0, productId) AND ? IN (0, AgendamentorId) AND ? IN (0, establishmentId) " &
+                "AND ifnull(date(MailSentDate), '') BETWEEN ifnull(date(?), '') AND ifnull(date(?), '9') AND ifnull(Subject, '') || ifnull(MailTo, '') LIKE ?", startIndex, pageSize, recordCount, "InspectionMailsId DESC",
+                clientId, projectId, productId, agendamentorId, objectId, fromDate, toDate, DataHelper.Contains(search))
+        End Function
+
+        Function GetMailDetailbyID(mailId As Integer) As PI.Entity.InspectionMail
+            Return DataHelper.QueryFirst(Of PI.Entity.InspectionMail)(MailsOfInspections & " WHERE InspectionMailsId = ?", mailId)
+        End Function
+
+        Private Const MailsOfInspections = "SELECT m.*, scheduleCode FROM InspectionMails m JOIN ScheduleView v ON scheduleId = AgendamentorId"
     End Class
 End Namespace

@@ -60,6 +60,32 @@ Namespace TELTATRA.Business
         Function DeleteProjectdocuments(id As Long) As Boolean
             Return DataHelper.Execute("DELETE FROM ProjectDocuments WHERE ProjectDocumentsId = ?", id) > 0
         End Function
+
+        Function UpdateDocumentValidation(id As Long, validatedBy As Integer?, validatedOn As DateTime?) As Long
+            Return DataHelper.Execute("UPDATE ProjectDocuments SET ValidatedBy = ?, ValidatedOn = ? WHERE ProjectDocumentsId = ?", validatedBy, validatedOn, id)
+        End Function
+
+        Shared Function UpdateProjectDocument(document As BLProjectDocuments, objectDocuments As List(Of BLProjectObjectDocuments)) As String
+            Dim messageKey = ""
+            UpdateProjectDocumentData(document, objectDocuments, messageKey)
+            Return messageKey
+        End Function
+
+        ''' Linked to exactly the objects listed; returns the id.
+        Shared Function UpdateProjectDocumentData(document As BLProjectDocuments, objectDocuments As List(Of BLProjectObjectDocuments), ByRef messageKey As String) As String
+            If CountOthers(document.ProjectDocumentsId, "ProjectId = ? AND ParentId = ? AND DocumentName = ?", document.ProjectId, document.ParentId, document.DocumentName) = 0 Then DataHelper.Execute("DELETE FROM ProjectObjectDocuments WHERE ProjectDocumentsId = ?", document.ProjectDocumentsId)
+            Return InsertAllProjectDocumentData(document, objectDocuments, messageKey)
+        End Function
+
+        Shared Function GetProjectDocument(projectDocumentId As Long) As List(Of BLProjectDocuments)
+            Return ById(projectDocumentId)
+        End Function
+
+        ''' With the documents in it and their links.
+        Shared Function DeleteProjectDocument(projectDocumentId As Long) As String
+            DataHelper.Execute("DELETE FROM ProjectObjectDocuments WHERE ProjectDocumentsId IN (SELECT ProjectDocumentsId FROM ProjectDocuments WHERE ? IN (ProjectDocumentsId, ParentId))", projectDocumentId)
+            Return DeleteWhere("? IN (ProjectDocumentsId, ParentId)", projectDocumentId)
+        End Function
     End Class
 
     Public Class BLProjectObjectDocuments

@@ -62,6 +62,62 @@ Namespace TELTATRA.Business
         Friend Shared Sub Remove(id As Long, service As Long)
             DeleteWhere("ProjectObjectId = ? AND ServiceId = ?", id, service)
         End Sub
+
+        Property Carga As Decimal
+        Property checklistName As String
+
+        Private Const Duplicate = "ServiceId = ? AND ProjectObjectId = ?"
+
+        Private Shared Function Named(condition As String, ParamArray values As Object()) As List(Of BLProjectServices)
+            Return DataHelper.Query(Of BLProjectServices)("SELECT s.*, checklistName FROM ProjectServices s JOIN Checklist ON checklistId = ServiceId WHERE " & condition, values)
+        End Function
+
+        Shared Function InsertProjectServices(projectService As BLProjectServices) As String
+            Return SaveMessage(projectService, CountOthers(projectService.ProjectServicesId, Duplicate, projectService.ServiceId, projectService.ProjectObjectId))
+        End Function
+
+        Shared Function CheckDuplicationForProjectServiceType(pServiceId As Integer, pProjectObjectId As Integer) As Integer
+            Return Rows(Duplicate, pServiceId, pProjectObjectId).Count
+        End Function
+
+        Shared Function GetProjectServicesTypePI(pProjectObjectId As Integer) As List(Of BLProjectServices)
+            Return Named("ProjectObjectId = ?", pProjectObjectId)
+        End Function
+
+        ''' The products of the object's services.
+        Shared Function GetProjectServicesType(pProjectObjectId As Integer) As List(Of BLPIServiceTypes)
+            Return DataHelper.Query(Of BLPIServiceTypes)("SELECT * FROM PIServiceTypes WHERE PIServiceTypesId IN (SELECT PIServiceTypeId FROM Checklist JOIN ProjectServices ON ServiceId = checklistId WHERE ProjectObjectId = ?)", pProjectObjectId)
+        End Function
+
+        Shared Function GetProjectServices(pProjectObjectId As Integer) As List(Of BLProjectServices)
+            Return Rows("ProjectObjectId = ?", pProjectObjectId)
+        End Function
+
+        Shared Function GetAllProjectServices(projectIds As List(Of Integer)) As List(Of BLProjectServices)
+            Return Named("ProjectObjectId IN (SELECT establishmentId FROM Establishment WHERE entityId IN (SELECT value FROM json_each(?)))", BLEmployeeBasics.Ids(projectIds))
+        End Function
+
+        Shared Function GetTechnicoWiseService(projectId As Integer, technicoId As Integer) As List(Of BLProjectServices)
+            Return Named("ProjectObjectId IN (SELECT establishmentId FROM Establishment WHERE entityId = ? AND establishmentId" & BLProjectObjects.Inspected & ")", projectId, technicoId)
+        End Function
+
+        Shared Function GetProjectServiceDetails(projectServiceId As Integer) As BLProjectServices
+            Return Named("ProjectServicesId = ?", projectServiceId).FirstOrDefault()
+        End Function
+
+        Shared Function InsertAllProjectServices(projectServices As List(Of BLProjectServices)) As Long
+            Return projectServices.Sum(Function(projectService) InsertUnless(projectService, Duplicate, projectService.ServiceId, projectService.ProjectObjectId))
+        End Function
+
+        ''' Whether the project has all these checklists.
+        Shared Function GetAllProjectServciesTypePI(projectServiceTypes As List(Of Integer), projectIdPI As Integer) As Boolean
+            Return GetAllProjectServices({projectIdPI}.ToList()).Select(Function(projectService) CInt(projectService.ServiceId)).Intersect(projectServiceTypes).Count() = projectServiceTypes.Distinct().Count()
+        End Function
+
+        ''' pServiceId (where not 0) changes the checklist.
+        Shared Function UpdateProjectServices(projectServiceId As Integer, pCarga As Integer, pIsRelatorio As Boolean, pServiceId As Integer) As Long
+            Return DataHelper.Execute("UPDATE ProjectServices SET Carga = ?, IsRelatorio = ?, ServiceId = coalesce(nullif(?, 0), ServiceId) WHERE ProjectServicesId = ?", pCarga, pIsRelatorio, pServiceId, projectServiceId)
+        End Function
     End Class
 
     ''' One value a coverage and object.

@@ -25,5 +25,28 @@ Namespace TELTATRA.Business
         Shared Function GetProjectObjectsFilter(pProjectId As Integer, pTechnicoId As Integer) As List(Of BLProjectObjects)
             Return Find("establishmentId" & Inspected, pProjectId, pTechnicoId)
         End Function
+
+        Shared Function DeleteProjectServices(projectServiceId As Integer) As Integer
+            Return DataHelper.Execute("DELETE FROM ProjectServices WHERE ProjectServicesId = ?", projectServiceId)
+        End Function
+
+        ''' It and those under it, with their services, unless inspected; returns how many.
+        Shared Function DeleteProjectObjects(projectObjectId As Integer) As Integer
+            DeleteProjectObjects = DataHelper.Execute("DELETE FROM Establishment WHERE ? IN (establishmentId, parentId) AND establishmentId NOT IN (SELECT establishmentId FROM Schedule WHERE establishmentId IS NOT NULL)", projectObjectId)
+            DataHelper.Execute("DELETE FROM ProjectServices WHERE ProjectObjectId NOT IN (SELECT establishmentId FROM Establishment)")
+        End Function
+
+        ''' Deletes its inspections not completed; returns how many.
+        Shared Function DeleteProjectObjectsInSchedule(projectObjectId As Integer) As Integer
+            Return DataHelper.Execute("DELETE FROM Schedule WHERE establishmentId = ? AND status IS NOT 'Completed'", projectObjectId)
+        End Function
+
+        Shared Function GetTechnicoWiseObject(projectId As Integer, technicoId As Integer) As List(Of BLProjectObjects)
+            Return GetProjectObjectsFilter(projectId, technicoId)
+        End Function
+
+        Shared Function GetTechnicoWiseGO(projectId As Integer, technicoId As Integer) As List(Of BLProjectObjects)
+            Return Find("establishmentId IN (SELECT parentId FROM Establishment WHERE establishmentId" & Inspected & ")", projectId, technicoId)
+        End Function
     End Class
 End Namespace

@@ -16,5 +16,9 @@ Namespace TELTATRA.Business
                 DataHelper.Insert("ProjectRelatarioType", New BLProjectRelatarioType With {.ProjectId = projectId, .RelatorioTypeId = relatorioType.RelatorioTypeId})
             Next
         End Sub
+
+        Shared Function deleteProjectRelatorioType(projectRelatorioTypes As List(Of BLProjectRelatarioType)) As Boolean
+            Return projectRelatorioTypes.Sum(Function(relatorioType) DataHelper.Execute("DELETE FROM ProjectRelatarioType WHERE ProjectId = ? AND RelatorioTypeId = ?", relatorioType.ProjectId, relatorioType.RelatorioTypeId)) > 0
+        End Function
     End Class
 End Namespace

@@ -1,0 +1,24 @@
+Namespace TELTATRA.Business
+    Partial Public Class BLClient
+        Function GetClientId(clientCode As String) As Integer
+            Return Convert.ToInt32(DataHelper.Scalar("SELECT clientId FROM Client WHERE ClientCode = ?", clientCode))
+        End Function
+
+        Function GetEnterprisebyId(clientId As Integer) As PI.Entity.Enterprise
+            Return DataHelper.QueryFirst(Of PI.Entity.Enterprise)("SELECT * FROM Client WHERE clientId = ?", clientId)
+        End Function
+
+        Function SaveEnterprise(enterprise As PI.Entity.Enterprise, userId As Integer) As Integer
+            If Convert.ToInt32(DataHelper.Scalar("SELECT count(*) FROM Client WHERE clientId <> ? AND (ClientCode = ? OR clientName = ?)", enterprise.ClientId, enterprise.ClientCode, enterprise.ClientName)) > 0 Then Return 0
+            enterprise.UpdatedBy = userId
+            Return DataHelper.Save("Client", enterprise)
+        End Function
+
+        ''' Keeps the licence key as data.
+        Sub SaveEnterprisefromAdminPortal(customer As PI.Entity.Customers, licenseKey As String)
+            customer.ClientId = GetClientId(customer.ClientCode)
+            Dim savedClientId = DataHelper.Save("Client", customer)
+            Call New BLLicenseInfo().SaveORUpdateLicenseInfo(New BLLicenseInfo With {.ClientId = savedClientId, .LicenseKey = licenseKey})
+        End Sub
+    End Class
+End Namespace
