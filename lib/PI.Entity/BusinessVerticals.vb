@@ -1,6 +1,6 @@
 Namespace PI.Entity
     Public Class BusinessVerticals
-        Property ID As Long
+        Property BusinessVerticalsId As Long
         Property ClientId As Integer
         Property VerticalId As Integer
         Property QRScanner As Boolean

@@ -10,7 +10,7 @@ Namespace TELTATRA.Business
         End Function
 
         Function GetBusinessVerticalId(clientId As Integer, verticalId As Integer) As Long
-            Return Convert.ToInt64(DataHelper.Scalar("SELECT ID FROM BusinessVerticals WHERE ClientId = ? AND VerticalId = ?", clientId, verticalId))
+            Return Convert.ToInt64(DataHelper.Scalar("SELECT BusinessVerticalsId FROM BusinessVerticals WHERE ClientId = ? AND VerticalId = ?", clientId, verticalId))
         End Function
     End Class
 End Namespace

@@ -1,11 +1,18 @@
 Namespace TELTATRA.Business
-    ''' The installation's setup (table Setup): dbClientID_CH_TblClientBasic is the client whose ERP (MS-CAR) clients are searched.
+    ''' The setup; dbClientID_CH_TblClientBasic is the client the outside ERP knows.
     Public Class BLSetup
+        Inherits ConfigRecord(Of BLSetup)
         Property SetupId As Long
         Property dbClientID_CH_TblClientBasic As Integer?
+        Property CompanyName As String
+
+        Shared Function setupInsert(setupEntity As BLSetup, pSetupId As Integer) As String
+            setupEntity.SetupId = pSetupId
+            Return SaveMessage(setupEntity, 0)
+        End Function
 
         Shared Function GetSetupData() As List(Of BLSetup)
-            Return DataHelper.Query(Of BLSetup)("SELECT * FROM Setup ORDER BY SetupId")
+            Return Rows("1")
         End Function
     End Class
 End Namespace
