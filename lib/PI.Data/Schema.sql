@@ -187,3 +187,7 @@ CREATE TABLE ChecklistResultType (ID INTEGER PRIMARY KEY, ServiceTypeId INTEGER,
 CREATE TABLE CriticalCombinations (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
 CREATE TABLE CriticalCombinationsDetails (ID INTEGER PRIMARY KEY, CriticalCombinationsId INTEGER, ChecklistConfigId INTEGER, ResultTypeId INTEGER, Description TEXT);
 CREATE TABLE LookupValues (LookupValuesId INTEGER PRIMARY KEY, LookupMasterId INTEGER, Description TEXT);
+
+-- PropertyInspector part 5 (PropertyInspector.4.svc.vb up to line 598)
+
+-- PropertyInspector part 5 (PropertyInspector.4.svc.vb from line 599)

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business.CHReports
+    Public Class PEsByTechnicoAndComerical
+
+    End Class
+End Namespace

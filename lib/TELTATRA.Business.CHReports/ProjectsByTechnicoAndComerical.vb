@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business.CHReports
+    Public Class ProjectsByTechnicoAndComerical
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLAgendamentorSchedule
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLAgendamentorStatus
+
+    End Class
+End Namespace

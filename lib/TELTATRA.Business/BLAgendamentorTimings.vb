@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLAgendamentorTimings
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLChecklistExecutionLoging
+
+    End Class
+End Namespace

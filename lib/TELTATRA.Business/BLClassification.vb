@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLClassification
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLDashboardDetails
+
+    End Class
+End Namespace

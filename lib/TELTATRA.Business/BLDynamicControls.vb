@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLDynamicControls
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLGerarRelatorio
+
+    End Class
+End Namespace

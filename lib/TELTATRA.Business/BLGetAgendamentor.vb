@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLGetAgendamentor
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLPEStatus
+
+    End Class
+End Namespace

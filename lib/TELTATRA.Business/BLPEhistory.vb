@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLPEhistory
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLPhotoManagement
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLProjectObjectTree
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLProjectRelatorio
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLProjectRelatorioView
+
+    End Class
+End Namespace

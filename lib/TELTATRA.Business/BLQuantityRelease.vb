@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLQuantityRelease
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLRelatorioInfo
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLReportStatus
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLSubTemplateMapping
+
+    End Class
+End Namespace

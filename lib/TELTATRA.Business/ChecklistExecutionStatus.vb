@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ChecklistExecutionStatus
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class PEsByTechnicoAndComericalFilter
+
+    End Class
+End Namespace

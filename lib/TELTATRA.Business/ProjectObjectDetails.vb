@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ProjectObjectDetails
+
+    End Class
+End Namespace
