@@ -11,7 +11,7 @@ CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIM
 
 CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER,
     ProjectStatus TEXT, ProjectDate DATETIME, GestorCommertialId INTEGER, TechnicoId INTEGER, InformcanoCliente TEXT, InformcanoTecnicos TEXT, Observation TEXT, Mobile TEXT, ProjectSyncStatus INTEGER, NIF TEXT);
-CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME, PEStatusId INTEGER);
 CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER, PIServiceTypeId INTEGER, Carga NUMERIC, IsTemplate INTEGER, CreatedBy INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
@@ -25,7 +25,7 @@ CREATE TABLE CheckListConfiqObser (ID INTEGER PRIMARY KEY, ID_PI_ChecklistConfig
 CREATE TABLE RiskFactor (RiskFactorId INTEGER PRIMARY KEY, Code INTEGER, Description TEXT);
 CREATE TABLE RiskScale (RiskScaleId INTEGER PRIMARY KEY, RiskFactorId INTEGER REFERENCES RiskFactor, ScaleId INTEGER, ScaleValue TEXT);
 CREATE TABLE ChecklistExecution (ID INTEGER PRIMARY KEY, ID_CH_tblAgendamentor INTEGER REFERENCES Schedule, ID_Project INTEGER, ID_ProjectService INTEGER,
-    ID_PI_Checklist INTEGER, StartDate DATETIME, EndDate DATETIME);
+    ID_PI_Checklist INTEGER, StartDate DATETIME, EndDate DATETIME, ReportGenerationDate DATETIME, SpecificationManagement INTEGER DEFAULT 0);
 CREATE TABLE ChecklistExecutionDetails (ID INTEGER PRIMARY KEY, ID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, ID_PI_ChecklistConfiguration INTEGER,
     Scale INTEGER, Observations TEXT, ID_PI_tblMastRiskFactor INTEGER, CorrectiveAction TEXT, ID_PI_FormulaResultsHeader INTEGER, NonConfirmation TEXT, UserID INTEGER,
     Longitude TEXT, Lattitude TEXT);
@@ -189,5 +189,17 @@ CREATE TABLE CriticalCombinationsDetails (ID INTEGER PRIMARY KEY, CriticalCombin
 CREATE TABLE LookupValues (LookupValuesId INTEGER PRIMARY KEY, LookupMasterId INTEGER, Description TEXT);
 
 -- PropertyInspector part 5 (PropertyInspector.4.svc.vb up to line 598)
+CREATE TABLE ProjectRelatorio (ProjectRelatorioId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER DEFAULT 0, ParentId INTEGER DEFAULT 0, RelatorioTemplateId INTEGER DEFAULT 0, RelatorioSubTemplateId INTEGER DEFAULT 0,
+    RelatorioTypeId INTEGER DEFAULT 0, ServiceId INTEGER DEFAULT 0, ReportName TEXT, ProjectRelatorioStatusId INTEGER DEFAULT 0, EmployeeId INTEGER DEFAULT 0, TargetDate DATETIME, ActualDeliveryDate DATETIME);
+CREATE TABLE ReportStatus (ReportStatusId INTEGER PRIMARY KEY, Description TEXT, TypeofReport TEXT, IsActive INTEGER DEFAULT 1);
+CREATE TABLE PhotoManagement (PhotoManagementId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, ServiceId INTEGER, AgendamentorId INTEGER, PhotoName TEXT, Description TEXT);
+CREATE TABLE ChecklistExecutionLoging (ChecklistExecutionLogingId INTEGER PRIMARY KEY, ChecklistExecutionId INTEGER, ChecklistConfigurationId INTEGER, UserId INTEGER, OldValue TEXT, NewValue TEXT, LogDate DATETIME);
 
 -- PropertyInspector part 5 (PropertyInspector.4.svc.vb from line 599)
+CREATE TABLE AgendamentorTimings (AgendamentorTimingsId INTEGER PRIMARY KEY, AgendamentorId INTEGER REFERENCES Schedule, TechnicoId INTEGER, ScheduleDate DATETIME, StartTime DATETIME, EndTime DATETIME, Carga NUMERIC, IsWorking INTEGER DEFAULT 1);
+CREATE TABLE AgendamentorStatus (AgendamentorStatusId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE PEStatus (PEStatusId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE PEhistory (PEhistoryId INTEGER PRIMARY KEY, PEId INTEGER REFERENCES Establishment, PEStatusId INTEGER, Comment TEXT, ChangedDate DATETIME, UserId INTEGER);
+CREATE TABLE DynamicControls (DynamicControlsId INTEGER PRIMARY KEY, ContainerName TEXT, ControlType TEXT, ControlName TEXT, ControlText TEXT, IsSelected INTEGER DEFAULT 1);
+CREATE TABLE Classification (ClassificationId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE SubTemplateMapping (SubTemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, RelatorioSubTemplateId INTEGER, ServiceId INTEGER);

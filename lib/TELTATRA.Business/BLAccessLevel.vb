@@ -36,5 +36,11 @@ Namespace TELTATRA.Business
         Function DeleteAccessLevel(pId As Integer) As Long
             Return DeleteRows(pId)
         End Function
+
+        ''' Appends the client's message, timed, to the day's file in the LogFolder setting.
+        Shared Sub WriteLog(StrMessage As String)
+            Dim folder = Directory.CreateDirectory(BaseBusiness.GetSetting("LogFolder")).FullName
+            File.AppendAllText(Path.Combine(folder, Date.Now.ToString("yyyyMMdd") & ".log"), Date.Now.ToString("s") & " " & StrMessage & Environment.NewLine)
+        End Sub
     End Class
 End Namespace

@@ -21,5 +21,24 @@ Namespace TELTATRA.Business
                 "AND ? IN (0, CASE ? WHEN 1 THEN inspectorId WHEN 2 THEN establishmentId ELSE v.entityId END) AND ? IN (0, productId) AND " & BLScheduleStatistics.OfBranch & " ORDER BY scheduleDate",
                 blnChecklist, blnTechnico, blnAddress, dateFrom, dateTo, pScheduleFilterId, ScheduleFilter, ID_Product, delegationAddressId, delegationAddressId)
         End Function
+
+        ''' The technician's (any, where 0) inspections of the project's object and project service (any, where 0).
+        Private Const OfTechnician = " FROM Schedule s JOIN Establishment USING (establishmentId) WHERE entityId = ? AND establishmentId = ? AND ? IN (0, inspectorId) AND ? IN (0, (SELECT min(p.scheduleId) FROM Schedule p WHERE p.establishmentId = s.establishmentId AND p.checklistId = s.checklistId))"
+
+        ''' Closes the technician's inspection and ends its open executions; returns the inspections closed.
+        Shared Function CloseProjectPI(scheduleId As Integer?, technicoId As Long) As Integer
+            CloseProjectPI = DataHelper.Execute("UPDATE Schedule SET status = 'Completed' WHERE scheduleId = ? AND inspectorId = ? AND status IS NOT 'Completed'", scheduleId, technicoId)
+            If CloseProjectPI > 0 Then DataHelper.Execute("UPDATE ChecklistExecution SET EndDate = ? WHERE ID_CH_tblAgendamentor = ? AND EndDate IS NULL", BaseBusiness.GetCurrentDateTime(), scheduleId)
+        End Function
+
+        ''' Opened: one of those inspections is not completed.
+        Shared Function ProjectIsOpenedForPI(projectId As Integer, projectObjectId As Integer, technicoId As Integer, projectServiceId As Integer) As Boolean
+            Return DataHelper.Scalar("SELECT 1" & OfTechnician & " AND status IS NOT 'Completed'", projectId, projectObjectId, technicoId, projectServiceId) IsNot Nothing
+        End Function
+
+        ''' There are such inspections and all are completed.
+        Shared Function AllServicesCompletedForPI(projectId As Integer, projectObjectId As Integer, technicoId As Integer, projectServiceId As Integer) As Boolean
+            Return Convert.ToInt32(DataHelper.Scalar("SELECT min(status IS 'Completed')" & OfTechnician, projectId, projectObjectId, technicoId, projectServiceId)) = 1
+        End Function
     End Class
 End Namespace

@@ -25,5 +25,14 @@ Namespace TELTATRA.Business
         Function DeleteBookmarkMaster(id As Integer) As Boolean
             Return DataHelper.Execute("DELETE FROM BookMarkMaster WHERE BookMarkId = ?", id) > 0
         End Function
+
+        Function GetAllBookMark_WithDescription(p_Description As String) As List(Of BLBookMarkMaster)
+            Return DataHelper.Query(Of BLBookMarkMaster)("SELECT * FROM BookMarkMaster WHERE Description LIKE ? ORDER BY Description", DataHelper.Contains(p_Description))
+        End Function
+
+        ''' Mapped: a checklist node (a subtemplate's question or observation) uses the bookmark.
+        Function CheckBookmarkMapping(p_BookMarkId As Long) As Boolean
+            Return DataHelper.Scalar("SELECT 1 FROM CheckListConfig JOIN BookMarkMaster b ON BookMark = b.Description WHERE BookMarkId = ?", p_BookMarkId) IsNot Nothing
+        End Function
     End Class
 End Namespace

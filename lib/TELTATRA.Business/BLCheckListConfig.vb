@@ -142,5 +142,27 @@ Namespace TELTATRA.Business
         Function UpdateCheckListFromTemplateChecklist(userId As Integer, checklistId As Long, templateConfigurationIds As List(Of Long)) As Boolean
             Return CopyNodes(Rows(NotCopied, checklistId, checklistId).Where(Function(n) templateConfigurationIds.Contains(n.ID)).ToList(), checklistId) > 0
         End Function
+
+        ''' The nodes below the node.
+        Function GetChildConfiqurationList(serviceConfigurationId As Long) As Nodes
+            Return Rows(Subtree & " AND ID <> ?", serviceConfigurationId, serviceConfigurationId)
+        End Function
+
+        ''' Points the checklist's copied nodes from their template parents to those parents' copies; True when no node's parent is outside the checklist.
+        Function ParentNodeReMappingForNewServiceConfiquraion(pNewserviceConfiqId As Integer) As Boolean
+            DataHelper.Execute("UPDATE CheckListConfig SET ParentId = (SELECT c.ID FROM CheckListConfig c WHERE c.ID_PI_Checklist = CheckListConfig.ID_PI_Checklist AND c.TemplateConfigId = CheckListConfig.ParentId) " &
+                "WHERE ID_PI_Checklist = ? AND ParentId IN (SELECT TemplateConfigId FROM CheckListConfig WHERE ID_PI_Checklist = ? AND TemplateConfigId > 0)", pNewserviceConfiqId, pNewserviceConfiqId)
+            Return DataHelper.Scalar("SELECT 1 FROM CheckListConfig WHERE ID_PI_Checklist = ? AND ParentId <> 0 AND ParentId NOT IN (SELECT ID FROM CheckListConfig WHERE ID_PI_Checklist = ?)", pNewserviceConfiqId, pNewserviceConfiqId) Is Nothing
+        End Function
+
+        ''' The top node above the child (the child where it is at the top); 0 where there is no such node.
+        Function GetInitalParent(childId As Long) As Long
+            Return CLng(If(DataHelper.Scalar("WITH RECURSIVE up(ID, ParentId) AS (SELECT ID, ParentId FROM CheckListConfig WHERE ID = ? UNION SELECT c.ID, c.ParentId FROM CheckListConfig c JOIN up ON c.ID = up.ParentId) SELECT ID FROM up WHERE ifnull(ParentId, 0) = 0", childId), 0))
+        End Function
+
+        ''' Another node of the checklist (not the question or the node edited) has the bookmark.
+        Function CheckListConfigurationBookMarkExistChecking(checkListId As Long, questionId As Long, checkListConfigId As Long, bookmark As String) As Boolean
+            Return DataHelper.Scalar("SELECT 1 FROM CheckListConfig WHERE ID_PI_Checklist = ? AND BookMark = ? AND ID NOT IN (?, ?)", checkListId, bookmark, questionId, checkListConfigId) IsNot Nothing
+        End Function
     End Class
 End Namespace

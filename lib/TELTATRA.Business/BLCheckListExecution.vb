@@ -42,5 +42,43 @@ Namespace TELTATRA.Business
                 DeleteAllExecutions = DataHelper.Execute("DELETE FROM " & tableCondition & " IN (SELECT ID FROM ChecklistExecution WHERE ID_CH_tblAgendamentor = ? AND ? IN (0, ID_ProjectService) AND ? IN (0, ID_Project) AND ? IN (0, ID_PI_Checklist))", scheduleId, projectServiceId, projectId, checklistId)
             Next
         End Function
+
+        Property ReportGenerationDate As Date?
+        Property SpecificationManagement As Boolean
+
+        ''' Joins e's inspection: of the object, by the technician (any, where 0), of the project service (any, where 0).
+        Friend Const OfObject = " JOIN Schedule ON scheduleId = e.ID_CH_tblAgendamentor WHERE establishmentId = ? AND ? IN (0, inspectorId) AND ? IN (0, e.ID_ProjectService)"
+
+        Function GetProjectDetails(ProjectObjectId As Integer, TechnicoId As Integer, Serviceid As Integer) As List(Of BLCheckListExecution)
+            Return DataHelper.Query(Of BLCheckListExecution)("SELECT e.* FROM ChecklistExecution e" & OfObject & " ORDER BY e.ID", ProjectObjectId, TechnicoId, Serviceid)
+        End Function
+
+        ''' Removes the execution with its answers and their images.
+        Function DeleteCheckListExecution(checklistExecutionId As Long) As Boolean
+            DataHelper.Execute("DELETE FROM CheckListExeImages WHERE dbID_PI_ChecklistExecutionDetails IN (SELECT ID FROM ChecklistExecutionDetails WHERE ID_PI_ChecklistExecution = ?)", checklistExecutionId)
+            DataHelper.Execute("DELETE FROM ChecklistExecutionDetails WHERE ID_PI_ChecklistExecution = ?", checklistExecutionId)
+            Return DataHelper.Execute("DELETE FROM ChecklistExecution WHERE ID = ?", checklistExecutionId) > 0
+        End Function
+
+        Private Shared Function OfInspection(column As String, executionId As Long) As Object
+            Return DataHelper.Scalar("SELECT " & column & " FROM Schedule JOIN ChecklistExecution ON ID_CH_tblAgendamentor = scheduleId WHERE ID = ?", executionId)
+        End Function
+
+        Function GetInspectionResult(executionId As Long) As String
+            Return Convert.ToString(OfInspection("InspectionResult", executionId))
+        End Function
+
+        ''' The inspection's date, else the execution's start; Date.MinValue where neither is known.
+        Function GetInspectionDate(executionId As Long) As Date
+            Return CDate(If(OfInspection("coalesce(scheduleDate, StartDate)", executionId), Date.MinValue))
+        End Function
+
+        Function UpdateReportGenerationDate(checklistExecutionId As Long, ReportGenerationDate As Date) As Boolean
+            Return DataHelper.Execute("UPDATE ChecklistExecution SET ReportGenerationDate = ? WHERE ID = ?", ReportGenerationDate, checklistExecutionId) > 0
+        End Function
+
+        Shared Function UpdateSpecificationManagement(checklistExecutionId As Long, specificationValue As Boolean) As String
+            Return If(DataHelper.Execute("UPDATE ChecklistExecution SET SpecificationManagement = ? WHERE ID = ?", specificationValue, checklistExecutionId) > 0, "RecordSavedSuccessfully", "RecordNotFound")
+        End Function
     End Class
 End Namespace

@@ -57,5 +57,34 @@ Namespace TELTATRA.Business
             Dim positive = DataHelper.Scalar("SELECT p.ID FROM ChecklistExecutionDetails d JOIN CheckListConfig a ON a.ID = ID_PI_ChecklistConfiguration JOIN CheckListConfig p USING (ParentId) WHERE d.ID = ? AND NOT a.IsPositive AND p.IsPositive", executionDetailsId)
             Return DataHelper.Execute("UPDATE ChecklistExecutionDetails SET ID_PI_ChecklistConfiguration = ?, NonConfirmation = NULL, UserID = ? WHERE ID = ? AND ? NOT NULL", positive, technicianId, executionDetailsId, positive)
         End Function
+
+        Property Question As String
+        Property Answer As String
+        Property SatisfiedCount As Integer
+        Property NotSatisfiedCount As Integer
+
+        Shared Function GetProjectDetailsForCheckListExecutionDetails(ProjectObjectId As Integer, TechnicoId As Integer, Serviceid As Integer) As List(Of BLCheckListExecutionDetails)
+            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.* FROM ChecklistExecutionDetails d JOIN ChecklistExecution e ON e.ID = d.ID_PI_ChecklistExecution" & BLCheckListExecution.OfObject & " ORDER BY d.ID", ProjectObjectId, TechnicoId, Serviceid)
+        End Function
+
+        ''' Per scale and risk factor: the answers that satisfy the requirement (positive) and those that do not.
+        Function CalculateRiskFactor_ScaleWise(executionId As Long, projectServiceId As Long) As List(Of BLCheckListExecutionDetails)
+            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.Scale, d.ID_PI_tblMastRiskFactor, r.Description AS RiskFactor, sum(a.IsPositive) AS SatisfiedCount, sum(NOT a.IsPositive) AS NotSatisfiedCount FROM ChecklistExecutionDetails d " &
+                "JOIN ChecklistExecution e ON e.ID = d.ID_PI_ChecklistExecution JOIN CheckListConfig a ON a.ID = d.ID_PI_ChecklistConfiguration LEFT JOIN RiskFactor r ON r.RiskFactorId = d.ID_PI_tblMastRiskFactor " &
+                "WHERE e.ID = ? AND ? IN (0, e.ID_ProjectService) GROUP BY d.Scale, d.ID_PI_tblMastRiskFactor ORDER BY d.Scale", executionId, projectServiceId)
+        End Function
+
+        ''' Per checklist of the project's object (any object, where 0): its inspections, those executed and those completed.
+        Function GetChecklistExecutionCounts(projectId As Long, projectObjectId As Long) As List(Of ChecklistExecutionStatus)
+            Return DataHelper.Query(Of ChecklistExecutionStatus)("SELECT s.checklistId, checklistName, count(DISTINCT scheduleId) AS InspectionCount, count(DISTINCT e.ID_CH_tblAgendamentor) AS ExecutedCount, count(DISTINCT CASE s.status WHEN 'Completed' THEN scheduleId END) AS CompletedCount " &
+                "FROM Schedule s JOIN Establishment o USING (establishmentId) LEFT JOIN Checklist c ON c.checklistId = s.checklistId LEFT JOIN ChecklistExecution e ON e.ID_CH_tblAgendamentor = scheduleId " &
+                "WHERE o.entityId = ? AND ? IN (0, establishmentId) GROUP BY s.checklistId ORDER BY checklistName", projectId, projectObjectId)
+        End Function
+
+        ''' The execution's answers with their questions, in the checklist's order; the summary report only the negative ones.
+        Function GetCheckListExecutionReportProcessData(executionId As Long, detailReport As Boolean) As List(Of BLCheckListExecutionDetails)
+            Return DataHelper.Query(Of BLCheckListExecutionDetails)("SELECT d.*, a.Description AS Answer, q.Description AS Question FROM ChecklistExecutionDetails d JOIN CheckListConfig a ON a.ID = d.ID_PI_ChecklistConfiguration " &
+                "LEFT JOIN CheckListConfig q ON q.ID = a.ParentId WHERE d.ID_PI_ChecklistExecution = ? AND (? OR NOT a.IsPositive) ORDER BY q.SortOrder, a.SortOrder, d.ID", executionId, detailReport)
+        End Function
     End Class
 End Namespace

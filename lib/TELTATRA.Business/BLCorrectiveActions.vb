@@ -39,5 +39,9 @@ Namespace TELTATRA.Business
         Function GetCorrectiveActionsByPIServiceTypeId(intPIServiceTypeId As Long) As List(Of BLCorrectiveActions)
             Return Rows("PIServiceTypesId = ?", intPIServiceTypeId)
         End Function
+
+        Function GetCorrectiveActions(CorrectiveActionsId As Long) As List(Of BLCorrectiveActions)
+            Return ById(CorrectiveActionsId)
+        End Function
     End Class
 End Namespace

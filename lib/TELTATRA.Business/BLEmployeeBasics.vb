@@ -175,5 +175,10 @@ Namespace TELTATRA.Business
         Function UpdateERPUserNameAndPassword(employee As BLEmployeeBasics) As Long
             Return DataHelper.Execute("UPDATE Users SET ERPUserName = ?, ERPPassword = ? WHERE UserId = ?", employee.ERPUserName, employee.ERPPassword, employee.UserId)
         End Function
+
+        ''' The technicians of the inspections of the project's object (any object, where 0).
+        Function GetEmployeeInProjectService(pProjectId As Integer, pProjectObjectId As Integer) As List(Of BLEmployeeBasics)
+            Return Rows("UserId IN (SELECT inspectorId FROM Schedule JOIN Establishment USING (establishmentId) WHERE entityId = ? AND ? IN (0, establishmentId))", pProjectId, pProjectObjectId)
+        End Function
     End Class
 End Namespace

@@ -41,5 +41,9 @@ Namespace TELTATRA.Business
         Shared Function IDExistInCheckListConfiquration(p_ObserID As Long) As Boolean
             Return DataHelper.Scalar("SELECT 1 FROM CheckListConfig WHERE ObservationId = ?", p_ObserID) IsNot Nothing
         End Function
+
+        Shared Function GetObservationsConfiq() As List(Of BLObservation)
+            Return Rows("1 ORDER BY Description")
+        End Function
     End Class
 End Namespace

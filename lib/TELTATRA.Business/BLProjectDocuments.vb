@@ -60,6 +60,10 @@ Namespace TELTATRA.Business
         Function DeleteProjectdocuments(id As Long) As Boolean
             Return DataHelper.Execute("DELETE FROM ProjectDocuments WHERE ProjectDocumentsId = ?", id) > 0
         End Function
+
+        Shared Function GetProjectObjectDocumentsForReport(pProjectObjectId As Integer) As List(Of BLProjectDocuments)
+            Return Rows("ProjectDocumentsId IN (SELECT ProjectDocumentsId FROM ProjectObjectDocuments WHERE ProjectObjectId = ?)", pProjectObjectId)
+        End Function
     End Class
 
     Public Class BLProjectObjectDocuments

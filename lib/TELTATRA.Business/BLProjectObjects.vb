@@ -25,5 +25,10 @@ Namespace TELTATRA.Business
         Shared Function GetProjectObjectsFilter(pProjectId As Integer, pTechnicoId As Integer) As List(Of BLProjectObjects)
             Return Find("establishmentId" & Inspected, pProjectId, pTechnicoId)
         End Function
+
+        ''' The object's report of the report type the object is given; 0 where none.
+        Shared Function GetMaintRelatorioId(ProjectObjectid As Integer) As Integer
+            Return CInt(If(DataHelper.Scalar("SELECT min(ProjectRelatorioId) FROM ProjectRelatorio r JOIN Establishment o ON establishmentId = ProjectObjectId WHERE ProjectObjectId = ? AND r.RelatorioTypeId = o.relatorioTypeId", ProjectObjectid), 0))
+        End Function
     End Class
 End Namespace

@@ -35,5 +35,15 @@ Namespace TELTATRA.Business
         Function CheckReportTemplateDependencyRecords(templateId As Integer) As Boolean
             Return DataHelper.Scalar("SELECT count(*) FROM RelatorioTemplateUsers WHERE RelatorioTemplateId = ?", templateId) > 0
         End Function
+
+        ''' Templates for all checklists or one of the project's services.
+        Shared Function GetAllProjectRelatorioTemplates(ProjectId As Integer) As List(Of BLRelatorioTemplate)
+            Return Rows("ChecklistId = 0 OR ChecklistId IN (SELECT ServiceId FROM ProjectServices JOIN Establishment ON establishmentId = ProjectObjectId WHERE entityId = ?) ORDER BY Description", ProjectId)
+        End Function
+
+        ''' The object's services (checklists) that get a report.
+        Shared Function GetProjectServices(ProjectId As Integer, ProjectObjectId As Integer) As List(Of BLServiceTypes)
+            Return DataHelper.Query(Of BLServiceTypes)("SELECT c.* FROM ProjectServices JOIN Establishment ON establishmentId = ProjectObjectId JOIN Checklist c ON checklistId = ServiceId WHERE entityId = ? AND ProjectObjectId = ? AND IsRelatorio = 1 ORDER BY checklistName", ProjectId, ProjectObjectId)
+        End Function
     End Class
 End Namespace

@@ -18,5 +18,9 @@ Namespace TELTATRA.Business
         Shared Function DeleteZona(zoneid As Integer, AgendaMendorid As Integer) As Integer
             Return DataHelper.Execute("DELETE FROM Zona WHERE ZonaId = ? AND AgendamentorId = ?", zoneid, AgendaMendorid)
         End Function
+
+        Shared Function GetAllZona() As List(Of BLZona)
+            Return Rows("1 ORDER BY ZonaName")
+        End Function
     End Class
 End Namespace

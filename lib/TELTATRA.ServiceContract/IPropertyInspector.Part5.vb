@@ -103,7 +103,7 @@ Namespace TELTATRA.ServiceContract
         Function GetProjectObjectDocumentsForReport(pProjectObjectId As Integer) As List(Of TELTATRA.Business.BLProjectDocuments)
         <OperationContract()>
         Function CheckSubReportStatus(pRelatorioId As Integer) As Boolean
-        <OperationContract()>
+        <OperationContract(), ServiceKnownType(GetType(List(Of Integer))), KnownTypesBehavior>
         Function GetProjectServiceIds(pProjectIds As List(Of Integer)) As Object
         <OperationContract()>
         Function UpdateReportActualdeleveryDate(pRelatorioId As Integer, pActualdeleveryDate As Date) As Boolean

@@ -1,0 +1,10 @@
+Namespace TELTATRA.Business
+    ''' The certificate of an inspection (its execution's Schedule row).
+    Public Class BLCertificates
+        ''' type 1: printed, 2: mailed; stamps that date on the execution's inspection.
+        Function UpdatePrintOrMailSentDate(executionId As Long, loginUserId As Integer, type As Short) As Boolean
+            Return DataHelper.Execute("UPDATE Schedule SET LastPrintedDate = CASE ? WHEN 1 THEN ? ELSE LastPrintedDate END, LastMailedDate = CASE ? WHEN 2 THEN ? ELSE LastMailedDate END " &
+                "WHERE scheduleId = (SELECT ID_CH_tblAgendamentor FROM ChecklistExecution WHERE ID = ?) AND ? IN (1, 2)", type, BaseBusiness.GetCurrentDateTime(), type, BaseBusiness.GetCurrentDateTime(), executionId, type) > 0
+        End Function
+    End Class
+End Namespace
