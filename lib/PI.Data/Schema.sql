@@ -12,7 +12,7 @@ CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIM
 CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER,
     ProjectStatus TEXT, ProjectDate DATETIME, GestorCommertialId INTEGER, TechnicoId INTEGER, InformcanoCliente TEXT, InformcanoTecnicos TEXT, Observation TEXT, Mobile TEXT, ProjectSyncStatus INTEGER, NIF TEXT,
     ID_PI_BPMDefinition INTEGER, ReportMailSentDate DATETIME, ReportMailSentBy INTEGER);
-CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME, objectTypeId INTEGER);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME, objectTypeId INTEGER, PEStatusId INTEGER);
 CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER, PIServiceTypeId INTEGER, Carga NUMERIC, IsTemplate INTEGER, CreatedBy INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
@@ -27,7 +27,7 @@ CREATE TABLE CheckListConfiqObser (ID INTEGER PRIMARY KEY, ID_PI_ChecklistConfig
 CREATE TABLE RiskFactor (RiskFactorId INTEGER PRIMARY KEY, Code INTEGER, Description TEXT);
 CREATE TABLE RiskScale (RiskScaleId INTEGER PRIMARY KEY, RiskFactorId INTEGER REFERENCES RiskFactor, ScaleId INTEGER, ScaleValue TEXT);
 CREATE TABLE ChecklistExecution (ID INTEGER PRIMARY KEY, ID_CH_tblAgendamentor INTEGER REFERENCES Schedule, ID_Project INTEGER, ID_ProjectService INTEGER,
-    ID_PI_Checklist INTEGER, StartDate DATETIME, EndDate DATETIME);
+    ID_PI_Checklist INTEGER, StartDate DATETIME, EndDate DATETIME, ReportGenerationDate DATETIME, SpecificationManagement INTEGER DEFAULT 0);
 CREATE TABLE ChecklistExecutionDetails (ID INTEGER PRIMARY KEY, ID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, ID_PI_ChecklistConfiguration INTEGER,
     Scale INTEGER, Observations TEXT, ID_PI_tblMastRiskFactor INTEGER, CorrectiveAction TEXT, ID_PI_FormulaResultsHeader INTEGER, NonConfirmation TEXT, UserID INTEGER,
     Longitude TEXT, Lattitude TEXT);
@@ -219,7 +219,6 @@ CREATE TABLE InspectionCompleteSettings (InspectionCompleteSettingsId INTEGER PR
 CREATE TABLE DocumentHeader (DocumentHeaderId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, DocumentType TEXT, DocumentNumber TEXT, PrintCount INTEGER DEFAULT 0, LastPrintedDate DATETIME);
 
 -- ProInspectorJson part 1 (ProInspectorJSON.10.svc.vb)
-CREATE TABLE Setup (SetupId INTEGER PRIMARY KEY, dbClientID_CH_TblClientBasic INTEGER);
 CREATE TABLE ICarIntegration (ICarIntegrationId INTEGER PRIMARY KEY, ClientId INTEGER UNIQUE, SearchProcess INTEGER DEFAULT 0, ModifyClientAccess INTEGER DEFAULT 0, UploadDocument INTEGER DEFAULT 0, SearchClientAccess INTEGER DEFAULT 0, SearchAsseteAccess INTEGER DEFAULT 0);
 CREATE TABLE CascadingDropdown (ID INTEGER PRIMARY KEY, CascadingMasterID INTEGER, ParentID INTEGER DEFAULT 0, Description TEXT);
 CREATE TABLE PIObjectAttributes (PIObjectAttributesId INTEGER PRIMARY KEY, ObjectId INTEGER UNIQUE REFERENCES Establishment, BrandId INTEGER, ModelId INTEGER, LicensePlate TEXT, UpdatedBy INTEGER);
@@ -254,12 +253,10 @@ CREATE TABLE RelatorioTemplateVersion (RelatorioTemplateVersionId INTEGER PRIMAR
 CREATE TABLE RelatorioSubTemplate (RelatorioSubTemplateId INTEGER PRIMARY KEY, Description TEXT, RelatorioTypeId INTEGER, ServiceId INTEGER DEFAULT 0, Document TEXT);
 CREATE TABLE RelatorioSubTemplateVersion (RelatorioSubTemplateVersionId INTEGER PRIMARY KEY, RelatorioSubTemplateId INTEGER, Document TEXT);
 CREATE TABLE TemplateMapping (TemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, BookMark TEXT, ViewName TEXT, ColumnName TEXT);
-CREATE TABLE ProjectRelatorio (ProjectRelatorioId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, RelatorioTemplateId INTEGER, ReportName TEXT);
 CREATE TABLE MastTemplateMerge (MastTemplateMergeId INTEGER PRIMARY KEY, Description TEXT, CreatedBy INTEGER);
 CREATE TABLE MastTemplateMergeDetail (MastTemplateMergeDetailId INTEGER PRIMARY KEY, MastTemplateMergeId INTEGER, RelatorioTemplateId INTEGER, SortOrder INTEGER);
 CREATE TABLE ProjectServiceExecution (ProjectServiceExecutionId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, ProjectServiceId INTEGER, AgendamentorId INTEGER, TechnicoId INTEGER, ElementId INTEGER,
     ZonaId INTEGER, Type TEXT, GrauAnomalia TEXT, Analises TEXT, Observacoes TEXT, MedidaCorrectivas TEXT, Photos TEXT, Attachment TEXT);
-CREATE TABLE PhotoManagement (PhotoManagementId INTEGER PRIMARY KEY, ProjectServiceExecutionId INTEGER, AgendamentorId INTEGER, ProjectServiceId INTEGER, ElementId INTEGER, ZonaId INTEGER, PhotoAttachement TEXT);
 CREATE TABLE InternalMessaging (InternalMessagingId INTEGER PRIMARY KEY, SenderId INTEGER, ClientId INTEGER, ProjectId INTEGER, Subject TEXT, Message TEXT, SentDate DATETIME, IsSenderDelete INTEGER DEFAULT 0);
 CREATE TABLE InternalMessagingGroupMembers (InternalMessagingGroupMembersId INTEGER PRIMARY KEY, InternalMessagingId INTEGER, EmployeeId INTEGER, IsMessageRead INTEGER DEFAULT 0, IsReceiverDelete INTEGER DEFAULT 0, Status TEXT);
 CREATE TABLE Setup (SetupId INTEGER PRIMARY KEY, dbClientID_CH_TblClientBasic INTEGER, CompanyName TEXT);
@@ -289,3 +286,19 @@ CREATE TABLE ListsFilter (ListsFilterId INTEGER PRIMARY KEY, ClientId INTEGER, V
 CREATE TABLE ListsFilterDetails (ListsFilterDetailsId INTEGER PRIMARY KEY, ListsFilterId INTEGER REFERENCES ListsFilter, ColumnName TEXT, Value TEXT);
 CREATE TABLE Translation (Id INTEGER PRIMARY KEY, ClientId INTEGER DEFAULT 0, VerticalId INTEGER, LanguageId INTEGER, IsMobile INTEGER DEFAULT 0, DeviceType TEXT, ResourceKey TEXT, ResourceValue TEXT);
 CREATE TABLE ImportTranslation (ImportTranslationId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, Description TEXT, UploadType INTEGER, FileName TEXT, CreatedBy INTEGER, ImportDate DATETIME);
+
+-- PropertyInspector part 5 (PropertyInspector.4.svc.vb up to line 598)
+CREATE TABLE ProjectRelatorio (ProjectRelatorioId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER DEFAULT 0, ParentId INTEGER DEFAULT 0, RelatorioTemplateId INTEGER DEFAULT 0, RelatorioSubTemplateId INTEGER DEFAULT 0,
+    RelatorioTypeId INTEGER DEFAULT 0, ServiceId INTEGER DEFAULT 0, ReportName TEXT, ProjectRelatorioStatusId INTEGER DEFAULT 0, EmployeeId INTEGER DEFAULT 0, TargetDate DATETIME, ActualDeliveryDate DATETIME);
+CREATE TABLE ReportStatus (ReportStatusId INTEGER PRIMARY KEY, Description TEXT, TypeofReport TEXT, IsActive INTEGER DEFAULT 1);
+CREATE TABLE PhotoManagement (PhotoManagementId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, ServiceId INTEGER, AgendamentorId INTEGER, PhotoName TEXT, Description TEXT, ProjectServiceExecutionId INTEGER, ProjectServiceId INTEGER, ElementId INTEGER, ZonaId INTEGER, PhotoAttachement TEXT);
+CREATE TABLE ChecklistExecutionLoging (ChecklistExecutionLogingId INTEGER PRIMARY KEY, ChecklistExecutionId INTEGER, ChecklistConfigurationId INTEGER, UserId INTEGER, OldValue TEXT, NewValue TEXT, LogDate DATETIME);
+
+-- PropertyInspector part 5 (PropertyInspector.4.svc.vb from line 599)
+CREATE TABLE AgendamentorTimings (AgendamentorTimingsId INTEGER PRIMARY KEY, AgendamentorId INTEGER REFERENCES Schedule, TechnicoId INTEGER, ScheduleDate DATETIME, StartTime DATETIME, EndTime DATETIME, Carga NUMERIC, IsWorking INTEGER DEFAULT 1);
+CREATE TABLE AgendamentorStatus (AgendamentorStatusId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE PEStatus (PEStatusId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE PEhistory (PEhistoryId INTEGER PRIMARY KEY, PEId INTEGER REFERENCES Establishment, PEStatusId INTEGER, Comment TEXT, ChangedDate DATETIME, UserId INTEGER);
+CREATE TABLE DynamicControls (DynamicControlsId INTEGER PRIMARY KEY, ContainerName TEXT, ControlType TEXT, ControlName TEXT, ControlText TEXT, IsSelected INTEGER DEFAULT 1);
+CREATE TABLE Classification (ClassificationId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE SubTemplateMapping (SubTemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, RelatorioSubTemplateId INTEGER, ServiceId INTEGER);

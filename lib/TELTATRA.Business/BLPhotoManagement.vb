@@ -1,4 +1,5 @@
 Namespace TELTATRA.Business
+    ''' A photo taken for a project object and service (checklist) in an inspection.
     Public Class BLPhotoManagement
         Inherits ConfigRecord(Of BLPhotoManagement)
         Property PhotoManagementId As Long
@@ -8,6 +9,11 @@ Namespace TELTATRA.Business
         Property ElementId As Long
         Property ZonaId As Long
         Property PhotoAttachement As String
+        Property ProjectId As Long
+        Property ProjectObjectId As Long
+        Property ServiceId As Long
+        Property PhotoName As String
+        Property Description As String
 
         ''' Execution, inspection, project service, element and zona, each where not 0.
         Friend Const Place = "? IN (0, ProjectServiceExecutionId) AND ? IN (0, AgendamentorId) AND ? IN (0, ProjectServiceId) AND ? IN (0, ElementId) AND ? IN (0, ZonaId)"
@@ -26,6 +32,24 @@ Namespace TELTATRA.Business
 
         Shared Function InsertPhotoNamesWeb(pPhotoManagement As List(Of BLPhotoManagement)) As Integer
             Return pPhotoManagement.Sum(Function(photo) InsertUnless(photo, "PhotoAttachement = ? AND " & Place, photo.PhotoAttachement, photo.ProjectServiceExecutionId, photo.AgendamentorId, photo.ProjectServiceId, photo.ElementId, photo.ZonaId))
+        End Function
+
+        Private Shared Shadows Function Rows(where As String, ParamArray values As Object()) As List(Of BLPhotoManagement)
+            Return DataHelper.Query(Of BLPhotoManagement)("SELECT * FROM PhotoManagement WHERE " & where & " ORDER BY ProjectObjectId, ServiceId, PhotoManagementId", values)
+        End Function
+
+        ''' ProjectObjectId 0: the whole project's.
+        Shared Function GetPhotosForRelatorio(ProjectId As Integer, ProjectObjectId As Integer) As List(Of BLPhotoManagement)
+            Return Rows("ProjectId = ? AND ? IN (0, ProjectObjectId)", ProjectId, ProjectObjectId)
+        End Function
+
+        ''' The object's photos of the services mapped to the subtemplate.
+        Shared Function GetPhotosForRelatorioService(ProjectId As Integer, ProjectObjectId As Integer, SubTemplateId As Integer) As List(Of BLPhotoManagement)
+            Return Rows("ProjectId = ? AND ProjectObjectId = ? AND ServiceId IN (SELECT ServiceId FROM SubTemplateMapping WHERE RelatorioSubTemplateId = ?)", ProjectId, ProjectObjectId, SubTemplateId)
+        End Function
+
+        Shared Function GetPhotosForRelatorioServiceAncWise(ProjectId As Integer, objectId As List(Of Integer), serviceId As List(Of Integer)) As List(Of BLPhotoManagement)
+            Return Rows("ProjectId = ? AND ProjectObjectId IN (SELECT value FROM json_each(?)) AND ServiceId IN (SELECT value FROM json_each(?))", ProjectId, BLEmployeeBasics.Ids(objectId), BLEmployeeBasics.Ids(serviceId))
         End Function
     End Class
 End Namespace

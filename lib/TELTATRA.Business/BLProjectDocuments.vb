@@ -86,6 +86,10 @@ Namespace TELTATRA.Business
             DataHelper.Execute("DELETE FROM ProjectObjectDocuments WHERE ProjectDocumentsId IN (SELECT ProjectDocumentsId FROM ProjectDocuments WHERE ? IN (ProjectDocumentsId, ParentId))", projectDocumentId)
             Return DeleteWhere("? IN (ProjectDocumentsId, ParentId)", projectDocumentId)
         End Function
+
+        Shared Function GetProjectObjectDocumentsForReport(pProjectObjectId As Integer) As List(Of BLProjectDocuments)
+            Return Rows("ProjectDocumentsId IN (SELECT ProjectDocumentsId FROM ProjectObjectDocuments WHERE ProjectObjectId = ?)", pProjectObjectId)
+        End Function
     End Class
 
     Public Class BLProjectObjectDocuments

@@ -53,5 +53,10 @@ Namespace TELTATRA.Business
         Shared Function GetTechnicoWiseGO(projectId As Integer, technicoId As Integer) As List(Of BLProjectObjects)
             Return Find("establishmentId IN (SELECT parentId FROM Establishment WHERE establishmentId" & Inspected & ")", projectId, technicoId)
         End Function
+
+        ''' The object's report of the report type the object is given; 0 where none.
+        Shared Function GetMaintRelatorioId(ProjectObjectid As Integer) As Integer
+            Return CInt(If(DataHelper.Scalar("SELECT min(ProjectRelatorioId) FROM ProjectRelatorio r JOIN Establishment o ON establishmentId = ProjectObjectId WHERE ProjectObjectId = ? AND r.RelatorioTypeId = o.relatorioTypeId", ProjectObjectid), 0))
+        End Function
     End Class
 End Namespace

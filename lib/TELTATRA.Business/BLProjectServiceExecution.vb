@@ -57,5 +57,11 @@ Namespace TELTATRA.Business
         Shared Function UpdatePhotoServices(pEntityPhotos As BLProjectServiceExecution) As Long
             Return DataHelper.Execute("UPDATE ProjectServiceExecution SET Photos = ? WHERE ProjectServiceExecutionId = ?", pEntityPhotos.Photos, pEntityPhotos.ProjectServiceExecutionId)
         End Function
+
+        ''' The end of the last execution completed on the project (ProjectObjectId 0: any object), as yyyy-MM-dd; "" where none.
+        Shared Function GetLastServiceCompletionDate(ProjectID As Integer, ProjectObjectId As Integer) As String
+            Dim lastEndDate = DataHelper.Scalar("SELECT max(EndDate) FROM ChecklistExecution JOIN Schedule ON scheduleId = ID_CH_tblAgendamentor JOIN Establishment USING (establishmentId) WHERE entityId = ? AND ? IN (0, establishmentId)", ProjectID, ProjectObjectId)
+            Return If(lastEndDate Is Nothing, "", CDate(lastEndDate).ToString("yyyy-MM-dd"))
+        End Function
     End Class
 End Namespace
