@@ -12,7 +12,7 @@ Public Class ProInspectorJson2Tests
         DataHelper.Execute("UPDATE Users SET Email = 'admin@x.pt'; INSERT INTO Entity (clientId, entityName, email) VALUES (1, 'Acme', 'acme@x.pt');
             INSERT INTO Establishment (entityId, establishmentName) VALUES (1, 'Shop'); INSERT INTO Checklist VALUES (1, 1, 'Gas', 0, 1, 0, 0, 1);
             INSERT INTO CheckListConfig (ID_PI_Checklist, Description) VALUES (1, 'Valve'), (1, 'Pipe'), (1, 'Vent'); INSERT INTO CriticalCombinationsDetails (ChecklistConfigId) VALUES (2);
-            INSERT INTO Schedule (clientId, establishmentId, checklistId, inspectorId, scheduleCode, createdBy) VALUES (1, 1, 1, 1, 'INS-1', 1); INSERT INTO ChecklistExecution VALUES (1, 1, 0, 0, 1, NULL, NULL);
+            INSERT INTO Schedule (clientId, establishmentId, checklistId, inspectorId, scheduleCode, createdBy) VALUES (1, 1, 1, 1, 'INS-1', 1); INSERT INTO ChecklistExecution (ID, ID_CH_tblAgendamentor, ID_PI_Checklist) VALUES (1, 1, 1);
             INSERT INTO ChecklistExecutionDetails (ID_PI_ChecklistExecution, ID_PI_ChecklistConfiguration, NonConfirmation) VALUES (1, 1, NULL), (1, 2, 'Leak')")
     End Sub
 

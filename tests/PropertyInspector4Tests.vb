@@ -64,7 +64,7 @@ Public Class PropertyInspector4Tests
 
     <Fact>
     Sub MappingsAndReports()
-        DataHelper.Execute("INSERT INTO RelatorioTemplate (RelatorioTemplateId, IsCustom) VALUES (4, 1), (5, 0); INSERT INTO ProjectRelatorio VALUES (1, 1, 2, 4, 'A'), (2, 1, 2, 5, 'B')")
+        DataHelper.Execute("INSERT INTO RelatorioTemplate (RelatorioTemplateId, IsCustom) VALUES (4, 1), (5, 0); INSERT INTO ProjectRelatorio (ProjectRelatorioId, ProjectId, ProjectObjectId, RelatorioTemplateId, ReportName) VALUES (1, 1, 2, 4, 'A'), (2, 1, 2, 5, 'B')")
         Run(Sub(service)
             Dim mapping = {New BLTemplateMapping With {.RelatorioTemplateId = 4, .BookMark = "Name", .ColumnName = "Name"}}.ToList()
             Dim details As New List(Of BLMastTemplateMergeDetail)

@@ -12,9 +12,9 @@ Public Class PropertyInspector5Tests
             INSERT INTO ChecklistExecution (ID, ID_CH_tblAgendamentor, ID_ProjectService, ID_PI_Checklist) VALUES (6, 5, 5, 3); INSERT INTO ChecklistExecutionDetails (ID, ID_PI_ChecklistExecution, ID_PI_ChecklistConfiguration, Scale) VALUES (20, 6, 12, 2), (21, 6, 11, 2);
             INSERT INTO CheckListConfig (ID, ID_PI_Checklist, ParentId, Description, BookMark, IsPositive, TemplateConfigId) VALUES (10, 3, 0, 'Q', 'B', 0, 0), (11, 3, 10, 'Yes', '', 1, 0), (12, 3, 10, 'No', '', 0, 0), (30, 4, 0, '', '', 0, 10), (31, 4, 10, '', '', 0, 11);
             INSERT INTO BookMarkMaster VALUES (1, 'B', 1), (2, 'Valve', 1); INSERT INTO Observation VALUES (1, 0, 'Rust'); INSERT INTO CheckListExeCmpHistory VALUES (1, 6, ''); INSERT INTO CorrectiveActions VALUES (1, 0, 0, 0, 'Fix');
-            INSERT INTO ReportStatus VALUES (1, 'Approved', 'C', 1), (2, 'Old', 'C', 0); INSERT INTO ProjectServices VALUES (1, 2, 3, 1);
-            INSERT INTO RelatorioTemplate VALUES (8, 'T', 0, 3, 0), (9, 'X', 0, 9, 0), (10, 'U', 0, 3, 0); INSERT INTO SubTemplateMapping VALUES (1, 8, 10, 3), (2, 8, 10, 4);
-            INSERT INTO PhotoManagement VALUES (1, 1, 2, 3, 0, 'a', ''), (2, 1, 2, 5, 0, 'b', ''); INSERT INTO ProjectDocuments (ProjectDocumentsId, DocumentName) VALUES (1, 'Plan');
+            INSERT INTO ReportStatus VALUES (1, 'Approved', 'C', 1), (2, 'Old', 'C', 0); INSERT INTO ProjectServices (ProjectServicesId, ProjectObjectId, ServiceId, IsRelatorio) VALUES (1, 2, 3, 1);
+            INSERT INTO RelatorioTemplate (RelatorioTemplateId, Description, ProductId, ChecklistId, IsCustom) VALUES (8, 'T', 0, 3, 0), (9, 'X', 0, 9, 0), (10, 'U', 0, 3, 0); INSERT INTO SubTemplateMapping VALUES (1, 8, 10, 3), (2, 8, 10, 4);
+            INSERT INTO PhotoManagement (PhotoManagementId, ProjectId, ProjectObjectId, ServiceId, AgendamentorId, PhotoName, Description) VALUES (1, 1, 2, 3, 0, 'a', ''), (2, 1, 2, 5, 0, 'b', ''); INSERT INTO ProjectDocuments (ProjectDocumentsId, DocumentName) VALUES (1, 'Plan');
             INSERT INTO ProjectObjectDocuments VALUES (1, 1, 2)")
         harness.Call(Of IPropertyInspector, Object)(Function(service) test.DynamicInvoke(service))
     End Sub
