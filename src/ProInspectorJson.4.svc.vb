@@ -485,7 +485,7 @@ Partial Public Class ProInspectorJson
 
             If BaseBusiness.IsEnabledModule(objBL.GetClientIdbyExecutionDetailId(pExecutionDetailsId), BaseBusiness.Modules.TaskManager) Then
                 Dim objBLtaskManager As New TaskManager
-                objBLtaskManager.LoginToken = Nothing
+                objBLtaskManager.LoginToken = LoginToken
                 objBLtaskManager.DeleteTaskManager(0, pExecutionDetailsId)
             End If
 

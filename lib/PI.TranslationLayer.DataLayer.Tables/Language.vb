@@ -1,0 +1,5 @@
+Namespace PI.TranslationLayer.DataLayer.Tables
+    Public Class Language
+
+    End Class
+End Namespace

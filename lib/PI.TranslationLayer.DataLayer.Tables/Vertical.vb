@@ -1,0 +1,5 @@
+Namespace PI.TranslationLayer.DataLayer.Tables
+    Public Class Vertical
+
+    End Class
+End Namespace

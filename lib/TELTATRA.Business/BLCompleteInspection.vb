@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLCompleteInspection
+
+    End Class
+End Namespace

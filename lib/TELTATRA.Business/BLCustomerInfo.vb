@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLCustomerInfo
+
+    End Class
+End Namespace

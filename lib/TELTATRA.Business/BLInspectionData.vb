@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInspectionData
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInspectionInfo
+
+    End Class
+End Namespace

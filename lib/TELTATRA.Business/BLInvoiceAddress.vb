@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInvoiceAddress
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLSimpleExecution
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class DefaultAnswers
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class FormulaResultHeader
+
+    End Class
+End Namespace

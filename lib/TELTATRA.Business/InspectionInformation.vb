@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class InspectionInformation
+
+    End Class
+End Namespace

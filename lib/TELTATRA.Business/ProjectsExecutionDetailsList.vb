@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ProjectsExecutionDetailsList
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class UserEquipmentsData
+
+    End Class
+End Namespace
