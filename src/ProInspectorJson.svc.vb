@@ -39,7 +39,7 @@ Partial Public Class ProInspectorJson
                     Return Nothing
                 End If
             End If
-            Dim bLVersionManagement = New BLVersionManagement()
+            Dim bLVersionManagement = New Business.BLVersionManagement()
             bLVersionManagement.ValidateVersion(appVersion, "")
 
             objValidEmployeeList = objEmployee.GetValidEmployeeDetail(uname, password, 0)

@@ -4,7 +4,7 @@ CREATE TABLE Vertical (verticalId INTEGER PRIMARY KEY, verticalName TEXT NOT NUL
 CREATE TABLE Language (languageId INTEGER PRIMARY KEY, languageName TEXT NOT NULL, CultureInfo TEXT NOT NULL, PICode TEXT, ERPCode TEXT, INTCode TEXT);
 CREATE TABLE Users (UserId INTEGER PRIMARY KEY, UserName TEXT NOT NULL UNIQUE, Password TEXT NOT NULL, clientId INTEGER, verticalId INTEGER, languageId INTEGER, IsAdmin INTEGER NOT NULL DEFAULT 0, Email TEXT,
     EmployeeCode TEXT, EmployeeName TEXT, DesignationId INTEGER, Sex TEXT, SignatureImage TEXT, IsTecnico INTEGER DEFAULT 0, IsExternal INTEGER DEFAULT 0, PermissionId INTEGER,
-    PackageCode TEXT, InvoiceSeries TEXT, UpdatedBy INTEGER, ERPUserName TEXT, ERPPassword TEXT);
+    PackageCode TEXT, InvoiceSeries TEXT, UpdatedBy INTEGER, ERPUserName TEXT, ERPPassword TEXT, NotificationDeviceId TEXT);
 CREATE TABLE ServiceToken (Token TEXT PRIMARY KEY, UserName TEXT, IpAddress TEXT, CreatedDate DATETIME, UpdatedDate DATETIME);
 CREATE TABLE PILanguage (CultureInfo TEXT, ResourceKey TEXT, ResourceValue TEXT, PRIMARY KEY (CultureInfo, ResourceKey));
 CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIME, deviceType INTEGER, action TEXT, description TEXT);
@@ -12,7 +12,7 @@ CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIM
 CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER,
     ProjectStatus TEXT, ProjectDate DATETIME, GestorCommertialId INTEGER, TechnicoId INTEGER, InformcanoCliente TEXT, InformcanoTecnicos TEXT, Observation TEXT, Mobile TEXT, ProjectSyncStatus INTEGER, NIF TEXT,
     ID_PI_BPMDefinition INTEGER, ReportMailSentDate DATETIME, ReportMailSentBy INTEGER);
-CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME, objectTypeId INTEGER, PEStatusId INTEGER);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME, objectTypeId INTEGER, PEStatusId INTEGER, source TEXT);
 CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER, PIServiceTypeId INTEGER, Carga NUMERIC, IsTemplate INTEGER, CreatedBy INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
@@ -30,7 +30,8 @@ CREATE TABLE ChecklistExecution (ID INTEGER PRIMARY KEY, ID_CH_tblAgendamentor I
     ID_PI_Checklist INTEGER, StartDate DATETIME, EndDate DATETIME, ReportGenerationDate DATETIME, SpecificationManagement INTEGER DEFAULT 0);
 CREATE TABLE ChecklistExecutionDetails (ID INTEGER PRIMARY KEY, ID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, ID_PI_ChecklistConfiguration INTEGER,
     Scale INTEGER, Observations TEXT, ID_PI_tblMastRiskFactor INTEGER, CorrectiveAction TEXT, ID_PI_FormulaResultsHeader INTEGER, NonConfirmation TEXT, UserID INTEGER,
-    Longitude TEXT, Lattitude TEXT);
+    Longitude TEXT, Lattitude TEXT, RepeatQuestionId TEXT, RepeatOrder INTEGER, RepeatLevelId TEXT, RepeatLevelOrder INTEGER, IsDisagree INTEGER DEFAULT 0, NumericStepper INTEGER DEFAULT 0, AlternateText TEXT, ID_InternalTable INTEGER,
+    FreeText TEXT, ID_PI_ObjectSubCategory INTEGER, ID_RepeatQuestionsGroup INTEGER, ID_CascadingDropDownValues TEXT, ID_PI_InspectionAssets INTEGER, IsOnline INTEGER DEFAULT 0);
 CREATE TABLE CheckListExeImages (dbID INTEGER PRIMARY KEY, dbID_PI_ChecklistExecutionDetails INTEGER REFERENCES ChecklistExecutionDetails, dbImageName TEXT,
     dbObservationText TEXT, dbLongitude TEXT, dbLattitude TEXT, dbImageReferenceNo INTEGER, dbDocumentName TEXT, dbUploadDocumentTo TEXT, dbIsResponseImage INTEGER DEFAULT 0, dbObserId_PI_TblMastObservation INTEGER, dbRowNumber INTEGER);
 
@@ -304,5 +305,12 @@ CREATE TABLE Classification (ClassificationId INTEGER PRIMARY KEY, Description T
 CREATE TABLE SubTemplateMapping (SubTemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, RelatorioSubTemplateId INTEGER, ServiceId INTEGER);
 
 -- ProInspectorJson part 2 (ProInspectorJson.svc.vb)
+CREATE TABLE LoginLog (LoginLogId INTEGER PRIMARY KEY, UserName TEXT, UserId INTEGER, ClientBrowser TEXT, IpAddress TEXT, LoginDate DATETIME);
+CREATE TABLE FormulaResultHeader (FormulaResultHeaderId INTEGER PRIMARY KEY, ID_PI_FormulaHeader INTEGER, ResultValue NUMERIC);
+CREATE TABLE ExecDocumentPresent (ExecDocumentPresentId INTEGER PRIMARY KEY, ExecutionDetailsId INTEGER REFERENCES ChecklistExecutionDetails, DocumentsId INTEGER REFERENCES Documents, UserId INTEGER, CreatedDate DATETIME);
+CREATE TABLE ExecReportTemplate (ExecReportTemplateId INTEGER PRIMARY KEY, ExecutionDetailsId INTEGER REFERENCES ChecklistExecutionDetails, ReportTemplateId INTEGER REFERENCES ReportTemplate, UserId INTEGER, CreatedDate DATETIME);
 
 -- ProInspectorJson part 2 (ProInspectorJson.3.svc.vb)
+CREATE TABLE ExecutionRecommendation (ExecutionRecommendationId INTEGER PRIMARY KEY, dbID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, dbID_PI_tblCorrectiveActions INTEGER REFERENCES CorrectiveActions, dbCreatorUserId INTEGER, dbCreatedDate DATETIME);
+CREATE TABLE CompleteInspection (CompleteInspectionId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, TechnicianId INTEGER, TransactionId INTEGER, EntityId INTEGER, InvoiceAddressId INTEGER, TransactionCode TEXT, TransactionDesc TEXT,
+    Price NUMERIC, VatPercent NUMERIC, PriceWithVat NUMERIC, PaymentMethodId INTEGER, PaymentMethodReference TEXT, DeviceUDID TEXT, IsOnlineInvoice INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoicePath TEXT, ReportPath TEXT, PublishedDate DATETIME);
