@@ -302,3 +302,7 @@ CREATE TABLE PEhistory (PEhistoryId INTEGER PRIMARY KEY, PEId INTEGER REFERENCES
 CREATE TABLE DynamicControls (DynamicControlsId INTEGER PRIMARY KEY, ContainerName TEXT, ControlType TEXT, ControlName TEXT, ControlText TEXT, IsSelected INTEGER DEFAULT 1);
 CREATE TABLE Classification (ClassificationId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE SubTemplateMapping (SubTemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, RelatorioSubTemplateId INTEGER, ServiceId INTEGER);
+
+-- PropertyInspector part 7 (PropertyInspector.6.svc.vb)
+
+-- PropertyInspector part 7 (PropertyInspector.18.svc.vb)

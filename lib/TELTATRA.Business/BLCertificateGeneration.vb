@@ -1,5 +1,9 @@
 Namespace TELTATRA.Business
     Public Class BLCertificateGeneration
+        Public Enum EntityTypes
+            [Object]
+        End Enum
+
         Property ScheduleId As Long
         Property ScheduleCode As String
         Property ScheduleDate As Date?

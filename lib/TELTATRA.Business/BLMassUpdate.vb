@@ -21,6 +21,10 @@ Namespace TELTATRA.Business
 
     Public Class BLProjectsList
         Inherits BLMassUpdate
+        Public Enum InspectionStatus
+            ToBeNamed
+        End Enum
+
         Property scheduleCode As String
         Property establishmentName As String
         Property technician As String

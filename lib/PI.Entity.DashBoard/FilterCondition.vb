@@ -1,0 +1,5 @@
+Namespace PI.Entity.DashBoard
+    Public Class FilterCondition
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class CorrectiveActions
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class CorrectiveActionsGroup
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class FileProcessing
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class HomologAverageData
+
+    End Class
+End Namespace

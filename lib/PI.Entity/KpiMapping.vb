@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class KpiMapping
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class LookUpMaster
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class LookUpValues
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class NegativeResponseDetails
+
+    End Class
+End Namespace

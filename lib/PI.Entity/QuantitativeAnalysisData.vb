@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class QuantitativeAnalysisData
+
+    End Class
+End Namespace

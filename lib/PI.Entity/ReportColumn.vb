@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ReportColumn
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ResponseType
+
+    End Class
+End Namespace

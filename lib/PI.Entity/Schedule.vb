@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Schedule
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Store
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class UserGroup
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class VersionManagement
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLChecklistStatisticalReport
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLCreateMultipleObjects
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInspectionReports
+
+    End Class
+End Namespace

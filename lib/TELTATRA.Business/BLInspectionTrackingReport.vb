@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInspectionTrackingReport
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLPIDepartment
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLSalesmanReport
+
+    End Class
+End Namespace

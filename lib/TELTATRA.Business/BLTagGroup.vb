@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLTagGroup
+
+    End Class
+End Namespace

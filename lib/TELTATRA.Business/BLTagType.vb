@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLTagType
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class LVEntity
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class LVReportPercentage
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class LookupDataList
+
+    End Class
+End Namespace
