@@ -18,7 +18,7 @@ CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, vertica
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
     requestTypeId INTEGER, startTime DATETIME, endTime DATETIME, price NUMERIC, vatPercent NUMERIC, parentScheduleId INTEGER,
     reInspectionComment TEXT, CertificateStatus TEXT, InspectionResult TEXT, ApprovedDate DATETIME, LastMailedDate DATETIME, LastPrintedDate DATETIME, PaperOrEmail TEXT, IsAllowToShareCertificate INTEGER, cancelReason TEXT, cancelledBy INTEGER, cancelledDate DATETIME, priceWithVat NUMERIC, IsDownloaded INTEGER DEFAULT 0, DownloadedBy INTEGER, invoiceObjectId INTEGER,
-    Observation TEXT, Lifecycle INTEGER, ClosedDate DATETIME, StatusID INTEGER, PinColorCode TEXT, LockedBy INTEGER, LastSentDate DATETIME, SupplierNo TEXT, UpdatedBy INTEGER);
+    Observation TEXT, Lifecycle INTEGER, ClosedDate DATETIME, StatusID INTEGER, PinColorCode TEXT, LockedBy INTEGER, LastSentDate DATETIME, SupplierNo TEXT, UpdatedBy INTEGER, ScheduleImportLogId INTEGER);
 
 CREATE TABLE CheckListConfig (ID INTEGER PRIMARY KEY, ID_PI_Checklist INTEGER, ParentId INTEGER, Description TEXT, SortOrder INTEGER,
     BookMark TEXT, ID_PI_FormulaHeader INTEGER, IsPositive INTEGER DEFAULT 0, IsNumeric INTEGER DEFAULT 0, IsDefault INTEGER DEFAULT 0,
@@ -304,5 +304,25 @@ CREATE TABLE Classification (ClassificationId INTEGER PRIMARY KEY, Description T
 CREATE TABLE SubTemplateMapping (SubTemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, RelatorioSubTemplateId INTEGER, ServiceId INTEGER);
 
 -- PropertyInspector part 7 (PropertyInspector.6.svc.vb)
+CREATE TABLE PIDepartment (PIDepartmentId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE Certificates (CertificatesId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, UserId INTEGER, Action TEXT, ActionDate DATETIME);
+CREATE TABLE ReopenHistory (ReopenHistoryId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, UserId INTEGER, ReopenDate DATETIME);
+ALTER TABLE Contacts ADD COLUMN dbIsMainContact INTEGER DEFAULT 0;
+ALTER TABLE ChecklistManagement ADD COLUMN RequestTypeId INTEGER DEFAULT 0;
+ALTER TABLE ChecklistManagement ADD COLUMN NaturezaId INTEGER DEFAULT 0;
+ALTER TABLE ChecklistManagement ADD COLUMN NewInspeccao INTEGER DEFAULT 0;
+ALTER TABLE ChecklistManagement ADD COLUMN Reinspeccao INTEGER DEFAULT 0;
+ALTER TABLE DocumentsList ADD COLUMN DocumentId GUID;
 
 -- PropertyInspector part 7 (PropertyInspector.18.svc.vb)
+CREATE TABLE FileType (FileTypeId INTEGER PRIMARY KEY, Description TEXT, Headers TEXT);
+CREATE TABLE KpiMapping (KpiMappingId INTEGER PRIMARY KEY, KpiId INTEGER, KpiName TEXT, FileTypeId INTEGER REFERENCES FileType);
+CREATE TABLE ReportColumn (ReportColumnId INTEGER PRIMARY KEY, KpiId INTEGER, LanguageId INTEGER, ColumnName TEXT, DisplayColumnName TEXT, ColumnOrder INTEGER, IsFilter INTEGER DEFAULT 0, IsAggregator INTEGER DEFAULT 0, IsSummarize INTEGER DEFAULT 0);
+CREATE TABLE Store (StoreId INTEGER PRIMARY KEY, FileTypeId INTEGER REFERENCES FileType, StoreName TEXT, ImportName TEXT);
+CREATE TABLE FileProcessing (FileProcessingId INTEGER PRIMARY KEY, KpiId INTEGER, KpiName TEXT, TypeOfProcess TEXT, FileName TEXT, Status TEXT, ProcessedDate DATETIME);
+CREATE TABLE UserGroup (ID INTEGER PRIMARY KEY, BusinessVerticalId INTEGER, Description TEXT);
+CREATE TABLE CorrectiveActionsGroup (CorrectiveActionsGroupId INTEGER PRIMARY KEY, GroupType TEXT, Description TEXT);
+CREATE TABLE LookupMaster (LookupMasterId INTEGER PRIMARY KEY, ClientId INTEGER, Description TEXT);
+CREATE TABLE ResponseType (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
+CREATE TABLE TagGroup (TagGroupId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE TagType (TagTypeId INTEGER PRIMARY KEY, Description TEXT);

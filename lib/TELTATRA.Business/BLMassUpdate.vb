@@ -22,7 +22,9 @@ Namespace TELTATRA.Business
     Public Class BLProjectsList
         Inherits BLMassUpdate
         Public Enum InspectionStatus
-            ToBeNamed
+            All = 0
+            Reopened = 2
+            Closed = 3
         End Enum
 
         Property scheduleCode As String

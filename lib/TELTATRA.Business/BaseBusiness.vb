@@ -20,11 +20,12 @@ Namespace TELTATRA.Business
         End Function
 
         ''' Sends the mail as system.net/mailSettings say: Mono's SmtpClient does not read their delivery method and pickup folder itself.
-        Public Shared Sub SendMail(mailTo As String, subject As String, body As String, Optional mailFrom As String = Nothing, Optional mailCC As String = Nothing)
+        Public Shared Sub SendMail(mailTo As String, subject As String, body As String, Optional mailFrom As String = Nothing, Optional mailCC As String = Nothing, Optional attachmentPath As String = Nothing)
             Dim config = CType(ConfigurationManager.GetSection("system.net/mailSettings/smtp"), SmtpSection)
             Using client As New SmtpClient() With {.DeliveryMethod = config.DeliveryMethod, .PickupDirectoryLocation = config.SpecifiedPickupDirectory.PickupDirectoryLocation},
                   message As New MailMessage(If(String.IsNullOrEmpty(mailFrom), config.From, mailFrom), mailTo, subject, body)
                 If Not String.IsNullOrEmpty(mailCC) Then message.CC.Add(mailCC)
+                If attachmentPath IsNot Nothing Then message.Attachments.Add(New Attachment(New MemoryStream(File.ReadAllBytes(attachmentPath)), Path.GetFileName(attachmentPath)))
                 client.Send(message)
             End Using
         End Sub
