@@ -72,7 +72,7 @@ Public Class PropertyInspectorReportTests
     <Fact>
     Sub SchedulingAndReInspection()
         Inspections()
-        DataHelper.Execute("INSERT INTO ChecklistManagement VALUES (1, 5, 9)")
+        DataHelper.Execute("INSERT INTO ChecklistManagement (ChecklistManagementId, ProductId, ChecklistId) VALUES (1, 5, 9)")
         Run(Sub(s)
             Dim i = s.GetAgendamentorAppointmentInfo(2, 1, F, U, False, True, True, 0, 0)
             Assert.Equal({"3", "tech", "Main St", Nothing}, {i.Count & "", i(0).TechnicoName, i(0).Address, i(0).ChecklistName})

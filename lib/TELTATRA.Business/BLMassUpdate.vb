@@ -21,6 +21,12 @@ Namespace TELTATRA.Business
 
     Public Class BLProjectsList
         Inherits BLMassUpdate
+        Public Enum InspectionStatus
+            All = 0
+            Reopened = 2
+            Closed = 3
+        End Enum
+
         Property scheduleCode As String
         Property establishmentName As String
         Property technician As String
