@@ -8,10 +8,11 @@ Namespace TELTATRA.Business
             Return UpdateStatus(pAgendamentorId, pStatusId)
         End Function
 
-        ''' updateType 1: an inspection's status; 2: an object's (PE) status, kept in its history. The client's rows only (0: any).
+        ''' updateType names what pId is: 1 an inspection (its StatusID), 2 an object (its PE status, kept in its history), else a project (its ProjectStatus); of the client (0: any). False where none changed.
         Function UpdateStatusInformation(pId As Long, pStatusId As Integer, updateType As Integer, clientId As Integer) As Boolean
-            If DataHelper.Execute("UPDATE " & If(updateType = 1, "Schedule SET StatusID = ? WHERE ? = 1 AND scheduleId", "Establishment SET PEStatusId = ? WHERE ? = 2 AND establishmentId") & " = ? AND ? IN (0, clientId)", pStatusId, updateType, pId, clientId) = 0 Then Return False
-            Return updateType = 1 OrElse DataHelper.Execute("INSERT INTO PEhistory (PEId, PEStatusId, ChangedDate) VALUES (?, ?, ?)", pId, pStatusId, BaseBusiness.GetCurrentDateTime()) > 0
+            Dim tableColumnKey = If(updateType = 1, "Schedule SET StatusID = ? WHERE scheduleId", If(updateType = 2, "Establishment SET PEStatusId = ? WHERE establishmentId", "Entity SET ProjectStatus = ? WHERE entityId"))
+            If DataHelper.Execute("UPDATE " & tableColumnKey & " = ? AND ? IN (0, clientId)", pStatusId, pId, clientId) = 0 Then Return False
+            Return updateType <> 2 OrElse DataHelper.Execute("INSERT INTO PEhistory (PEId, PEStatusId, ChangedDate) VALUES (?, ?, ?)", pId, pStatusId, BaseBusiness.GetCurrentDateTime()) > 0
         End Function
 
         ''' Reopens the client's (0: any) closed project, or cancelled one where cancelledProject; with idAgendamentor, that closed inspection of its object (0: any) too.
