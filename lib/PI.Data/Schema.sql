@@ -302,3 +302,9 @@ CREATE TABLE PEhistory (PEhistoryId INTEGER PRIMARY KEY, PEId INTEGER REFERENCES
 CREATE TABLE DynamicControls (DynamicControlsId INTEGER PRIMARY KEY, ContainerName TEXT, ControlType TEXT, ControlName TEXT, ControlText TEXT, IsSelected INTEGER DEFAULT 1);
 CREATE TABLE Classification (ClassificationId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE SubTemplateMapping (SubTemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, RelatorioSubTemplateId INTEGER, ServiceId INTEGER);
+
+-- PropertyInspector part 6 (PropertyInspector.5.svc.vb up to line 445)
+
+-- PropertyInspector part 6 (PropertyInspector.5.svc.vb from line 446)
+
+-- PropertyInspector part 6 (PropertyInspector.15.svc.vb)

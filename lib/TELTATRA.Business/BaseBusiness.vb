@@ -5,6 +5,10 @@ Imports System.Net.Mail
 Namespace TELTATRA.Business
     Public Class BaseBusiness
         ''' The product modules a client can have enabled (table Modules, key ModulesId).
+        Public Enum ProductType
+            ToBeNamed
+        End Enum
+
         Public Enum Modules
             TaskManager = 1
             TaskManagement = 2

@@ -1,0 +1,5 @@
+Namespace PI.Data
+    Public Class ReportFormat
+
+    End Class
+End Namespace

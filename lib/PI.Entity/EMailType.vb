@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EMailType
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EnterpriseDetails
+
+    End Class
+End Namespace

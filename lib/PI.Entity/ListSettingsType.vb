@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ListSettingsType
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ObjectClusterLog
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ProjectDefaultValues
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ReportConfiguration
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class RiskScale
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business.CHReports
+    Public Class BLEntityWithContact
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business.CHReports
+    Public Class BLPEReport
+
+    End Class
+End Namespace

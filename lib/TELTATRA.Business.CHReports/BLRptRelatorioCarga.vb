@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business.CHReports
+    Public Class BLRptRelatorioCarga
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business.CHReports
+    Public Class BLRptServiceAllocation
+
+    End Class
+End Namespace

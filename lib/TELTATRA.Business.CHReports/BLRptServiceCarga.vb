@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business.CHReports
+    Public Class BLRptServiceCarga
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business.CHReports
+    Public Class ReportSchedule
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLBookmarkConfigurationMapping
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLCorrectiveActionsGroup
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLDocumentManagement
+
+    End Class
+End Namespace

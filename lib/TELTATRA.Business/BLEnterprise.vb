@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLEnterprise
+
+    End Class
+End Namespace

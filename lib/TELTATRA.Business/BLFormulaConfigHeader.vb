@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLFormulaConfigHeader
+
+    End Class
+End Namespace

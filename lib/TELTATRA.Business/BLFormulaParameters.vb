@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLFormulaParameters
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLFormulaResults
+
+    End Class
+End Namespace

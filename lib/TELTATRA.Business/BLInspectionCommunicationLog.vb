@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInspectionCommunicationLog
+
+    End Class
+End Namespace

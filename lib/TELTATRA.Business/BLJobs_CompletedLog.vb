@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLJobs_CompletedLog
+
+    End Class
+End Namespace

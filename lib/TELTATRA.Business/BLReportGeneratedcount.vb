@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLReportGeneratedcount
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLReportsInProduction
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLShlokReportService
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLStaticContent
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLStatusHistory
+
+    End Class
+End Namespace

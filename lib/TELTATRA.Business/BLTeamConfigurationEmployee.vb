@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLTeamConfigurationEmployee
+
+    End Class
+End Namespace

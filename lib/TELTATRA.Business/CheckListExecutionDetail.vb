@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class CheckListExecutionDetail
+
+    End Class
+End Namespace

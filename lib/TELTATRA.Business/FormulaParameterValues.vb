@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class FormulaParameterValues
+
+    End Class
+End Namespace

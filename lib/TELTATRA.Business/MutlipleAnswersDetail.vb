@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class MutlipleAnswersDetail
+
+    End Class
+End Namespace

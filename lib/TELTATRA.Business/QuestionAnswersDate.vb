@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class QuestionAnswersDate
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class QuestionAnswersReferenceNumber
+
+    End Class
+End Namespace

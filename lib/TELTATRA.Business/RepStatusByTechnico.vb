@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class RepStatusByTechnico
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class RepStatusByTechnicoAndComerical
+
+    End Class
+End Namespace

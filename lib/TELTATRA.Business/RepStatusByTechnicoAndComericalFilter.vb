@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class RepStatusByTechnicoAndComericalFilter
+
+    End Class
+End Namespace

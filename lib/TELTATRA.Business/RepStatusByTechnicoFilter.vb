@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class RepStatusByTechnicoFilter
+
+    End Class
+End Namespace
