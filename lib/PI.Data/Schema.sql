@@ -11,8 +11,8 @@ CREATE TABLE Logging (logId INTEGER PRIMARY KEY, userId INTEGER, logDate DATETIM
 
 CREATE TABLE Entity (entityId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityCode TEXT, entityName TEXT, address TEXT, email TEXT, createdBy INTEGER, entityTypeId INTEGER, naturezaId INTEGER,
     ProjectStatus TEXT, ProjectDate DATETIME, GestorCommertialId INTEGER, TechnicoId INTEGER, InformcanoCliente TEXT, InformcanoTecnicos TEXT, Observation TEXT, Mobile TEXT, ProjectSyncStatus INTEGER, NIF TEXT,
-    ID_PI_BPMDefinition INTEGER, ReportMailSentDate DATETIME, ReportMailSentBy INTEGER);
-CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME, objectTypeId INTEGER, PEStatusId INTEGER);
+    ID_PI_BPMDefinition INTEGER, ReportMailSentDate DATETIME, ReportMailSentBy INTEGER, ExternalUserId INTEGER);
+CREATE TABLE Establishment (establishmentId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, entityId INTEGER REFERENCES Entity, establishmentCode TEXT, establishmentName TEXT, address TEXT, createdBy INTEGER, countyId INTEGER, naturezaId INTEGER, parentId INTEGER, typologiaId INTEGER, idade TEXT, area TEXT, relatorioTypeId INTEGER, postalCode TEXT, email TEXT, validityDate DATETIME, nextDate DATETIME, objectTypeId INTEGER, PEStatusId INTEGER, ExternalUserId INTEGER);
 CREATE TABLE Checklist (checklistId INTEGER PRIMARY KEY, clientId INTEGER, checklistName TEXT, TemplateChecklistId INTEGER, PIServiceTypeId INTEGER, Carga NUMERIC, IsTemplate INTEGER, CreatedBy INTEGER);
 CREATE TABLE Schedule (scheduleId INTEGER PRIMARY KEY, clientId INTEGER, verticalId INTEGER, establishmentId INTEGER REFERENCES Establishment, checklistId INTEGER,
     inspectorId INTEGER, scheduleCode TEXT, scheduleDate DATETIME, status TEXT, createdBy INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoiceAmount NUMERIC, productId INTEGER,
@@ -304,7 +304,34 @@ CREATE TABLE Classification (ClassificationId INTEGER PRIMARY KEY, Description T
 CREATE TABLE SubTemplateMapping (SubTemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, RelatorioSubTemplateId INTEGER, ServiceId INTEGER);
 
 -- PropertyInspector part 6 (PropertyInspector.5.svc.vb up to line 445)
+CREATE TABLE ReportInProgress (ReportInProgressId INTEGER PRIMARY KEY, ReportType TEXT, ReportId INTEGER UNIQUE, StartedDate DATETIME);
+CREATE TABLE GerarRelatorio (GerarRelatorioId INTEGER PRIMARY KEY, ReportNumber TEXT, CheckListExecutionId INTEGER, AgendamentorId INTEGER, ProjectId INTEGER, ProjectObjectId INTEGER, ChecklistId INTEGER,
+    ParentId INTEGER DEFAULT 0, Description TEXT, ReportDate DATETIME);
+CREATE TABLE ShlokReportService (ShlokReportServiceId INTEGER PRIMARY KEY, GerarRelatorioId INTEGER, ProjectServiceId INTEGER);
+CREATE TABLE StaticContent (StaticContentId INTEGER PRIMARY KEY, RptGenId INTEGER, Description TEXT, Content TEXT, SortOrder INTEGER);
+CREATE TABLE StatusHistory (StatusHistoryId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, ProjectServiceId INTEGER, AgendamentorId INTEGER, TechnicoId INTEGER, Status TEXT, ChangedDate DATETIME);
+CREATE TABLE CorrectiveActionsGroup (CorrectiveActionsGroupId INTEGER PRIMARY KEY, PIServiceTypesId INTEGER, TechnicianId INTEGER, Description TEXT);
+CREATE TABLE BookmarkConfigurationMapping (BookmarkConfigurationMappingId INTEGER PRIMARY KEY, BookMarkId INTEGER, CheckListConfigId INTEGER);
 
 -- PropertyInspector part 6 (PropertyInspector.5.svc.vb from line 446)
+CREATE TABLE UserEnterprise (UserEnterpriseId INTEGER PRIMARY KEY, UserId INTEGER, ClientId INTEGER, VerticalId INTEGER);
+CREATE TABLE DocumentManagement (DocumentManagementId INTEGER PRIMARY KEY, DocumentId GUID UNIQUE, CheckListConfigID INTEGER, DocumentName TEXT, DocumentPath TEXT, CreatedDate DATETIME);
+CREATE TABLE FormulaConfigHeader (FormulaHeaderId INTEGER PRIMARY KEY, ClientId INTEGER, Id_businessverticals INTEGER, Description TEXT, FormulaPreview TEXT, ModifiedBy INTEGER);
+CREATE TABLE FormulaResults (FormulaResultsHeaderID INTEGER PRIMARY KEY, FormulaHeaderId INTEGER, ResultValue NUMERIC, UserId INTEGER, CreatedDate DATETIME);
+CREATE TABLE FormulaResultsDetails (FormulaResultsDetailsId INTEGER PRIMARY KEY, FormulaResultsHeaderID INTEGER, FormulaConfigDetailsId INTEGER, Value NUMERIC);
+CREATE TABLE TeamConfigurationEmployee (TeamConfigurationEmployeeId INTEGER PRIMARY KEY, LeadId INTEGER, EmployeeId INTEGER);
 
 -- PropertyInspector part 6 (PropertyInspector.15.svc.vb)
+CREATE TABLE Jobs_Completed (Jobs_CompletedId INTEGER PRIMARY KEY, ScheduleName TEXT, JobStartTime DATETIME, JobEndTime DATETIME, IsDownloaded INTEGER DEFAULT 0, DownloadedDate DATETIME);
+CREATE TABLE Jobs_CompletedLog (Jobs_CompletedLogId INTEGER PRIMARY KEY, JobCompletedId INTEGER REFERENCES Jobs_Completed, ScheduleId INTEGER, ErrorMessage TEXT, LogDate DATETIME);
+CREATE TABLE InspectionCommunicationLog (InspectionCommunicationLogId INTEGER PRIMARY KEY, JobCompletedId INTEGER REFERENCES Jobs_Completed, ScheduleId INTEGER, MailTo TEXT, ErrorMessage TEXT, LogDate DATETIME);
+CREATE TABLE BrandModel (BrandModelId INTEGER PRIMARY KEY, AttributeType INTEGER, Code TEXT, Description TEXT, UpdatedBy INTEGER);
+CREATE TABLE ClientRiskScale (ID INTEGER PRIMARY KEY, ClientID INTEGER, Description TEXT, ScaleValue INTEGER, Color TEXT);
+CREATE TABLE ListSettings (ID INTEGER PRIMARY KEY, ClientID INTEGER, ListCode TEXT, ColumnName TEXT, Description TEXT, SortOrder INTEGER, IsVisible INTEGER DEFAULT 1);
+CREATE TABLE ObjectClusterLog (ID INTEGER PRIMARY KEY, ClientID INTEGER, VerticalID INTEGER, EstablishmentID INTEGER REFERENCES Establishment, ClusterID INTEGER, Description TEXT, AchievedPoints NUMERIC, LogDate DATETIME, Active INTEGER DEFAULT 1);
+CREATE TABLE UserEstablishment (UserEstablishmentId INTEGER PRIMARY KEY, ClientId INTEGER, UserId INTEGER REFERENCES Users, EstablishmentId INTEGER REFERENCES Establishment, AccessStatus INTEGER DEFAULT 1, UNIQUE (UserId, EstablishmentId));
+CREATE TABLE ReportFormat (ReportFormatId INTEGER PRIMARY KEY, Description TEXT, FileExtension TEXT);
+CREATE TABLE ReportConfiguration (ID INTEGER PRIMARY KEY, ClientID INTEGER, Description TEXT, ProductID INTEGER, ChecklistID INTEGER, ReportFormatId INTEGER REFERENCES ReportFormat, IsDefault INTEGER DEFAULT 0);
+CREATE TABLE MailType (MailTypeId INTEGER PRIMARY KEY, ParentId INTEGER DEFAULT 0, Code TEXT, Description TEXT);
+CREATE TABLE PI_EmailTemplates (Id INTEGER PRIMARY KEY, ClientID INTEGER, LanguageCode TEXT, MailType INTEGER REFERENCES MailType, Description TEXT, Product INTEGER, UserGroup INTEGER, Checklist INTEGER,
+    Subject TEXT, NotificationType TEXT, MailMessage TEXT, IsFileAttachment INTEGER DEFAULT 0, IsStatic INTEGER DEFAULT 0);

@@ -6,6 +6,7 @@ Namespace PI.Logging
             Website = 3
             USERCONTROL = 4
             ServiceApp = 5
+            WebApp = 6
         End Enum
 
         Public Shared Sub InsertLogging(userId As Long, logDate As DateTime, deviceType As DeviceType, action As String, description As String)

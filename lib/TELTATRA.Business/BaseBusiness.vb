@@ -6,7 +6,8 @@ Namespace TELTATRA.Business
     Public Class BaseBusiness
         ''' The product modules a client can have enabled (table Modules, key ModulesId).
         Public Enum ProductType
-            ToBeNamed
+            Inspection = 1
+            Audit = 2
         End Enum
 
         Public Enum Modules

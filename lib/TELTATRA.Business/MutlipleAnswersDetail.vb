@@ -1,5 +1,5 @@
 Namespace TELTATRA.Business
     Public Class MutlipleAnswersDetail
-
+        Inherits QuestionAnswersReferenceNumber
     End Class
 End Namespace
