@@ -7,6 +7,7 @@ Namespace PI.Logging
             USERCONTROL = 4
             ServiceApp = 5
             Pc = 6
+            WebApp = 7
         End Enum
 
         Public Shared Sub InsertLogging(userId As Long, logDate As DateTime, deviceType As DeviceType, action As String, description As String)

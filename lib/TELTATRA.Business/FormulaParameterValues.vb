@@ -1,6 +1,7 @@
 Namespace TELTATRA.Business
-    ''' The value the app holds for the answer to a question a formula term takes.
+    ''' The value given for a dynamic term (FormulaConfigDetailsId) of a formula, or for the question (QuestionId) a term takes.
     Public Class FormulaParameterValues
+        Property FormulaConfigDetailsId As Long
         Property QuestionId As Long
         Property Value As Decimal
     End Class
