@@ -18,7 +18,7 @@ Namespace TELTATRA.Business
         End Function
 
         Private Shared Function TermValue(term As BLFormulaConfigDetails, formulaParameterValues As List(Of FormulaParameterValues), scheduleId As Integer) As Decimal
-            Dim given = formulaParameterValues.LastOrDefault(Function(parameterValue) parameterValue.FormulaConfigDetailsId = term.FormulaConfigDetailsId OrElse (parameterValue.QuestionId <> 0 AndAlso parameterValue.QuestionId = term.ChecklistConfigId))
+            Dim given = formulaParameterValues.LastOrDefault(Function(parameterValue) parameterValue.FormulaConfigDetailsId = term.FormulaConfigDetailsId OrElse (parameterValue.QuestionId <> 0 AndAlso parameterValue.QuestionId = term.ChecklistConfigId.GetValueOrDefault()))
             If given IsNot Nothing Then Return given.Value
             Return Convert.ToDecimal(If(DataHelper.Scalar("SELECT Scale FROM ChecklistExecutionDetails d JOIN ChecklistExecution e ON e.ID = d.ID_PI_ChecklistExecution WHERE ID_CH_tblAgendamentor = ? AND ID_PI_ChecklistConfiguration = ?", scheduleId, term.ChecklistConfigId), 0))
         End Function
