@@ -338,3 +338,9 @@ CREATE TABLE LookupMaster (LookupMasterId INTEGER PRIMARY KEY, ClientId INTEGER,
 CREATE TABLE ResponseType (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
 CREATE TABLE TagGroup (TagGroupId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE TagType (TagTypeId INTEGER PRIMARY KEY, Description TEXT);
+
+-- PropertyInspector part 8 (PropertyInspector.7.svc.vb)
+
+-- PropertyInspector part 8 (PropertyInspector.8.svc.vb)
+
+-- PropertyInspector part 8 (PropertyInspector.9.svc.vb)

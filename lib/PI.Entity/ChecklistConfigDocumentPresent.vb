@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ChecklistConfigDocumentPresent
+
+    End Class
+End Namespace

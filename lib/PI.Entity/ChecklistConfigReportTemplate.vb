@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ChecklistConfigReportTemplate
+
+    End Class
+End Namespace

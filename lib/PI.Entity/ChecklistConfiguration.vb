@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ChecklistConfiguration
+
+    End Class
+End Namespace

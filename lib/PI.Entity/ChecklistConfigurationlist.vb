@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ChecklistConfigurationlist
+
+    End Class
+End Namespace

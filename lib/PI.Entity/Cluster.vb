@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Cluster
+
+    End Class
+End Namespace

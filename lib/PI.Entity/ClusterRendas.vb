@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ClusterRendas
+
+    End Class
+End Namespace

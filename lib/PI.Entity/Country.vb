@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Country
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class DocumentPresent
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class GasType
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Location
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Natureza
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ObjectCategory
+
+    End Class
+End Namespace

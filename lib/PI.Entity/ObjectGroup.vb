@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ObjectGroup
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ObjectGroupAttributes
+
+    End Class
+End Namespace

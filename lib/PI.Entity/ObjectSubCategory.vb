@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ObjectSubCategory
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Region
+
+    End Class
+End Namespace

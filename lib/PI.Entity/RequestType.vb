@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class RequestType
+
+    End Class
+End Namespace

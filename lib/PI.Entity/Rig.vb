@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Rig
+
+    End Class
+End Namespace

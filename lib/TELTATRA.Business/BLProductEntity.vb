@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLProductEntity
+
+    End Class
+End Namespace

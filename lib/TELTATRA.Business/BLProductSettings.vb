@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLProductSettings
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class RepeatQuestionsGroup
+
+    End Class
+End Namespace
