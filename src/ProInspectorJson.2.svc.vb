@@ -444,9 +444,9 @@ Partial Public Class ProInspectorJson
     ''' </summary>
     ''' <returns>returns list of BLContacts object</returns>
     ''' <remarks></remarks>
-    Public Function GetContact() As List(Of BLContacts) Implements IProInspectorJson.GetContact
+    Public Function GetContact() As List(Of CH.Business.BLContacts) Implements IProInspectorJson.GetContact
         If (IsValidateUserWithToken()) Then
-            Dim objBlContacts As New BLContacts
+            Dim objBlContacts As New CH.Business.BLContacts
             Return objBlContacts.GetContact()
         Else
             Throw ExceptionContainer.PIException("Authentication Failed", "GetContact")

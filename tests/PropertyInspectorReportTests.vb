@@ -12,7 +12,7 @@ Public Class PropertyInspectorReportTests
     End Sub
 
     Private Sub Inspections()
-        DataHelper.Execute("INSERT INTO RequestType VALUES (1, 'Periodic'); INSERT INTO Natureza VALUES (1, 'Gas'), (2, 'Elec'); INSERT INTO County (CountyId, Name) VALUES (1, 'Sintra');
+        DataHelper.Execute("INSERT INTO RequestType (RequestTypeId, Description) VALUES (1, 'Periodic'); INSERT INTO Natureza (NaturezaId, Description) VALUES (1, 'Gas'), (2, 'Elec'); INSERT INTO County (CountyId, Name) VALUES (1, 'Sintra');
             INSERT INTO Users (UserId, UserName, Password, Email) VALUES (2, 'tech', '', 'tech@x'); INSERT INTO CompanyBranchUsers (EmployeeId, ClientAddressId) VALUES (2, 9);
             INSERT INTO Establishment (establishmentId, entityId, countyId, naturezaId, address) VALUES (1, 1, 1, 1, 'Main St'), (2, 1, 1, 2, '');
             INSERT INTO Schedule (scheduleId, establishmentId, inspectorId, scheduleDate, status, productId, price, requestTypeId) VALUES (1, 1, 2, '2026-03-10', 'Completed', 5, 100, 1),

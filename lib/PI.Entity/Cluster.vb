@@ -1,5 +1,6 @@
 Namespace PI.Entity
     Public Class Cluster
-
+        Property ID As Integer
+        Property Description As String
     End Class
 End Namespace
