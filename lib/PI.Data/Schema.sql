@@ -370,3 +370,72 @@ CREATE TABLE ReportConfiguration (ID INTEGER PRIMARY KEY, ClientID INTEGER, Desc
 CREATE TABLE MailType (MailTypeId INTEGER PRIMARY KEY, ParentId INTEGER DEFAULT 0, Code TEXT, Description TEXT);
 CREATE TABLE PI_EmailTemplates (Id INTEGER PRIMARY KEY, ClientID INTEGER, LanguageCode TEXT, MailType INTEGER REFERENCES MailType, Description TEXT, Product INTEGER, UserGroup INTEGER, Checklist INTEGER,
     Subject TEXT, NotificationType TEXT, MailMessage TEXT, IsFileAttachment INTEGER DEFAULT 0, IsStatic INTEGER DEFAULT 0);
+
+-- PropertyInspector part 8 (PropertyInspector.7.svc.vb)
+CREATE TABLE CompanyUsers (CompanyUsersId INTEGER PRIMARY KEY, EmployeeId INTEGER, ClientbasicsId INTEGER, CreatedUserId INTEGER);
+CREATE TABLE ProductEntity (ProductEntityId INTEGER PRIMARY KEY, ProductId INTEGER, EntityTypeId INTEGER REFERENCES EntityType, IsMandatory INTEGER DEFAULT 0);
+CREATE TABLE ProductSettings (ProductSettingsId INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER, Fee NUMERIC, VatPercent NUMERIC, NifValidation INTEGER DEFAULT 0, ValidityMonths INTEGER);
+CREATE TABLE Location (ID INTEGER PRIMARY KEY, ClientId INTEGER, PostalCodeId INTEGER, Description TEXT, Address TEXT);
+CREATE TABLE ObjectCategory (ID INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE ObjectSubCategory (ID INTEGER PRIMARY KEY, ID_ObjectCategory INTEGER REFERENCES ObjectCategory, Description TEXT);
+
+-- PropertyInspector part 8 (PropertyInspector.8.svc.vb)
+CREATE TABLE Rig (ID INTEGER PRIMARY KEY, ID_LocationMaster INTEGER, Description TEXT);
+CREATE TABLE Region (ID INTEGER PRIMARY KEY, ClientId INTEGER, Description TEXT);
+CREATE TABLE Cluster (ID INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE ClusterRendas (ID INTEGER PRIMARY KEY, ClusterId INTEGER REFERENCES Cluster, Description TEXT, Renda NUMERIC);
+CREATE TABLE ObjectGroup (ID INTEGER PRIMARY KEY, ClientId INTEGER, Description TEXT);
+CREATE TABLE ObjectGroupAttributes (ID INTEGER PRIMARY KEY, ObjectGroupId INTEGER REFERENCES ObjectGroup, ObjectAttributeId INTEGER DEFAULT 0, ObjectTypeId INTEGER DEFAULT 0, Description TEXT);
+ALTER TABLE Country ADD COLUMN ClientId INTEGER;
+ALTER TABLE Designation ADD COLUMN ClientId INTEGER;
+ALTER TABLE Designation ADD COLUMN ShowIn TEXT;
+ALTER TABLE QuarterlyObjectiveImport ADD COLUMN Year TEXT;
+ALTER TABLE QuarterlyObjectiveImport ADD COLUMN Quarter TEXT;
+ALTER TABLE QuarterlyObjectiveImport ADD COLUMN QuarterValue INTEGER;
+
+-- PropertyInspector part 8 (PropertyInspector.9.svc.vb)
+ALTER TABLE Natureza ADD COLUMN ClientId INTEGER;
+ALTER TABLE GasType ADD COLUMN ClientId INTEGER;
+ALTER TABLE RequestType ADD COLUMN ClientId INTEGER;
+ALTER TABLE Scale ADD COLUMN ClientId INTEGER;
+CREATE TABLE DocumentPresent (ID INTEGER PRIMARY KEY, ClientId INTEGER, Description TEXT);
+CREATE TABLE ChecklistConfigDocumentPresent (ID INTEGER PRIMARY KEY, ID_PI_ChecklistConfiguration INTEGER, DocumentPresentId INTEGER REFERENCES DocumentPresent);
+CREATE TABLE ChecklistConfigReportTemplate (ID INTEGER PRIMARY KEY, ID_PI_ChecklistConfiguration INTEGER, ReportTemplateId INTEGER REFERENCES ReportTemplate);
+CREATE TABLE RepeatQuestionsGroup (ID INTEGER PRIMARY KEY, Description TEXT);
+ALTER TABLE CheckListConfig ADD COLUMN Type TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN KPICode INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN RepeatLevel INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN RepeatLevelTrans TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN CreatedBy INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN UpdatedBy INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN Formula TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN MoveToId INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN AnswerTypeID INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN IsFreeText INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN ScaleID INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN IsTerminate INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN FreeTextType TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN ItemListDescription TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN ArticlesType INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN DefaultDesc TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN AlternateText TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN ListDataTypeText TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN IsRiskFactorRequired INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN IsDynamicFieldMapping INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN CascadeMasterID INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN Dict TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN IsMultiLineExists INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN ID_PI_PassCutoffConfiguration INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN IsForceTask INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN IsForceAttachment INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN CorrectiveActions TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN IsUploadDocuments INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN UploadDocumentTo TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN ConsentData TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN ID_InternalTable INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN ForceTaskType TEXT;
+ALTER TABLE CheckListConfig ADD COLUMN MinValue INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN MaxValue INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN Interval NUMERIC;
+ALTER TABLE CheckListConfig ADD COLUMN IsForceComments INTEGER;
+ALTER TABLE CheckListConfig ADD COLUMN CopyResponse INTEGER;
