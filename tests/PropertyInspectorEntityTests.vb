@@ -26,7 +26,7 @@ Public Class PropertyInspectorEntityTests
 
     <Fact>
     Sub Entities()
-        Run("INSERT INTO EntityType (EntityType) VALUES ('C'); INSERT INTO Designation VALUES (1, 'Boss'); INSERT INTO Schedule (establishmentId) VALUES (1)", Sub(service)
+        Run("INSERT INTO EntityType (EntityType) VALUES ('C'); INSERT INTO Designation (DesignationId, Description) VALUES (1, 'Boss'); INSERT INTO Schedule (establishmentId) VALUES (1)", Sub(service)
         With service
             Dim acme As New BLEntity With {.clientId = 1, .entityTypeId = 1, .entityName = "Acme", .NIF = "500", .email = "a@b"}
             Assert.Equal({1L, "Acme", 1, 0L, "RecordAlreadyExists", "NIF", 1L, 2L, 0L, "RecordNotFound"}, {.InsertPIEntity(acme, messageKey, fieldKey),
