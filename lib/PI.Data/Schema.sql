@@ -338,3 +338,7 @@ CREATE TABLE LookupMaster (LookupMasterId INTEGER PRIMARY KEY, ClientId INTEGER,
 CREATE TABLE ResponseType (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
 CREATE TABLE TagGroup (TagGroupId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE TagType (TagTypeId INTEGER PRIMARY KEY, Description TEXT);
+
+-- ProInspectorJson part 4 (ProInspectorJson.8.svc.vb)
+
+-- ProInspectorJson part 4 (ProInspectorJson.9.svc.vb)

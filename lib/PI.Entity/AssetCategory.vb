@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class AssetCategory
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Contacts
+
+    End Class
+End Namespace

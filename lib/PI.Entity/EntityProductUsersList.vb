@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EntityProductUsersList
+
+    End Class
+End Namespace

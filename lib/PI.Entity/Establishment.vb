@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Establishment
+
+    End Class
+End Namespace

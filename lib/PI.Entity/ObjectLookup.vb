@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ObjectLookup
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class PI_EmailTemplates
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Shlok_UI
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class TaskWorkflowExecution
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class TaskWorkflowExecutionDetails
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Transfers
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class AssetCategoryEntities
+
+    End Class
+End Namespace

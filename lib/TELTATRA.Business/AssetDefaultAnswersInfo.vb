@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class AssetDefaultAnswersInfo
+
+    End Class
+End Namespace

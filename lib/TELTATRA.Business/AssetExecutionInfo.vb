@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class AssetExecutionInfo
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class AssetMaster
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLReportFormat
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class Checklist
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class EntityLookup
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class InspectionAssets
+
+    End Class
+End Namespace

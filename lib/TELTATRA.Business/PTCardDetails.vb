@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class PTCardDetails
+
+    End Class
+End Namespace

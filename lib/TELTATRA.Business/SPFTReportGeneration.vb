@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class SPFTReportGeneration
+
+    End Class
+End Namespace
