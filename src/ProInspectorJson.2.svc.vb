@@ -444,7 +444,7 @@ Partial Public Class ProInspectorJson
     ''' </summary>
     ''' <returns>returns list of BLContacts object</returns>
     ''' <remarks></remarks>
-    Public Function GetContact() As List(Of BLContacts) Implements IProInspectorJson.GetContact
+    Public Function GetContact() As List(Of Business.BLContacts) Implements IProInspectorJson.GetContact
         If (IsValidateUserWithToken()) Then
             Dim objBlContacts As New BLContacts
             Return objBlContacts.GetContact()

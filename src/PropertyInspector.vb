@@ -27,10 +27,10 @@ Partial Public Class PropertyInspector
 #End Region
 
 #Region "Contact"
-    Public Function InsertContact(pEntityContactDetails As BLContacts) As Long Implements IPropertyInspector.InsertContact
+    Public Function InsertContact(pEntityContactDetails As Business.BLContacts) As Long Implements IPropertyInspector.InsertContact
         Return New BLContacts().InsertContact(pEntityContactDetails)
     End Function
-    Public Function UpdateContact(pEntityContactDetails As BLContacts) As Long Implements IPropertyInspector.UpdateContact
+    Public Function UpdateContact(pEntityContactDetails As Business.BLContacts) As Long Implements IPropertyInspector.UpdateContact
         Return New BLContacts().UpdateContact(pEntityContactDetails)
     End Function
     Public Function DeleteContact(pContactId As Long) As Long Implements IPropertyInspector.DeleteContact
@@ -39,7 +39,7 @@ Partial Public Class PropertyInspector
     Public Function CheckDuplicationContact(p_strContactName As String, p_intContactId As Long, p_strType As String, pParentID As Long) As Long Implements IPropertyInspector.CheckDuplicationContact
         Return New BLContacts().CheckDuplicationPIContact(p_strContactName, p_intContactId, p_strType, pParentID)
     End Function
-    Public Function GetContactsPagingData(p_intParentId As Long, p_strType As String, p_intContactId As Long, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLContacts) Implements IPropertyInspector.GetContactsPagingData
+    Public Function GetContactsPagingData(p_intParentId As Long, p_strType As String, p_intContactId As Long, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of Business.BLContacts) Implements IPropertyInspector.GetContactsPagingData
         Return New BLContacts().GetPagingContact(p_intParentId, p_strType, p_intContactId, pageIndex, pageSize, recordCount, filterCondition)
     End Function
 #End Region
@@ -460,7 +460,7 @@ Partial Public Class PropertyInspector
         Return BLProjectObjects.UpdateProjectObjectAtrributes(ProjectObjectId, ObjectName, 0, 0, Nothing, Nothing, 0)
     End Function
 
-    Public Function GetContactsProjectObjects(pProjectObjectId As Integer) As List(Of BLContacts) Implements IPropertyInspector.GetContactsProjectObjects
+    Public Function GetContactsProjectObjects(pProjectObjectId As Integer) As List(Of Business.BLContacts) Implements IPropertyInspector.GetContactsProjectObjects
         Return BLProjectObjects.GetContactsProjectObjects(pProjectObjectId)
     End Function
 

@@ -340,5 +340,15 @@ CREATE TABLE TagGroup (TagGroupId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE TagType (TagTypeId INTEGER PRIMARY KEY, Description TEXT);
 
 -- ProInspectorJson part 4 (ProInspectorJson.8.svc.vb)
+CREATE TABLE TaskWorkflowExecution (TaskWorkflowExecutionId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, TaskTypeId INTEGER, ProductId INTEGER DEFAULT 0, EntityId INTEGER DEFAULT 0, ScheduleId INTEGER DEFAULT 0, WorkflowId INTEGER, Description TEXT);
+CREATE TABLE TaskWorkflowExecutionDetails (TaskWorkflowExecutionDetailsId INTEGER PRIMARY KEY, TaskWorkflowExecutionId INTEGER REFERENCES TaskWorkflowExecution, WorkflowActivityId INTEGER, TaskId INTEGER, UserId INTEGER, IsDefault INTEGER DEFAULT 0, ActivityName TEXT, Status TEXT);
+CREATE TABLE Transfers (TransfersId INTEGER PRIMARY KEY, EstablishmentId INTEGER REFERENCES Establishment, FromLocation TEXT, ToLocation TEXT, TransferDate DATETIME, Latitude TEXT, Longitude TEXT, UserId INTEGER);
 
 -- ProInspectorJson part 4 (ProInspectorJson.9.svc.vb)
+CREATE TABLE ReportFormat (ReportFormatId INTEGER PRIMARY KEY, ReportFormatCode TEXT);
+CREATE TABLE AssetCategory (AssetCategoryId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, EntityId INTEGER, Description TEXT, UserId INTEGER);
+CREATE TABLE AssetMaster (AssetMasterId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, EntityId INTEGER, AssetCategoryId INTEGER REFERENCES AssetCategory, BrandId INTEGER, ContractAssetsId INTEGER REFERENCES ContractAssets, Description TEXT, SerialNumber TEXT, UserId INTEGER);
+CREATE TABLE InspectionAssets (InspectionAssetsId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, AssetId INTEGER, ClientId INTEGER, UserId INTEGER, Status TEXT, CompletedDate DATETIME);
+CREATE TABLE PTCardDetails (PTCardDetailsId INTEGER PRIMARY KEY, DeviceID TEXT, CardNumber TEXT, CardHolderName TEXT, ExpiryDate TEXT);
+CREATE TABLE AddressDetails (AddressDetailsId INTEGER PRIMARY KEY, DeviceID TEXT UNIQUE, Pin TEXT, SavedDate DATETIME);
+CREATE TABLE PI_EmailTemplates (PI_EmailTemplatesId INTEGER PRIMARY KEY, ProductCode INTEGER, TemplateType TEXT, Subject TEXT, Body TEXT);

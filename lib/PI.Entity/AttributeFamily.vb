@@ -1,0 +1,7 @@
+Namespace PI.Entity
+    Public Enum AttributeFamily
+        Entity = 1
+        [Object] = 2
+        Asset = 3
+    End Enum
+End Namespace
