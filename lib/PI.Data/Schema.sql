@@ -365,11 +365,11 @@ CREATE TABLE ClientRiskScale (ID INTEGER PRIMARY KEY, ClientID INTEGER, Descript
 CREATE TABLE ListSettings (ID INTEGER PRIMARY KEY, ClientID INTEGER, ListCode TEXT, ColumnName TEXT, Description TEXT, SortOrder INTEGER, IsVisible INTEGER DEFAULT 1);
 CREATE TABLE ObjectClusterLog (ID INTEGER PRIMARY KEY, ClientID INTEGER, VerticalID INTEGER, EstablishmentID INTEGER REFERENCES Establishment, ClusterID INTEGER, Description TEXT, AchievedPoints NUMERIC, LogDate DATETIME, Active INTEGER DEFAULT 1);
 CREATE TABLE UserEstablishment (UserEstablishmentId INTEGER PRIMARY KEY, ClientId INTEGER, UserId INTEGER REFERENCES Users, EstablishmentId INTEGER REFERENCES Establishment, AccessStatus INTEGER DEFAULT 1, UNIQUE (UserId, EstablishmentId));
-CREATE TABLE ReportFormat (ReportFormatId INTEGER PRIMARY KEY, Description TEXT, FileExtension TEXT);
+CREATE TABLE ReportFormat (ReportFormatId INTEGER PRIMARY KEY, Description TEXT, FileExtension TEXT, ReportFormatCode TEXT);
 CREATE TABLE ReportConfiguration (ID INTEGER PRIMARY KEY, ClientID INTEGER, Description TEXT, ProductID INTEGER, ChecklistID INTEGER, ReportFormatId INTEGER REFERENCES ReportFormat, IsDefault INTEGER DEFAULT 0);
 CREATE TABLE MailType (MailTypeId INTEGER PRIMARY KEY, ParentId INTEGER DEFAULT 0, Code TEXT, Description TEXT);
 CREATE TABLE PI_EmailTemplates (Id INTEGER PRIMARY KEY, ClientID INTEGER, LanguageCode TEXT, MailType INTEGER REFERENCES MailType, Description TEXT, Product INTEGER, UserGroup INTEGER, Checklist INTEGER,
-    Subject TEXT, NotificationType TEXT, MailMessage TEXT, IsFileAttachment INTEGER DEFAULT 0, IsStatic INTEGER DEFAULT 0);
+    Subject TEXT, NotificationType TEXT, MailMessage TEXT, IsFileAttachment INTEGER DEFAULT 0, IsStatic INTEGER DEFAULT 0, ProductCode INTEGER, TemplateType TEXT, Body TEXT);
 
 -- PropertyInspector part 8 (PropertyInspector.7.svc.vb)
 CREATE TABLE CompanyUsers (CompanyUsersId INTEGER PRIMARY KEY, EmployeeId INTEGER, ClientbasicsId INTEGER, CreatedUserId INTEGER);
@@ -439,3 +439,15 @@ ALTER TABLE CheckListConfig ADD COLUMN MaxValue INTEGER;
 ALTER TABLE CheckListConfig ADD COLUMN Interval NUMERIC;
 ALTER TABLE CheckListConfig ADD COLUMN IsForceComments INTEGER;
 ALTER TABLE CheckListConfig ADD COLUMN CopyResponse INTEGER;
+
+-- ProInspectorJson part 4 (ProInspectorJson.8.svc.vb)
+CREATE TABLE TaskWorkflowExecution (TaskWorkflowExecutionId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, TaskTypeId INTEGER, ProductId INTEGER DEFAULT 0, EntityId INTEGER DEFAULT 0, ScheduleId INTEGER DEFAULT 0, WorkflowId INTEGER, Description TEXT);
+CREATE TABLE TaskWorkflowExecutionDetails (TaskWorkflowExecutionDetailsId INTEGER PRIMARY KEY, TaskWorkflowExecutionId INTEGER REFERENCES TaskWorkflowExecution, WorkflowActivityId INTEGER, TaskId INTEGER, UserId INTEGER, IsDefault INTEGER DEFAULT 0, ActivityName TEXT, Status TEXT);
+CREATE TABLE Transfers (TransfersId INTEGER PRIMARY KEY, EstablishmentId INTEGER REFERENCES Establishment, FromLocation TEXT, ToLocation TEXT, TransferDate DATETIME, Latitude TEXT, Longitude TEXT, UserId INTEGER);
+
+-- ProInspectorJson part 4 (ProInspectorJson.9.svc.vb)
+CREATE TABLE AssetCategory (AssetCategoryId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, EntityId INTEGER, Description TEXT, UserId INTEGER);
+CREATE TABLE AssetMaster (AssetMasterId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, EntityId INTEGER, AssetCategoryId INTEGER REFERENCES AssetCategory, BrandId INTEGER, ContractAssetsId INTEGER REFERENCES ContractAssets, Description TEXT, SerialNumber TEXT, UserId INTEGER);
+CREATE TABLE InspectionAssets (InspectionAssetsId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, AssetId INTEGER, ClientId INTEGER, UserId INTEGER, Status TEXT, CompletedDate DATETIME);
+CREATE TABLE PTCardDetails (PTCardDetailsId INTEGER PRIMARY KEY, DeviceID TEXT, CardNumber TEXT, CardHolderName TEXT, ExpiryDate TEXT);
+CREATE TABLE AddressDetails (AddressDetailsId INTEGER PRIMARY KEY, DeviceID TEXT UNIQUE, Pin TEXT, SavedDate DATETIME);

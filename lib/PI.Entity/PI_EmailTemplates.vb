@@ -1,5 +1,5 @@
 Namespace PI.Entity
-    ''' A client's e-mail template; a static one (IsStatic) is kept, the others are dynamic.
+    ''' A client's e-mail template; a static one (IsStatic) is kept, the others are dynamic. SMS texts: TemplateType 'SMS' of a product (ProductCode).
     Public Class PI_EmailTemplates
         Property Id As Long
         Property ClientID As Integer
@@ -14,5 +14,8 @@ Namespace PI.Entity
         Property MailMessage As String
         Property IsFileAttachment As Boolean
         Property IsStatic As Boolean
+        Property ProductCode As Integer
+        Property TemplateType As String
+        Property Body As String
     End Class
 End Namespace
