@@ -451,3 +451,9 @@ CREATE TABLE AssetMaster (AssetMasterId INTEGER PRIMARY KEY, ClientId INTEGER, V
 CREATE TABLE InspectionAssets (InspectionAssetsId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, AssetId INTEGER, ClientId INTEGER, UserId INTEGER, Status TEXT, CompletedDate DATETIME);
 CREATE TABLE PTCardDetails (PTCardDetailsId INTEGER PRIMARY KEY, DeviceID TEXT, CardNumber TEXT, CardHolderName TEXT, ExpiryDate TEXT);
 CREATE TABLE AddressDetails (AddressDetailsId INTEGER PRIMARY KEY, DeviceID TEXT UNIQUE, Pin TEXT, SavedDate DATETIME);
+
+-- PropertyInspector part 9 (PropertyInspector.10.svc.vb)
+
+-- PropertyInspector part 9 (PropertyInspector.11.svc.vb)
+
+-- PropertyInspector part 9 (PropertyInspector.12.svc.vb)

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ContractType
+
+    End Class
+End Namespace

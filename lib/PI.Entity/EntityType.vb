@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EntityType
+
+    End Class
+End Namespace

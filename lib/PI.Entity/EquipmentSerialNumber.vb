@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EquipmentSerialNumber
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class InternalTableAttributes
+
+    End Class
+End Namespace

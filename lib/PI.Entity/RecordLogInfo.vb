@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class RecordLogInfo
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Seals
+
+    End Class
+End Namespace

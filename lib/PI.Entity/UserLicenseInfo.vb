@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class UserLicenseInfo
+
+    End Class
+End Namespace

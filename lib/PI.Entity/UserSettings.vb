@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class UserSettings
+
+    End Class
+End Namespace

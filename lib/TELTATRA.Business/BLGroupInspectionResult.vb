@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLGroupInspectionResult
+
+    End Class
+End Namespace

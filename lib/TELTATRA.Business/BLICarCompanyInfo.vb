@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLICarCompanyInfo
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLPIResultDescription
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLProductChecklistGroup
+
+    End Class
+End Namespace

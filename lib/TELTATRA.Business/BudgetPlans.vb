@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BudgetPlans
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class CascadingDropdownMaster
+
+    End Class
+End Namespace

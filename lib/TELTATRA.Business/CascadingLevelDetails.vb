@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class CascadingLevelDetails
+
+    End Class
+End Namespace

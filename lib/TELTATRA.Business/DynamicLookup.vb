@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class DynamicLookup
+
+    End Class
+End Namespace

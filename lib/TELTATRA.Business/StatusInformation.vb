@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class StatusInformation
+
+    End Class
+End Namespace
