@@ -169,7 +169,7 @@ Partial Public Class PropertyInspector
         Try
             ' All ProjectObjectsIds are handed over in one call, along with EstablishmentID.
             ' The Boolean returned is the business layer's own result for the whole batch.
-            Return (New PI.Business.BLProjectObjects()).CloneProjectObject(clientId, languageId, verticalId, ProjectObjectsIds, LoginUserId, EstablishmentID)
+            Return (New BLProjectObjects()).CloneProjectObject(clientId, languageId, verticalId, ProjectObjectsIds, LoginUserId, EstablishmentID)
         Catch ex As WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception

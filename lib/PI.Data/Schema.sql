@@ -453,7 +453,34 @@ CREATE TABLE PTCardDetails (PTCardDetailsId INTEGER PRIMARY KEY, DeviceID TEXT, 
 CREATE TABLE AddressDetails (AddressDetailsId INTEGER PRIMARY KEY, DeviceID TEXT UNIQUE, Pin TEXT, SavedDate DATETIME);
 
 -- PropertyInspector part 9 (PropertyInspector.10.svc.vb)
+ALTER TABLE EntityType ADD COLUMN ClientId INTEGER;
+CREATE TABLE ContractType (ContractTypeId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
+CREATE TABLE Seals (SealsId INTEGER PRIMARY KEY, SealNumber TEXT, Description TEXT);
+ALTER TABLE Users ADD COLUMN IsActive INTEGER NOT NULL DEFAULT 1;
+CREATE TABLE UserRoles (UserRolesId INTEGER PRIMARY KEY, UserId INTEGER REFERENCES Users, RoleId INTEGER);
+CREATE TABLE UserSettings (UserSettingsId INTEGER PRIMARY KEY, UserId INTEGER REFERENCES Users, ProductId INTEGER, ChecklistId INTEGER);
+ALTER TABLE EmployeeRegions ADD COLUMN DesignationId INTEGER;
+ALTER TABLE ExternalUser ADD COLUMN EstablishmentId INTEGER;
+ALTER TABLE ExternalUser ADD COLUMN ContactId INTEGER;
 
 -- PropertyInspector part 9 (PropertyInspector.11.svc.vb)
+ALTER TABLE Users ADD COLUMN IsAccessAllEntities INTEGER NOT NULL DEFAULT 0;
+ALTER TABLE Users ADD COLUMN IsAccessAllEstablishment INTEGER NOT NULL DEFAULT 0;
+CREATE TABLE UserEntity (UserEntityId INTEGER PRIMARY KEY, UserId INTEGER REFERENCES Users, EntityId INTEGER REFERENCES Entity, CreatedBy INTEGER, UNIQUE (UserId, EntityId));
+CREATE TABLE DynamicLookup (DynamicLookupId INTEGER PRIMARY KEY, ClientId INTEGER, LookupTypeId INTEGER, Description TEXT);
+CREATE TABLE CommissionPlan (CommissionPlanId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, Year INTEGER, Quarter TEXT, Description TEXT);
+CREATE TABLE ICarCompanyInfo (ICarCompanyInfoId INTEGER PRIMARY KEY, ClientId INTEGER UNIQUE, CompanyId TEXT, CompanyName TEXT, WorkshopId TEXT, WorkshopName TEXT, SectionWorkshopId TEXT);
+CREATE TABLE BrandAssociate (BrandAssociateId INTEGER PRIMARY KEY, ClientId INTEGER, Description TEXT, UserId INTEGER);
+CREATE TABLE PIResultDescription (PIResultDescriptionId INTEGER PRIMARY KEY, ProductId INTEGER, Description TEXT);
+CREATE TABLE ProductChecklistGroup (ProductChecklistGroupId INTEGER PRIMARY KEY, ProductId INTEGER, Description TEXT, SortOrder INTEGER);
 
 -- PropertyInspector part 9 (PropertyInspector.12.svc.vb)
+CREATE TABLE GroupInspectionResult (GroupInspectionResultId INTEGER PRIMARY KEY, ProductId INTEGER, Description TEXT, MinimumScore NUMERIC, MaximumScore NUMERIC);
+CREATE TABLE BudgetPlans (ID_PI_BudgetPlan INTEGER PRIMARY KEY, CommissionPlan TEXT, Year INTEGER, Month INTEGER, Quarter TEXT, Amount NUMERIC, ERPIntegrated INTEGER DEFAULT 0, ExportedFileName TEXT);
+CREATE TABLE BudgetPlanValues (BudgetPlanValuesId INTEGER PRIMARY KEY, ID_PI_BudgetPlan INTEGER REFERENCES BudgetPlans, UserId INTEGER, Value NUMERIC);
+CREATE TABLE CascadingDropdownMaster (ID INTEGER PRIMARY KEY, Description TEXT, NumberOfLevels INTEGER);
+CREATE TABLE CascadingLevelDetails (ID INTEGER PRIMARY KEY, CascadingMasterID INTEGER, LevelID INTEGER, LevelName TEXT);
+ALTER TABLE ExternalUser ADD COLUMN PasswordChangedDate DATETIME;
+ALTER TABLE Users ADD COLUMN PasswordChangedDate DATETIME;
+ALTER TABLE Lookup ADD COLUMN ParentId INTEGER DEFAULT 0;
+ALTER TABLE Lookup ADD COLUMN ParentId1 INTEGER DEFAULT 0;

@@ -1,5 +1,7 @@
 Namespace PI.Entity
     Public Class Seals
-
+        Property SealsId As Long
+        Property SealNumber As String
+        Property Description As String
     End Class
 End Namespace

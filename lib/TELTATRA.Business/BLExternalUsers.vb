@@ -1,4 +1,4 @@
-Namespace TELTATRA.Business
+Namespace PI.Business
     Public Class BLExternalUsers
         ''' The portal user of that e-mail, password and type whose entity is the client's; Nothing where none.
         Function ValidateExternalUserLogin(emailId As String, password As String, userType As String, clientId As Integer) As PI.Entity.ExternalUser

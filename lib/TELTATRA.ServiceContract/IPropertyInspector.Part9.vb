@@ -234,7 +234,7 @@ Namespace TELTATRA.ServiceContract
         Function CheckExistingPasswordForClientPortal(userEmail As String, password As String, clientId As Integer) As Boolean
         <OperationContract()>
         Function ValidateClientPortalAccess(clientId As Integer, entityID As Long, establishmentId As Long, contactId As Long, emailId As String) As Boolean
-        <OperationContract()>
+        <OperationContract(), ServiceKnownType(GetType(ExternalUser)), KnownTypesBehavior>
         Function ValidateClientPortalUserEmailId(clientId As Integer, entityID As Long, establishmentId As Long, externalUserId As Integer, contactId As Long, emailId As String) As List(Of Object)
         <OperationContract()>
         Function GetPortalLink(clientId As Integer, verticalId As Long) As String
