@@ -84,7 +84,7 @@ Public Class ConfigurationLookupTests
 
     <Fact>
     Sub Popups()
-        Sql("INSERT INTO EntityType VALUES (1, ?, NULL)", "C")
+        Sql("INSERT INTO EntityType (EntityTypeId, EntityType, Description) VALUES (1, ?, NULL)", "C")
         Sql("INSERT INTO Entity (entityTypeId, entityName) VALUES (1, ?), (NULL, ?)", "Acme", "Beta")
         Sql("INSERT INTO Establishment (entityId) VALUES (1), (2)")
         Sql("INSERT INTO Schedule (establishmentId, productId) VALUES (2, 5)")

@@ -14,7 +14,7 @@ Public Class TaskManagerTests
         PI.Data.DataHelper.Execute("UPDATE Users SET Email = 'i@x.y'; INSERT INTO Establishment (establishmentId, entityId) VALUES (4, 3);
             INSERT INTO Schedule (scheduleId, clientId, verticalId, establishmentId, checklistId, inspectorId, scheduleCode, productId) VALUES (6, 1, 1, 4, 7, 1, 'INS-6', 5);
             INSERT INTO CheckListConfig (ID, Description) VALUES (8, 'Door'); INSERT INTO ChecklistExecution (ID, ID_CH_tblAgendamentor, ID_PI_Checklist) VALUES (9, 6, 7); INSERT INTO ChecklistExecutionDetails (ID, ID_PI_ChecklistExecution, ID_PI_ChecklistConfiguration, NonConfirmation) VALUES (10, 9, 8, 'Broken');
-            INSERT INTO NotificationSetting VALUES (1, 5, 0, 0, 1); INSERT INTO Lookup VALUES (1, 1, 1, 1, 1, '', 'Open', 'O');
+            INSERT INTO NotificationSetting VALUES (1, 5, 0, 0, 1); INSERT INTO Lookup (Id, LookupType, ClientId, VerticalId, LanguageId, Name, Description, SubDescription) VALUES (1, 1, 1, 1, 1, '', 'Open', 'O');
             INSERT INTO DynamicAttributeConfig (ObjectTypeId, AttributeName) VALUES (2, 'Cost'); INSERT INTO DynamicAttributes (ClientId, ObjectId, AttributeName, AttributeValue) VALUES (1, 1, 'Cost', '40')")
     End Sub
 
