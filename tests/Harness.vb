@@ -37,6 +37,9 @@ Public Class Harness
             hosts.Add(HostFactory.Configure(New ServiceHost(service, New Uri(baseAddress & service.Name & ".svc"))))
             hosts.Last().Open()
         Next
+        ' Mono's ServiceHost.Open leaves an ambient transaction on this thread, and Close completes it; a pool thread
+        ' that later serves a call would then fail in every Transaction.Current read ("already complete").
+        System.Transactions.Transaction.Current = Nothing
     End Sub
 
     ''' Calls one operation of the service whose contract is TContract (ITransactions: Transactions.svc).
