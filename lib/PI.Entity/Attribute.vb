@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class Attribute
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class AttributeList
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class InternalTables
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ObjectUsers
+
+    End Class
+End Namespace

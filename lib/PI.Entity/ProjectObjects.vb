@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ProjectObjects
+
+    End Class
+End Namespace

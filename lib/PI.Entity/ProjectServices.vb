@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ProjectServices
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLCED_CriticalCombination
+
+    End Class
+End Namespace

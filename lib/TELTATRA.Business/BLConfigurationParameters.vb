@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLConfigurationParameters
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLMobileDynamicMenus
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLPassCutoffConfigurationDetails
+
+    End Class
+End Namespace

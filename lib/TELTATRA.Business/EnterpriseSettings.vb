@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class EnterpriseSettings
+
+    End Class
+End Namespace

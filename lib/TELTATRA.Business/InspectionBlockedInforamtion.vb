@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class InspectionBlockedInforamtion
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class InspectionDetails
+
+    End Class
+End Namespace

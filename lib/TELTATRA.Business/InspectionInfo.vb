@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class InspectionInfo
+
+    End Class
+End Namespace

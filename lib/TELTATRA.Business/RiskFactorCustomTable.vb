@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class RiskFactorCustomTable
+
+    End Class
+End Namespace

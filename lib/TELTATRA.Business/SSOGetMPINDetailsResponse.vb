@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class SSOGetMPINDetailsResponse
+
+    End Class
+End Namespace

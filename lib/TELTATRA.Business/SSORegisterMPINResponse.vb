@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class SSORegisterMPINResponse
+
+    End Class
+End Namespace
