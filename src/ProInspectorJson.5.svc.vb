@@ -293,7 +293,7 @@ Partial Public Class ProInspectorJson
     Public Function CreateQuickSchedule(lstQuickSchedule As System.Collections.Generic.List(Of Business.QuickProcess), ByRef strReturnMessage As String, ByRef scheduleIds As List(Of String)) As Boolean Implements ServiceContract.IProInspectorJson.CreateQuickSchedule
         If (IsValidateUserWithToken()) Then
             Dim objSchedule As New Business.QuickProcess()
-            Return (objSchedule.CreateQuickSchedule(lstQuickSchedule, strReturnMessage, scheduleIds))
+            Return (objSchedule.CreateQuickSchedule(lstQuickSchedule, strReturnMessage, scheduleIds).Count = 0)
         Else
             Throw (Business.ExceptionContainer.PIException("Authentication Failed", "CreateQuickSchedule"))
         End If

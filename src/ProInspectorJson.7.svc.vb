@@ -256,7 +256,7 @@ Partial Public Class ProInspectorJson
     Public Function GetEntitybyId(clientId As Integer, languageId As Integer, verticalId As Long, attFamily As Integer, id As Long) As Dictionary(Of String, Object) Implements IProInspectorJson.GetEntitybyId
         Try
             If IsValidateUserWithToken() Then
-                Dim objBL As New BLEntity
+                Dim objBL As New PI.Business.BLEntity
                 Return objBL.GetEntitybyId(clientId, languageId, verticalId, attFamily, id)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "GetEntitybyId")
@@ -305,7 +305,7 @@ Partial Public Class ProInspectorJson
     Public Function GetAllLookupEntity(clientId As Integer, filterCondition As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer) As List(Of PI.Entity.Lookup) Implements IProInspectorJson.GetAllLookupEntity
         Try
             If IsValidateUserWithToken() Then
-                Dim objADO As New BLEntity
+                Dim objADO As New PI.Business.BLEntity
                 Return objADO.GetAllLookupEntity(clientId, filterCondition, pageIndex, pageSize, recordCount)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "GetAllLookupEntity")
@@ -320,7 +320,7 @@ Partial Public Class ProInspectorJson
     Public Function SaveEntity(clientId As Integer, languageId As Integer, verticalId As Integer, UserId As Integer, AttFamily As Integer, lstAttributeValues As List(Of PI.Entity.CustomDictionary)) As Long Implements IProInspectorJson.SaveEntity
         Try
             If IsValidateUserWithToken() Then
-                Dim objBL As New BLEntity
+                Dim objBL As New PI.Business.BLEntity
                 Return objBL.SaveEntity(clientId, languageId, verticalId, UserId, AttFamily, lstAttributeValues)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "SaveEntity")
@@ -335,7 +335,7 @@ Partial Public Class ProInspectorJson
     Public Function DeleteEntity(clientId As Integer, verticalId As Integer, id As Long) As Boolean Implements IProInspectorJson.DeleteEntity
         Try
             If IsValidateUserWithToken() Then
-                Dim objBL As New BLEntity
+                Dim objBL As New PI.Business.BLEntity
                 Return objBL.DeleteEntity(clientId, verticalId, id)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "DeleteEntity")

@@ -232,7 +232,7 @@ Partial Public Class ProInspectorJson
 
             If IsValidateUserWithToken() Then
 
-                Return New PI.Business.BLProjectObjects().SaveProjectObject(clientId, languageId, verticalId, loData)
+                Return New CH.Business.BLProjectObjects().SaveProjectObject(clientId, languageId, verticalId, loData)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", OPERATION_NAME:="SaveProjectObject")
             End If
@@ -250,7 +250,7 @@ Partial Public Class ProInspectorJson
 
             If IsValidateUserWithToken() Then
 
-                Return New PI.Business.BLProjectObjects().DeleteProjectObject(id)
+                Return New CH.Business.BLProjectObjects().DeleteProjectObject(id)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", OPERATION_NAME:="DeleteProjectObject")
             End If
@@ -287,7 +287,7 @@ Partial Public Class ProInspectorJson
 
             If IsValidateUserWithToken() Then
 
-                Return New PI.Business.BLProjectObjects().SaveMultipleProjectObjects(userId, clientId, languageId, verticalId, projectID, _
+                Return New CH.Business.BLProjectObjects().SaveMultipleProjectObjects(userId, clientId, languageId, verticalId, projectID, _
                                                                     checklistID, ID_PI_RequestType, scheduleDate, startTime, endTime, loPOData, errorCode)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", OPERATION_NAME:="SaveMultipleProjectObject")

@@ -15,10 +15,11 @@ Namespace PI.Business
             Return DataHelper.Scalar("SELECT count(*) FROM " & table & " WHERE UserId = ? AND Password = ?", id, password) > 0
         End Function
 
-        ''' Sets the password (a random one where none is given), the old one kept in the history; returns it, Nothing for an unknown user.
+        ''' Sets the password (a random one where none is given), the old one kept in the history; returns it, Nothing for an unknown user. One the user chose himself (not adminLogin) counts as changed now.
         Function GeneratePassword(userId As Integer, clientId As Integer, verticalId As Long, newPassword As String, languageId As Integer, adminLogin As Boolean, sendMail As Boolean) As String
+            Dim changedDate = If(adminLogin OrElse String.IsNullOrEmpty(newPassword), Nothing, CObj(Date.Now))
             If String.IsNullOrEmpty(newPassword) Then newPassword = RandomPassword()
-            Return If(DataHelper.Execute("INSERT INTO PasswordHistory (UserId, Password, ChangedDate) SELECT UserId, Password, ? FROM Users WHERE UserId = ?; UPDATE Users SET Password = ? WHERE UserId = ?", Date.Now, userId, newPassword, userId) > 0, newPassword, Nothing)
+            Return If(DataHelper.Execute("INSERT INTO PasswordHistory (UserId, Password, ChangedDate) SELECT UserId, Password, ? FROM Users WHERE UserId = ?; UPDATE Users SET Password = ?, PasswordChangedDate = ? WHERE UserId = ?", Date.Now, userId, newPassword, changedDate, userId) > 0, newPassword, Nothing)
         End Function
 
         Function CheckExistingPassword(id As Integer, password As String, adminLogin As Boolean) As Boolean

@@ -485,4 +485,24 @@ ALTER TABLE Users ADD COLUMN PasswordChangedDate DATETIME;
 ALTER TABLE Lookup ADD COLUMN ParentId INTEGER DEFAULT 0;
 ALTER TABLE Lookup ADD COLUMN ParentId1 INTEGER DEFAULT 0;
 -- ===== part X10a (issue 10) =====
+ALTER TABLE Users ADD COLUMN ErpUserId INTEGER;
+ALTER TABLE Client ADD COLUMN dbEnableSSO INTEGER NOT NULL DEFAULT 0;
+ALTER TABLE Schedule ADD COLUMN OnHold INTEGER NOT NULL DEFAULT 0;
+ALTER TABLE ChecklistManagement ADD COLUMN BrandId INTEGER NOT NULL DEFAULT 0;
+ALTER TABLE ChecklistManagement ADD COLUMN ModelId INTEGER NOT NULL DEFAULT 0;
+CREATE TABLE CED_CriticalCombination (CED_CriticalCombinationId INTEGER PRIMARY KEY, TechnicianId INTEGER, ChecklistExecutionId INTEGER REFERENCES ChecklistExecution, ChecklistExecutionDetId INTEGER, PassCutoffConfigurationId INTEGER, CorrectiveActionsGroupId INTEGER, CorrectiveActionId INTEGER);
+CREATE TABLE ConfigurationParameters (ConfigurationParametersId INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER NOT NULL DEFAULT 0, ChecklistId INTEGER NOT NULL DEFAULT 0, IsSignatureRequired INTEGER DEFAULT 0, IsPhotoRequired INTEGER DEFAULT 0, IsOfflineAllowed INTEGER DEFAULT 0);
+CREATE TABLE PassCutoffConfigurationDetails (PassCutoffConfigurationDetailsId INTEGER PRIMARY KEY, PassCutoffConfigurationId INTEGER REFERENCES PassCutoffConfiguration, ChecklistConfigId INTEGER, ResultTypeId INTEGER, CorrectiveActionsGroupId INTEGER, Description TEXT);
 -- ===== part X10b (issue 10) =====
+ALTER TABLE DynamicAttributeConfig ADD COLUMN ATT_PRESENT_BO INTEGER DEFAULT 1;
+ALTER TABLE DynamicAttributeConfig ADD COLUMN ColumnType INTEGER DEFAULT 0;
+ALTER TABLE DynamicAttributeConfig ADD COLUMN AttributesFamilyId INTEGER DEFAULT 0;
+ALTER TABLE DynamicAttributeConfig ADD COLUMN ObjectGroupId INTEGER DEFAULT 0;
+ALTER TABLE DynamicAttributeConfig ADD COLUMN IsMassUpdate INTEGER DEFAULT 0;
+ALTER TABLE DynamicAttributeConfig ADD COLUMN TaskTypeId INTEGER DEFAULT 0;
+ALTER TABLE DynamicAttributeConfig ADD COLUMN ProductId INTEGER DEFAULT 0;
+ALTER TABLE ListSettings ADD COLUMN AttributesFamilyId INTEGER DEFAULT 0;
+ALTER TABLE Lookup ADD COLUMN IsActive INTEGER DEFAULT 1;
+CREATE TABLE TaskWorkFlowDetailsAttributesStatus (ID INTEGER PRIMARY KEY, TaskWorkFlowDetailsId INTEGER, StatusId INTEGER, TaskId INTEGER DEFAULT 0, UserId INTEGER DEFAULT 0, AttributeName TEXT, IsVisible INTEGER DEFAULT 1, IsEditable INTEGER DEFAULT 1, IsMandatory INTEGER DEFAULT 0);
+CREATE TABLE InternalTables (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, ParentId INTEGER DEFAULT 0, Code TEXT, Description TEXT);
+CREATE TABLE MobileDynamicMenus (MobileDynamicMenusId INTEGER PRIMARY KEY, BusinessVerticalsId INTEGER, UIType TEXT, EntityId INTEGER DEFAULT 0, UserId INTEGER DEFAULT 0, MenuCode TEXT, Description TEXT, SortOrder INTEGER);

@@ -1,5 +1,11 @@
 Namespace PI.Entity
     Public Class CancelProjectDetails
-
+        Property scheduleId As Long
+        Property scheduleCode As String
+        Property scheduleDate As Date?
+        Property status As String
+        Property establishmentName As String
+        Property cancelReason As String
+        Property cancelledDate As Date?
     End Class
 End Namespace

@@ -5,6 +5,7 @@ Namespace TELTATRA.Business
             None = -1
             Inspection = 3
             Signatures = 4
+            IPad = 5
         End Enum
 
         Public Shared Function GetFilePath(fileName As String, fileType As Integer) As String

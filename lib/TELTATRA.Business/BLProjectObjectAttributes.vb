@@ -48,7 +48,7 @@ Namespace TELTATRA.Business
         End Function
     End Class
 
-    Public Class BLProjectServices
+    Partial Public Class BLProjectServices
         Inherits ConfigRecord(Of BLProjectServices)
         Property ProjectServicesId As Long
         Property ProjectObjectId As Long
