@@ -1,5 +1,5 @@
 Namespace TELTATRA.Business
     Partial Public Class BLClients
-        Property dbEnableSSO As Boolean?
+        Property dbEnableSSO As Boolean? = False
     End Class
 End Namespace
