@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class BPMActivitiesExecution
+
+    End Class
+End Namespace

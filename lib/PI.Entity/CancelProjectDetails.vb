@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class CancelProjectDetails
+
+    End Class
+End Namespace

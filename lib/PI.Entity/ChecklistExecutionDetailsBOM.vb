@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ChecklistExecutionDetailsBOM
+
+    End Class
+End Namespace

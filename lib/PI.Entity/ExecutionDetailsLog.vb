@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ExecutionDetailsLog
+
+    End Class
+End Namespace

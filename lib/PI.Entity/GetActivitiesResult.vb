@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class GetActivitiesResult
+
+    End Class
+End Namespace

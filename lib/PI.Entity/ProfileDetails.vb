@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ProfileDetails
+
+    End Class
+End Namespace

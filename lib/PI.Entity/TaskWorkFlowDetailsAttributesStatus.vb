@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class TaskWorkFlowDetailsAttributesStatus
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BPMScheduleDetails
+
+    End Class
+End Namespace

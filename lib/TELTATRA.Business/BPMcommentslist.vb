@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BPMcommentslist
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BPMscheduleIDs
+
+    End Class
+End Namespace

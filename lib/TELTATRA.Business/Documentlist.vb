@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class Documentlist
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class EntityProductUsers
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class FOSyncTable
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class LayoutActivitesList
+
+    End Class
+End Namespace

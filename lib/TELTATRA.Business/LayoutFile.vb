@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class LayoutFile
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class NotificationList
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class PI_ProjectPublishStatusLog
+
+    End Class
+End Namespace

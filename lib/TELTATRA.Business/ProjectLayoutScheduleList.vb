@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ProjectLayoutScheduleList
+
+    End Class
+End Namespace

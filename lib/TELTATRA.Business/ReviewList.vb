@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ReviewList
+
+    End Class
+End Namespace

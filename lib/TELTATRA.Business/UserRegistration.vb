@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class UserRegistration
+
+    End Class
+End Namespace
