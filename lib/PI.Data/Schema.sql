@@ -484,3 +484,5 @@ ALTER TABLE ExternalUser ADD COLUMN PasswordChangedDate DATETIME;
 ALTER TABLE Users ADD COLUMN PasswordChangedDate DATETIME;
 ALTER TABLE Lookup ADD COLUMN ParentId INTEGER DEFAULT 0;
 ALTER TABLE Lookup ADD COLUMN ParentId1 INTEGER DEFAULT 0;
+-- ===== part X12a (issue 12) =====
+-- ===== part X12b (issue 12) =====
