@@ -1,6 +1,6 @@
 Namespace PI.Business
     ''' The workflow (BPM) activities of inspections (table BPMActivity).
-    Public Class BLBPMDefinition
+    Partial Public Class BLBPMDefinition
         Private Const Change = "UPDATE BPMActivity SET StatusCode = ?, Comments = ifnull(?, Comments), UpdatedBy = ?, UpdatedDate = ? WHERE ID = ?"
         Private Const Deactivate = "UPDATE BPMActivity SET IsActive = 0 WHERE ID = ?"
 

@@ -1,5 +1,18 @@
 Namespace PI.Entity
+    ''' A task workflow run (TaskWorkflowExecution) with one of its activities (TaskWorkflowExecutionDetails).
     Public Class TaskWorkFlow
-
+        Property TaskWorkflowExecutionId As Long
+        Property WorkflowId As Long
+        Property TaskTypeId As Integer
+        Property ProductId As Integer
+        Property EntityId As Long
+        Property ScheduleId As Long
+        Property Description As String
+        Property TaskWorkflowExecutionDetailsId As Long
+        Property WorkflowActivityId As Long
+        Property TaskId As Long
+        Property UserId As Long
+        Property ActivityName As String
+        Property Status As String
     End Class
 End Namespace

@@ -5,6 +5,9 @@ Namespace TELTATRA.Business
             None = -1
             Inspection = 3
             Signatures = 4
+            UserProfile = 5
+            Layout = 6
+            OutputLayout = 7
         End Enum
 
         Public Shared Function GetFilePath(fileName As String, fileType As Integer) As String
@@ -18,6 +21,12 @@ Namespace TELTATRA.Business
         Public Function UploadFile(fileBytes As Byte(), fileName As String, fileType As Integer) As Integer
             File.WriteAllBytes(GetFilePath(fileName, fileType), fileBytes)
             Return 0
+        End Function
+
+        ''' Callers that name the file type get the bytes written (0: an empty file).
+        Public Function UploadFile(fileBytes As Byte(), fileName As String, fileType As FileType) As Integer
+            UploadFile(fileBytes, fileName, CInt(fileType))
+            Return fileBytes.Length
         End Function
 
         ''' Keeps an image for plate recognition; returns the bytes written (none for an empty image).

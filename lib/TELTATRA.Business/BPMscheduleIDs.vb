@@ -1,5 +1,6 @@
 Namespace TELTATRA.Business
     Public Class BPMscheduleIDs
-
+        Property scheduleID As Integer
+        Property ActivityID As Long
     End Class
 End Namespace
