@@ -6,6 +6,10 @@ Namespace PI.Entity
         Property status As String
         Property establishmentName As String
         Property cancelReason As String
-        Property cancelledDate As Date?
+        Property ProjectId As Long
+        Property Reason As String
+        Property CancelledBy As Long
+        Property CancelledByName As String
+        Property CancelledDate As Date?
     End Class
 End Namespace

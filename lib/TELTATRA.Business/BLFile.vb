@@ -5,7 +5,10 @@ Namespace TELTATRA.Business
             None = -1
             Inspection = 3
             Signatures = 4
-            IPad = 5
+            UserProfile = 5
+            Layout = 6
+            OutputLayout = 7
+            IPad = 8
         End Enum
 
         Public Shared Function GetFilePath(fileName As String, fileType As Integer) As String
@@ -19,6 +22,12 @@ Namespace TELTATRA.Business
         Public Function UploadFile(fileBytes As Byte(), fileName As String, fileType As Integer) As Integer
             File.WriteAllBytes(GetFilePath(fileName, fileType), fileBytes)
             Return 0
+        End Function
+
+        ''' Callers that name the file type get the bytes written (0: an empty file).
+        Public Function UploadFile(fileBytes As Byte(), fileName As String, fileType As FileType) As Integer
+            UploadFile(fileBytes, fileName, CInt(fileType))
+            Return fileBytes.Length
         End Function
 
         ''' Keeps an image for plate recognition; returns the bytes written (none for an empty image).
