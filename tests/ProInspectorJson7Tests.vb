@@ -93,7 +93,8 @@ Public Class ProInspectorJson7Tests
         Assert.Equal({"Tower", code, "P" & id}, {Run(Function(c) c.GetProjectbyId(id, 1)).entityName, CStr(Run(Function(c) c.GetProjectNewbyId(1, 1, 1, 1, id))("entityCode")), code})
         Assert.Equal({0, id + 1}, {Values("entityName=Mall", "entityCode=A1"), Values("entityName=Mall")}.Select(Function(values) Run(Function(c) c.SaveProjectNew(1, 1, 1, 1, values, code))))
         Assert.True(Run(Function(c) c.GetAllProject(1, 1, 1, "tow", 10, 1, count)).Contains("Tower"))
-        Assert.Equal("S1", Run(Function(c) c.GetCancelProjectDetailsbyId(1, 1, 1, 1, 1)).Single().scheduleCode)
+        DataHelper.Execute("UPDATE Entity SET CancelReason = 'Late', CancelledDate = '2026-01-05' WHERE entityId = 1")
+        Assert.Equal("Late", Run(Function(c) c.GetCancelProjectDetailsbyId(1, 1, 1, 1, 1)).Single().Reason)
         Assert.Equal({True, False}, {1, 2}.Select(Function(clientId) Run(Function(c) c.SaveCloneProjectObject(clientId, 1, 1, 1, id, 1))))
         Assert.Equal("Boiler", Run(Function(c) c.GetAllLookupObject(id, "", 1, 10, lookupCount)).Single().Name)
     End Sub

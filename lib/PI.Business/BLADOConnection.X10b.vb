@@ -115,11 +115,6 @@ Namespace PI.Business
             Return GetAllProject(clientId, languageId, verticalId, userId, scheduleId, onlyUserProjects, startDate, endDate, filterCondition, pageSize, pageIndex, recordCount, 0)
         End Function
 
-        ''' The client's project's inspections, with what cancelling them recorded.
-        Function GetCancelProjectDetailsbyId(projectId As Long, clientId As Integer, verticalId As Integer, languageId As Integer, userId As Integer) As List(Of CancelProjectDetails)
-            Return DataHelper.Query(Of CancelProjectDetails)("SELECT s.*, o.establishmentName FROM Schedule s JOIN Establishment o ON o.establishmentId = s.establishmentId JOIN Entity e ON e.entityId = o.entityId WHERE e.entityId = ? AND e.clientId = ? ORDER BY s.scheduleDate, s.scheduleId", projectId, clientId)
-        End Function
-
         ''' The inspections of the technicians in the user's groups dated between the dates (empty: open), whose code or object name contains the filter; newest first.
         Function GetUserGroupInspectionsList(clientId As Integer, verticalId As Integer, userId As Integer, startDate As String, endDate As String, filterCondition As String, pageSize As Integer, pageIndex As Integer, ByRef recordCount As Long) As DataTable
             Return TablePage("SELECT s.*, o.establishmentName FROM Schedule s JOIN Establishment o ON o.establishmentId = s.establishmentId WHERE s.clientId = ? AND s.verticalId = ? AND s.inspectorId IN (SELECT UserId FROM UserGroupUsers WHERE UserGroupId IN (SELECT UserGroupId FROM UserGroupUsers WHERE UserId = ?)) " &
