@@ -33,7 +33,7 @@ Public Class Harness
         listener.Start()
         baseAddress = "http://127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port & "/"
         listener.Stop()
-        For Each service In {GetType(Transactions), GetType(Feedback), GetType(FileTransfer), GetType(TELTATRA.ServiceImplementation.Configuration), GetType(ChecklistProcess), GetType(PropertyInspector), GetType(ProInspectorJson), GetType(TELTATRA.ServiceImplementation.TaskManager)}
+        For Each service In {GetType(Transactions), GetType(Feedback), GetType(FileTransfer), GetType(TELTATRA.ServiceImplementation.Configuration), GetType(ChecklistProcess), GetType(PropertyInspector), GetType(ProInspectorJson), GetType(TELTATRA.ServiceImplementation.TaskManager), GetType(ChecklistBasicBinding)}
             hosts.Add(HostFactory.Configure(New ServiceHost(service, New Uri(baseAddress & service.Name & ".svc"))))
             hosts.Last().Open()
         Next

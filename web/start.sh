@@ -37,5 +37,5 @@ nginx=$!
 mono "$web/../stubs/OutsideServices/bin/Debug/net48/OutsideServices.exe" "$outside" &
 outsideServices=$!
 trap 'kill $nginx $fastcgi $outsideServices 2>/dev/null; wait; rm -rf "$run"; exit 0' INT TERM
-echo "Services at http://127.0.0.1:$port/ (Transactions.svc, Feedback.svc, FileTransfer.svc, Configuration.svc, ChecklistProcess.svc, PropertyInspector.svc, ProInspectorJson.svc, TaskManager.svc)"
+echo "Services at http://127.0.0.1:$port/ (Transactions.svc, Feedback.svc, FileTransfer.svc, Configuration.svc, ChecklistProcess.svc, PropertyInspector.svc, ProInspectorJson.svc, TaskManager.svc, ChecklistBasicBinding.svc)"
 wait

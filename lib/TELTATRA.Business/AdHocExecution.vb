@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class AdHocExecution
+
+    End Class
+End Namespace

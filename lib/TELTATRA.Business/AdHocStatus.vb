@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class AdHocStatus
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLAdHocExecution
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLEntidadesInspection
+
+    End Class
+End Namespace

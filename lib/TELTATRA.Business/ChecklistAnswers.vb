@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ChecklistAnswers
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ChecklistQuestions
+
+    End Class
+End Namespace

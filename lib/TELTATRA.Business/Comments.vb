@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class Comments
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class EstablishmentService
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class ProjectDetails
+
+    End Class
+End Namespace

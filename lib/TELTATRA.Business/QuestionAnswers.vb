@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class QuestionAnswers
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class QuickInspection
+
+    End Class
+End Namespace
