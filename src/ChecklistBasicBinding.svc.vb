@@ -517,7 +517,7 @@ Public Class ChecklistBasicBinding
     End Function
 
     Public Function CreateQuickSchedule(ByVal lstQuickSchedule As List(Of QuickProcess), ByRef strReturnMessage As String, ByRef scheduleIds As List(Of String)) As Boolean Implements IChecklistBasicBinding.CreateQuickSchedule
-        Return New QuickProcess().CreateQuickSchedule(lstQuickSchedule, strReturnMessage, scheduleIds)
+        Return New QuickProcess().CreateQuickSchedule(lstQuickSchedule, strReturnMessage, scheduleIds).Count = 0
     End Function
     Public Function CreateQuickScheduleForFeedback(quickSchedule As QuickProcess, ByRef strReturnMessage As String, ByRef scheduleId As Long) As Boolean Implements IChecklistBasicBinding.CreateQuickScheduleForFeedback
         Return New QuickProcess().CreateQuickScheduleForFeedback(quickSchedule, strReturnMessage, scheduleId)
@@ -682,7 +682,7 @@ Public Class ChecklistBasicBinding
     End Function
 
     Public Function GetUserEquipmentsInfo(userId As Integer) As System.Collections.Generic.List(Of UserEquipmentsData) Implements IChecklistBasicBinding.GetUserEquipmentsInfo
-        Return New UserEquipments().GetUserEquipmentsInfo(userId)
+        Return New PI.Entity.UserEquipments().GetUserEquipmentsInfo(userId)
     End Function
 
     Public Function GetAllPIEntities() As List(Of BLEntity) Implements IChecklistBasicBinding.GetAllPIEntities

@@ -485,4 +485,15 @@ ALTER TABLE Users ADD COLUMN PasswordChangedDate DATETIME;
 ALTER TABLE Lookup ADD COLUMN ParentId INTEGER DEFAULT 0;
 ALTER TABLE Lookup ADD COLUMN ParentId1 INTEGER DEFAULT 0;
 -- ===== part X13a (issue 13) =====
+CREATE TABLE AdHocStatus (AdHocStatusId INTEGER PRIMARY KEY, Description TEXT);
+CREATE TABLE AdHocExecution (dbID INTEGER PRIMARY KEY, dbID_CH_tblAgendamentor INTEGER REFERENCES Schedule, dbID_PI_AdHocStatus INTEGER, dbDescription TEXT, dbCreatedUserId INTEGER, dbCreatedDate DATETIME, dbModifiedUserId INTEGER, dbModifiedDate DATETIME);
+CREATE TABLE AdHocExeImages (dbID INTEGER PRIMARY KEY, dbID_PI_AdHocExecution INTEGER REFERENCES AdHocExecution, dbFileBytes BLOB, dbCreatedUserId INTEGER, dbModifiedUserId INTEGER);
+ALTER TABLE Establishment ADD COLUMN Lattitude NUMERIC;
+ALTER TABLE Establishment ADD COLUMN Longitude NUMERIC;
 -- ===== part X13b (issue 13) =====
+CREATE TABLE InspectionLog (InspectionLogId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, ScheduleId INTEGER, IsErp INTEGER, CaptureLog TEXT, LogDate DATETIME);
+CREATE TABLE EntidadesInspection (EntidadesInspectionId INTEGER PRIMARY KEY, ProjectId INTEGER, EntityId INTEGER REFERENCES Entity, EntityTypeId INTEGER);
+ALTER TABLE Transactions ADD COLUMN PaymentId INTEGER;
+ALTER TABLE Transactions ADD COLUMN PaymentType TEXT;
+ALTER TABLE Transactions ADD COLUMN UpdatedBy INTEGER;
+ALTER TABLE PIServiceTypes ADD COLUMN IsDefault INTEGER DEFAULT 0;

@@ -1,6 +1,6 @@
 Namespace TELTATRA.Business.CHReports
     ''' Inspections per status, with the answers given in them.
-    Public Class ReportSchedule
+    Partial Public Class ReportSchedule
         Property Status As String
         Property ScheduleCount As Integer
         Property AnswerCount As Integer

@@ -12,7 +12,7 @@ Namespace TELTATRA.Business
                 whoValues.Concat({DataHelper.Contains(entityName), dateFrom, dateTo, DataHelper.Contains(searchText), isShowClosedInspection, statusId, productId, projectId}).ToArray())
         End Function
 
-        Function GetScheduledProjectsWithPaging(technicianId As Integer, entityName As String, dateFrom As Date, dateTo As Date, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, searchText As String, isShowClosedInspection As Boolean, statusId As Integer, productId As Integer, allInspection As Integer, projectId As Integer) As List(Of ScheduledProjects)
+        Function GetScheduledProjectsWithPaging(technicianId As Integer, entityName As String, dateFrom As Date, dateTo As Date, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, searchText As String, isShowClosedInspection As Boolean, statusId As Integer, productId As Integer, allInspection As Integer, Optional projectId As Integer = 0) As List(Of ScheduledProjects)
             Return Agenda(OwnOrClient, {technicianId, allInspection, technicianId}, entityName, dateFrom, dateTo, searchText, isShowClosedInspection, statusId, productId, projectId, startIndex, pageSize, recordCount)
         End Function
 

@@ -63,7 +63,7 @@ Namespace TELTATRA.Business
         End Function
 
         ''' 0 or empty: any; the day only where IsNeedScheduleDate.
-        Shared Function GetAgendamentorFilterList(p_projectid As Integer, p_projectobjectid As Integer, ReferenceNo As String, ChecklistId As Long, Scheduledate As DateTime, p_TechnicoID As Integer, IsNeedScheduleDate As Boolean) As List(Of BLAgendamentor)
+        Shared Function GetAgendamentorFilterList(p_projectid As Integer, p_projectobjectid As Integer, ReferenceNo As String, ChecklistId As Long, Scheduledate As DateTime?, p_TechnicoID As Integer, IsNeedScheduleDate As Boolean) As List(Of BLAgendamentor)
             Return Find(Of BLAgendamentor)("? IN (0, v.entityId) AND ? IN (0, establishmentId) AND ifnull(?, '') IN ('', scheduleCode) AND ? IN (0, checklistId) AND (NOT ? OR date(scheduleDate) = date(?)) AND ? IN (0, inspectorId) ORDER BY scheduleDate",
                 p_projectid, p_projectobjectid, ReferenceNo, ChecklistId, IsNeedScheduleDate, Scheduledate, p_TechnicoID)
         End Function

@@ -5,6 +5,9 @@ Namespace TELTATRA.Business
             Reprovado = 1
             AprovadoParcial = 2
             Aprovado = 3
+            [False] = Reprovado
+            GloballyNegative = AprovadoParcial
+            GloballyPositive = Aprovado
         End Enum
 
         Property ID As Long

@@ -1,10 +1,13 @@
 Namespace TELTATRA.Business
     ''' Files kept under the FileFolder setting, one subfolder a file type.
-    Public Class BLFile
+    Partial Public Class BLFile
         Public Enum FileType
             None = -1
             Inspection = 3
             Signatures = 4
+            ClientImages = 5
+            CKEditor = 6
+            Images = 7
         End Enum
 
         Public Shared Function GetFilePath(fileName As String, fileType As Integer) As String

@@ -14,7 +14,7 @@ Namespace TELTATRA.Business
             Dim terms = DataHelper.Query(Of BLFormulaConfigDetails)("SELECT f.*, (SELECT Scale FROM ChecklistExecutionDetails a WHERE a.ID_PI_ChecklistConfiguration = f.ChecklistConfigId AND a.ID_PI_ChecklistExecution = (SELECT ID_PI_ChecklistExecution FROM ChecklistExecutionDetails WHERE ID = ?)) AS Value " &
                                                                    "FROM FormulaConfigDetails f WHERE FormulaHeaderId = ? ORDER BY SortOrder", executionDetailID, formulaHeaderId)
             formulaText = String.Join(" ", terms.Select(Function(term) term.Expression))
-            Return terms.Where(Function(term) dynamicOnly <> 1 OrElse term.IsDynamic).ToList()
+            Return terms.Where(Function(term) dynamicOnly = 0 OrElse term.IsDynamic).ToList()
         End Function
     End Class
 End Namespace

@@ -3,6 +3,7 @@ Namespace TELTATRA.Business
     Public Class BLSHLOK_UI
         Inherits ConfigRecord(Of BLSHLOK_UI)
         Enum UI_Type
+            Common = 0
             Web = 1
             Mobile = 2
         End Enum

@@ -1,6 +1,6 @@
 Namespace TELTATRA.Business
     ''' A question of a checklist with the answer an inspection gave it.
-    Public Class BLSimpleExecution
+    Partial Public Class BLSimpleExecution
         Property QuestionId As Long
         Property Question As String
         Property AnswerId As Long?

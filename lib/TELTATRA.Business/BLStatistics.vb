@@ -1,6 +1,6 @@
 Namespace TELTATRA.Business
     ''' Answers given (d: answer a to question q) in inspections s of the period (Nothing: open), question containing the filter; ids 0: any.
-    Public Class BLStatistics
+    Partial Public Class BLStatistics
         Private Const Answers = " FROM ChecklistExecutionDetails d JOIN CheckListConfig a ON a.ID = ID_PI_ChecklistConfiguration LEFT JOIN CheckListConfig q ON q.ID = a.ParentId JOIN ChecklistExecution e ON e.ID = ID_PI_ChecklistExecution " &
             "JOIN Schedule s ON scheduleId = ID_CH_tblAgendamentor JOIN Establishment USING (establishmentId) WHERE ifnull(date(scheduleDate), '') BETWEEN ifnull(date(?), '') AND ifnull(date(?), '9') AND ifnull(q.Description, '') LIKE ? AND "
         Private Const Given = "SELECT d.*, scheduleId AS AgendamentorId, scheduleCode AS ReferenceNumber, scheduleDate, q.ID AS QuestionId, q.Description AS Question, a.ID AS AnswerId, a.Description AS Answer" & Answers

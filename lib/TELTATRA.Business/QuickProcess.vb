@@ -1,5 +1,5 @@
 Namespace TELTATRA.Business
-    Public Class QuickProcess
+    Partial Public Class QuickProcess
         Property dbProjectId As Long
         Property dbEstablishmentID As Long
         Property dbChecklistId As Integer
