@@ -1,6 +1,6 @@
 Namespace TELTATRA.Business
     ''' Files kept under the FileFolder setting, one subfolder a file type.
-    Public Class BLFile
+    Partial Public Class BLFile
         Public Enum FileType
             None = -1
             Inspection = 3
@@ -9,6 +9,9 @@ Namespace TELTATRA.Business
             Layout = 6
             OutputLayout = 7
             IPad = 8
+            ClientImages = 9
+            CKEditor = 10
+            Images = 11
         End Enum
 
         Public Shared Function GetFilePath(fileName As String, fileType As Integer) As String

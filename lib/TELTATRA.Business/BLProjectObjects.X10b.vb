@@ -1,10 +1,5 @@
 Namespace TELTATRA.Business
     Partial Public Class BLProjectObjects
-        ''' The object's inspections.
-        Function GetProjectObjectDetails(objectId As Integer) As List(Of ProjectObjectDetails)
-            Return DataHelper.Query(Of ProjectObjectDetails)("SELECT scheduleId, v.entityId AS ProjectId, entityName AS ProjectName, establishmentId AS ProjectObjectId, establishmentName AS ProjectObjectName, o.address, checklistName, technician, scheduleDate, status" &
-                BLAgendamentor.Joins & "establishmentId = ? ORDER BY scheduleDate, scheduleId", objectId)
-        End Function
 
         ''' An object of one of the client's projects, new while its id is 0; 0 where the project or object is not the client's, or its code is another object's of the project.
         Function SaveProjectObject(clientId As Integer, languageId As Integer, verticalId As Integer, loData As PI.Entity.ProjectObjects) As Integer

@@ -1,4 +1,5 @@
 Namespace TELTATRA.Business
+    ''' An object's details as the NIF lookup service gives them.
     Public Class EstablishmentService
         Property EstablishmentId As Long
         Property TitleId As Long
