@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class AdminTemplate
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class BMConfiguration
+
+    End Class
+End Namespace

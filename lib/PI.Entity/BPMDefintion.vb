@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class BPMDefintion
+
+    End Class
+End Namespace

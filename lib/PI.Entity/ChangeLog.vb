@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ChangeLog
+
+    End Class
+End Namespace

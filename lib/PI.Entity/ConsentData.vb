@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ConsentData
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class DocumentNumberManagement
+
+    End Class
+End Namespace

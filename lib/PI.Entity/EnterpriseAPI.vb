@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EnterpriseAPI
+
+    End Class
+End Namespace

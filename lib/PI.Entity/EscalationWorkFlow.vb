@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class EscalationWorkFlow
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class ImmediateSupervisors
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class OrgHierarchy
+
+    End Class
+End Namespace

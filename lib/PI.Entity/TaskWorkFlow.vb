@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class TaskWorkFlow
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace PI.Entity
+    Public Class TransparencyData
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class AssetSeals
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLInspectionCommunication
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLJobs_History
+
+    End Class
+End Namespace

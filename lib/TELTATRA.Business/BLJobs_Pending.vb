@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLJobs_Pending
+
+    End Class
+End Namespace

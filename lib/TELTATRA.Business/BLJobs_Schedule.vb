@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLJobs_Schedule
+
+    End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class BLObjectInspectionHistory
+
+    End Class
+End Namespace

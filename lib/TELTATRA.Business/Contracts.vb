@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class Contracts
+
+    End Class
+End Namespace

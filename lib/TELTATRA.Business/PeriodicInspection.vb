@@ -1,0 +1,5 @@
+Namespace TELTATRA.Business
+    Public Class PeriodicInspection
+
+    End Class
+End Namespace
