@@ -484,3 +484,5 @@ ALTER TABLE ExternalUser ADD COLUMN PasswordChangedDate DATETIME;
 ALTER TABLE Users ADD COLUMN PasswordChangedDate DATETIME;
 ALTER TABLE Lookup ADD COLUMN ParentId INTEGER DEFAULT 0;
 ALTER TABLE Lookup ADD COLUMN ParentId1 INTEGER DEFAULT 0;
+-- ===== part X21a (issue 21) =====
+-- ===== part X21b (issue 21) =====
