@@ -18,7 +18,8 @@ Public Class HostFactory
     Public Shared Function Configure(host As ServiceHost) As ServiceHost
         Dim binding As New BasicHttpBinding() With {.MaxReceivedMessageSize = Integer.MaxValue}
         binding.ReaderQuotas.MaxArrayLength = Integer.MaxValue
-        For Each contract In host.Description.ServiceType.GetInterfaces().Where(Function(i) i.IsDefined(GetType(ServiceContractAttribute), False))
+        ' A contract another contract inherits is served by that one's endpoint: under Mono two endpoints for one action fail every call ("System error.").
+        For Each contract In host.Description.ServiceType.GetInterfaces().Where(Function(i) i.IsDefined(GetType(ServiceContractAttribute), False) AndAlso Not host.Description.ServiceType.GetInterfaces().Any(Function(other) other IsNot i AndAlso i.IsAssignableFrom(other)))
             host.AddServiceEndpoint(contract, binding, "")
         Next
         host.Description.Behaviors.Find(Of ServiceDebugBehavior)().IncludeExceptionDetailInFaults = True

@@ -297,7 +297,7 @@ Partial Public Class PropertyInspector
                                        BusinessverticalsID As Long, AttributeFamilyId As Long?, PIServiceTypeId As Integer, Description As String, MenuCode As String, Optional menuImagePath As String = "") As String Implements ServiceContract.IPropertyInspector.CheckProductAsMenu
         ' There is no Try block. menuImagePath defaults to an empty string when the caller leaves
         ' it out, and that value is forwarded as it is.
-        Dim BLPIServiceTypes As New BLPIServiceTypes()
+        Dim BLPIServiceTypes As New PI.Business.BLPIServiceTypes()
         Dim msg As String = BLPIServiceTypes.CheckProductAsMenus(UserId, VerticalId, LanguageId, ClientId, BusinessverticalsID, AttributeFamilyId, PIServiceTypeId, Description, MenuCode, menuImagePath)
         Return msg
     End Function

@@ -17,7 +17,7 @@ Public Class PropertyInspectorNotificationTests
 
     <Fact>
     Sub NotificationMails()
-        DataHelper.Execute("INSERT INTO ContractAssets VALUES (1, 1, 1, 'Boiler', 'a@b.c', date('now', '+5 days'), NULL), (2, 1, 1, 'Lift', 'b@b.c', '2099-01-01', NULL);
+        DataHelper.Execute("INSERT INTO ContractAssets (ID, ClientId, VerticalId, Description, Email, ExpiryDate, ServiceDate) VALUES (1, 1, 1, 'Boiler', 'a@b.c', date('now', '+5 days'), NULL), (2, 1, 1, 'Lift', 'b@b.c', '2099-01-01', NULL);
             INSERT INTO ServiceCommunicationTemplate VALUES (7, 1, 1, 1, 'Due', 'Service', '{Description} is due')")
         Dim folder = Directory.CreateDirectory("/tmp/teltatra-test-mail"), mails = folder.GetFiles().Length
         Run(Sub(service)

@@ -1,5 +1,5 @@
 Namespace PI.Business
-    Public Class BLDocuments
+    Partial Public Class BLDocuments
         ''' Product 0: any.
         Function GetAllDocumentList(productId As Integer, clientId As Integer, search As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long) As List(Of PI.Entity.Documents)
             Dim count As Integer

@@ -7,6 +7,10 @@ Namespace PI.Entity
         Property Email As String
         Property ExpiryDate As Date?
         Property ServiceDate As Date?
+        Property ContractId As Long
+        Property AssetMasterId As Long
+        Property EntityId As Long
+        Property BrandId As Long
     End Class
 
     Public Class ServiceCommunicationTemplate

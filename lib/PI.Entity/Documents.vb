@@ -5,5 +5,6 @@ Namespace PI.Entity
         Property ProductId As Integer
         Property Description As String
         Property FileName As String
+        Property DocumentGuid As String
     End Class
 End Namespace

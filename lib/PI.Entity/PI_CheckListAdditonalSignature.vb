@@ -5,5 +5,8 @@ Namespace PI.Entity
         Property Name As String
         Property Signature As String
         Property UserId As Long
+        Property ServiceTypeId As Integer
+        Property Code As String
+        Property Description As String
     End Class
 End Namespace

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports PI.Entity
 
 Namespace TELTATRA.Business
-    Public Class BLAssets
+    Partial Public Class BLAssets
         ''' Each row as its column values (NULL: Nothing).
         Shared Function AsDictionaries(table As DataTable) As List(Of Dictionary(Of String, Object))
             Return table.Rows.Cast(Of DataRow)().Select(Function(row) table.Columns.Cast(Of DataColumn)().ToDictionary(Function(column) column.ColumnName, Function(column) If(row.IsNull(column), Nothing, row(column)))).ToList()

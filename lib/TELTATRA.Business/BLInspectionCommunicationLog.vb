@@ -14,5 +14,10 @@ Namespace TELTATRA.Business
             entity.LogDate = BaseBusiness.GetCurrentDateTime(entity.LogDate)
             Return DataHelper.Insert("InspectionCommunicationLog", entity) > 0
         End Function
+
+        ''' scheduleId 0: the errors of every inspection of the job.
+        Function GetErrorlog(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, jobCompletedId As Integer, scheduleId As Long) As List(Of BLInspectionCommunicationLog)
+            Return DataHelper.Page(Of BLInspectionCommunicationLog)("SELECT * FROM InspectionCommunicationLog WHERE JobCompletedId = ? AND ? IN (0, ScheduleId)", pageIndex, pageSize, recordCount, "LogDate", jobCompletedId, scheduleId)
+        End Function
     End Class
 End Namespace

@@ -13,5 +13,9 @@ Namespace TELTATRA.Business
             entity.LogDate = BaseBusiness.GetCurrentDateTime(entity.LogDate)
             Return DataHelper.Insert("Jobs_CompletedLog", entity) > 0
         End Function
+
+        Function GetErrorlog(completedId As Long) As List(Of BLJobs_CompletedLog)
+            Return DataHelper.Query(Of BLJobs_CompletedLog)("SELECT * FROM Jobs_CompletedLog WHERE JobCompletedId = ? ORDER BY LogDate", completedId)
+        End Function
     End Class
 End Namespace

@@ -44,7 +44,7 @@ Namespace TELTATRA.Business
         End Function
     End Class
 
-    Public Class BLContractAssets
+    Partial Public Class BLContractAssets
         ''' Expiry (conditionField 1, else service) date within durationDays; not yet sent the template unless isReSend.
         Function GetEmailNotificationsList(clientId As Integer, verticalId As Integer, languageId As Integer, userId As Integer, serviceTemplateId As Long, conditionField As Integer, durationDays As Integer, isReSend As Boolean) As List(Of ContractAssets)
             Return DataHelper.Query(Of ContractAssets)("SELECT * FROM ContractAssets WHERE ClientId = ? AND VerticalId = ? AND date(CASE ? WHEN 1 THEN ExpiryDate ELSE ServiceDate END) BETWEEN date('now') AND date('now', ? || ' days') " &

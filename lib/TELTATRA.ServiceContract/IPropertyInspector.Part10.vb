@@ -55,7 +55,7 @@ Namespace TELTATRA.ServiceContract
         Function CheckAlreadyExists(entities As BLAssociatedEntities) As Boolean
         <OperationContract()>
         Function SaveJobSchedule(entity As BLJobs_Schedule, ByRef messageKey As String) As Long
-        <OperationContract()>
+        <OperationContract(), ServiceKnownType(GetType(QueryableList(Of BLJobs_Schedule))), KnownTypesBehavior>
         Function GetAllActiveSchedule() As IQueryable(Of BLJobs_Schedule)
         <OperationContract()>
         Function GetJobSchedulePagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, startDate As Date, endDate As Date, startTime As Date, communicationType As String) As List(Of BLJobs_Schedule)
@@ -176,7 +176,7 @@ Namespace TELTATRA.ServiceContract
         Function DeleteSupervisorRecord(ID As Integer, EntityID As Long) As Boolean
         <OperationContract()>
         Function SaveSupervisorMapping(ObjData As PI.Entity.ImmediateSupervisors) As Integer
-        <OperationContract()>
+        <OperationContract(), ServiceKnownType(GetType(List(Of PI.Entity.Lookup))), KnownTypesBehavior>
         Function GetMultipleEntityUsers(loginClientID As Integer, languageID As Integer, vertical As Integer, loginUserId As Integer, iD_PI_Entity As Integer, immediateSupervisorID As Integer) As Object
         <OperationContract()>
         Function GetSupervisorMappingPaging(loginClientID As Integer, languageID As Integer, vertical As Integer, loginUserId As Integer, filterCondition As String, pageSize As Integer, pageIndex As Integer, iD_PI_Entity As Integer, ByRef recordCount As Long) As List(Of PI.Entity.ImmediateSupervisors)
