@@ -1,6 +1,9 @@
 Namespace PI.Entity
-    ''' A task workflow run (TaskWorkflowExecution) with one of its activities (TaskWorkflowExecutionDetails).
+    ''' A client's task workflow (table TaskWorkFlow), or a workflow run (TaskWorkflowExecution) with one of its activities (TaskWorkflowExecutionDetails).
     Public Class TaskWorkFlow
+        Property ID As Long
+        Property ClientId As Integer
+        Property AnswerId As Long
         Property TaskWorkflowExecutionId As Long
         Property WorkflowId As Long
         Property TaskTypeId As Integer
