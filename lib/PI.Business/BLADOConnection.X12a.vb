@@ -1,5 +1,3 @@
-Imports iTextSharp.text
-Imports iTextSharp.text.pdf
 Imports PI.Entity
 
 Namespace PI.Business
@@ -95,19 +93,7 @@ Namespace PI.Business
                 "AND ? IN (0, v.productId) AND ? IN (0, v.checklistId) AND (ifnull(?, '') = '' OR ',' || ? || ',' LIKE '%,' || v.entityId || ',%') AND date(v.scheduleDate) BETWEEN date(ifnull(nullif(?, ''), '0001-01-01')) AND date(ifnull(nullif(?, ''), '9999-12-31')) ORDER BY v.scheduleDate",
                 clientId, verticalId, productId, checklistId, entityId, entityId, startDate, endDate)
             If list.Rows.Count = 0 Then Return ""
-            Dim path = Directory.CreateDirectory(TELTATRA.Business.BaseBusiness.GetSetting("FileFolder")).FullName & "/Inspections" & Guid.NewGuid().ToString() & ".pdf"
-            Using stream As New FileStream(path, FileMode.Create)
-                Dim document As New Document(PageSize.A4.Rotate())
-                PdfWriter.GetInstance(document, stream)
-                document.Open()
-                Dim grid As New PdfPTable(list.Columns.Count)
-                For Each value In list.Columns.Cast(Of DataColumn).Select(Function(column) CObj(column.ColumnName)).Concat(list.Rows.Cast(Of DataRow).SelectMany(Function(row) row.ItemArray))
-                    grid.AddCell(Convert.ToString(value))
-                Next
-                document.Add(grid)
-                document.Close()
-            End Using
-            Return path
+            Return WritePdf(list, "Inspections")
         End Function
 
         ''' The answer changes of the execution, project and checklist (each 0: any), each with the answer's images.
