@@ -1,6 +1,3 @@
-Imports DocumentFormat.OpenXml.Packaging
-Imports DocumentFormat.OpenXml.Wordprocessing
-
 Namespace TELTATRA.Business
     Public Class BLReportGeneration
         ''' The inspection's report under the FileFolder setting: a title (checklist, code, object, result), then a table of its answers; format "PDF" gives a PDF,
@@ -11,24 +8,7 @@ Namespace TELTATRA.Business
             If title = "" Then Return Nothing
             reportTemplateCode = CLng(If(DataHelper.Scalar("SELECT RelatorioTemplateId FROM RelatorioTemplate WHERE RelatorioTemplateId = ? OR ? = 0 AND ChecklistId = (SELECT checklistId FROM Schedule WHERE scheduleId = ?)", reportTemplateId, reportTemplateId, scheduleId), 0))
             Dim answers = DataHelper.Table("SELECT c.Description AS Question, d.Scale, d.Observations, d.NonConfirmation" & InspectionStatistics.Answers & " AND c.ID NOT NULL ORDER BY c.SortOrder, d.ID", scheduleId)
-            Dim cells = {answers.Columns.Cast(Of DataColumn).Select(Function(column) column.ColumnName).ToArray()}.Concat(answers.Rows.Cast(Of DataRow).Select(Function(row) row.ItemArray.Select(Function(value) Convert.ToString(value)).ToArray())).ToList()
-            Dim filePath = BLFile.GetFilePath("Report" & scheduleId & If(format = "PDF", ".pdf", ".docx"), BLFile.FileType.None)
-            If format = "PDF" Then
-                Using stream = File.Create(filePath), pdf As New iTextSharp.text.Document()
-                    iTextSharp.text.pdf.PdfWriter.GetInstance(pdf, stream)
-                    pdf.Open()
-                    pdf.Add(New iTextSharp.text.Paragraph(title))
-                    Dim grid As New iTextSharp.text.pdf.PdfPTable(cells(0).Length)
-                    cells.SelectMany(Function(line) line).ToList().ForEach(Sub(value) grid.AddCell(value))
-                    pdf.Add(grid)
-                End Using
-            Else
-                Using document = WordprocessingDocument.Create(filePath, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
-                    document.AddMainDocumentPart().Document = New Document(New Body(New Paragraph(New Run(New Text(title))),
-                        New Table(cells.Select(Function(line) New TableRow(line.Select(Function(value) New TableCell(New Paragraph(New Run(New Text(value))))))))))
-                End Using
-            End If
-            Return filePath
+            Return PI.Business.BLReport.WriteReport("Report" & scheduleId, title, answers, format)
         End Function
 
         ''' The default report formats of the clients' products and checklists.
