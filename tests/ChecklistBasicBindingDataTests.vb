@@ -107,8 +107,8 @@ Public Class ChecklistBasicBindingDataTests
     <Fact>
     Sub LookupsAndMasterData()
         DataHelper.Execute("INSERT INTO PIServiceTypes (ClientId, Description, IsDefault) VALUES (1, 'Gas', 0), (1, 'Lift', 1); INSERT INTO Title (Description) VALUES ('Dr');
-            INSERT INTO CheckListConfig (ID_PI_Checklist, Description, IsActive) VALUES (1, 'Old', 0)")
-        Run(Sub(service) Assert.Equal("Gas Gas 2 Lift Lift Old Dr Shop 1 True", String.Join(" ", service.GetAllServiceTypes().Single().checklistName, service.GetPublicServiceTypes().Single().checklistName,
+            INSERT INTO CheckListConfig (ID_PI_Checklist, Description, IsActive) VALUES (1, 'Old', 0); INSERT INTO ProjectServices (ProjectObjectId, ServiceId) VALUES (1, 1)")
+        Run(Sub(service) Assert.Equal("Gas Gas Gas 2 Lift Lift Old Dr Shop 1 True", String.Join(" ", service.GetAllServiceTypes().Single().checklistName, service.GetPublicServiceTypes().Single().checklistName, service.GetPIProjectService(1).Single().checklistName,
             service.GetAllPIServiceTypes(1).Count, service.GetPIServcieType(2).Single().Description, service.GetDefaultProduct().Description, service.GetDeActiveCheckList(1).Description,
             service.GetAllTitle().Single().Description, service.GetLookUpWindowData(1, 5, count, "", 2, "sh", 0, 1).Single().Description, count, service.GetDeActiveCheckList(1, 9) Is Nothing)))
     End Sub

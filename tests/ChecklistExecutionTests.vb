@@ -52,7 +52,7 @@ Public Class ChecklistExecutionTests
         Assert.Equal({id, 0}, Run(Function(c) c.GetConfiqurationInitialSetWithExecutionSet(7, 1, sched)).Select(Function(n) If(n.Execution?.ID, 0)))
         Assert.Equal(1, Run(Function(c) c.GetConfiqurationParentSetWithExecutionSet(1, 7, sched)).Single().ID)
         Assert.Equal("dirty", Run(Function(c) c.GetConfiqurationCurrentSetWithExecution(3, sched))(0).Execution.Observations)
-        Assert.Equal({"1/2", "0/2", "2", "dirty", Nothing}, {Run(Function(c) c.GetExecutionCount(exe, 7)), Run(Function(c) c.GetExecutionCount(9, 7)), Run(Function(c) c.GetLastExecutedData(exe)), Run(Function(c) c.GetAlert(2)), Run(Function(c) c.GetAlert(3))})
+        Assert.Equal({"1/2", "0/2", "2", Nothing, "dirty", Nothing}, {Run(Function(c) c.GetExecutionCount(exe, 7)), Run(Function(c) c.GetExecutionCount(9, 7)), Run(Function(c) c.GetLastExecutedData(exe)), Run(Function(c) c.GetLastExecutedData(999)), Run(Function(c) c.GetAlert(2)), Run(Function(c) c.GetAlert(3))})
         Assert.Equal(id, Run(Function(c) c.GetExecutionChildList(exe, 0, 1)).Single().ID)
         Assert.Equal({True, False}, {Run(Function(c) c.LITE_CheckAllowMultipleAnswer(exe, id, 1)), Run(Function(c) c.LITE_CheckAllowMultipleAnswer(exe, 0, 1))})
         PI.Data.DataHelper.Execute("INSERT INTO RiskFactor VALUES (4, 1, 'Fire'); INSERT INTO RiskScale VALUES (1, 4, 9, 'High')")

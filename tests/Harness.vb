@@ -24,6 +24,7 @@ Public Class Harness
         Dim clientConfiguration = field.GetValue(Nothing)
         Dim unused As New System.Web.HttpContext(New System.Web.Hosting.SimpleWorkerRequest("/", AppDomain.CurrentDomain.BaseDirectory, "", "", TextWriter.Null))
         field.SetValue(Nothing, clientConfiguration)
+        Directory.CreateDirectory("/tmp/teltatra-test-mail")
         OutsideServices.Server.Start(New Uri(ConfigurationManager.AppSettings("OutsideServicesURL")).Port)
     End Sub
 

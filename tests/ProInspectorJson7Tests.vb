@@ -104,6 +104,7 @@ Public Class ProInspectorJson7Tests
         Dim errorCode = ""
         Dim hall As New ProjectObjects With {.entityId = 1, .establishmentCode = "O2", .establishmentName = "Hall"}
         Dim id = Run(Function(c) c.SaveProjectObject(1, 1, 1, hall))
+        Assert.True(Run(Function(c) c.GetAllProjectObject(1, 1, 1, 1, "hal", 10, 1, count)).Contains("Hall"))
         Dim scheduleIds = Run(Function(c) c.SaveMultipleProjectObject(1, 1, 1, 1, 1, 7, 0, #3/9/2026#, #3/9/2026 9:00#, #3/9/2026 10:00#, {New ProjectObjects With {.establishmentCode = "O3"}, hall}.ToList(), errorCode))
         Assert.Equal("1 RecordAlreadyExists", scheduleIds.Count & " " & errorCode)
         Dim service As New ProjectServices With {.ProjectObjectId = id + 1, .ServiceId = 7}

@@ -8,11 +8,11 @@ Public Class ProInspectorJson9Tests
     Private ReadOnly harness As New Harness()
     Private count As Long
 
-    ''' Entity 1, object 1, sub-object 2, inspection 1 (checklist 7, product 3, execution 5).
+    ''' Entity 1, object 1, sub-object 2, inspection 1 (checklist 7: question 1, answer 2; product 3, execution 5).
     Public Sub New()
         DataHelper.Execute("INSERT INTO Entity (clientId, verticalId, entityName, NIF, TechnicoId) VALUES (1, 1, 'Acme', '501', 1);
             INSERT INTO Establishment (clientId, entityId, parentId) VALUES (1, 1, NULL), (1, 1, 1); INSERT INTO Checklist (checklistId, clientId) VALUES (7, 1);
-            INSERT INTO CheckListConfig (ID_PI_Checklist) VALUES (7); INSERT INTO Schedule (clientId, establishmentId, checklistId, productId) VALUES (1, 2, 7, 3);
+            INSERT INTO CheckListConfig (ID_PI_Checklist, ParentId) VALUES (7, 0), (7, 1); INSERT INTO Schedule (clientId, establishmentId, checklistId, productId) VALUES (1, 2, 7, 3);
             INSERT INTO ChecklistExecution (ID, ID_CH_tblAgendamentor) VALUES (5, 1)")
     End Sub
 
@@ -79,7 +79,7 @@ Public Class ProInspectorJson9Tests
         Assert.Equal({1L, 0L}, {asset, asset}.Select(Function(item) Run(Function(c) c.SaveInspectionAsset(1, 1, 1, 1, item))))
         Dim ids = Run(Function(c) c.GetInspectionAssets(1, 1, 1, 1, 1)).Select(Function(item) item.InspectionAssetsId).ToList()
         Assert.Equal("False5", Run(Function(c) c.ValidateInspectionAssetDefaultAnswers(1, 1, 1, 1, 1, ids, errorCode)).Single().IsValid & errorCode)
-        DataHelper.Execute("INSERT INTO ChecklistExecutionDetails (ID_PI_ChecklistConfiguration, ID_PI_InspectionAssets) VALUES (1, ?)", ids(0))
+        DataHelper.Execute("INSERT INTO ChecklistExecutionDetails (ID_PI_ChecklistConfiguration, ID_PI_InspectionAssets) VALUES (2, ?)", ids(0))
         Assert.Equal("Completed", Run(Function(c) c.CompleteAssetsInspection(1, 1, 1, 1, 1, ids, info, errorCode)).Single().Status)
         Assert.Equal({"0", "Completed", 1}, {errorCode, DataHelper.Scalar("SELECT status FROM Schedule"), info.ExecutedQuestionCount})
     End Sub

@@ -51,11 +51,10 @@ Public Class PropertyInspector17Tests
     End Sub
 
     <Fact> Sub Translations()
-        Dim path = harness.DataDirectory & "/t"
-        File.WriteAllText(path, "Open,Open it")
-        Check("", {1L, True, "Save all", 1L, 2L, True, 1L, False, 2}, Function(service) {service.SaveTranslationsForDeviceTypes(0, 0, 1, 1, "WEB", "Save", "Save it"),
+        File.WriteAllText(harness.DataDirectory & "/t", "Open,Open it")
+        Check("", {1L, True, "Save all", 1L, 2L, True, 1L, False, False, "InvalidFile", 2}, Function(service) {service.SaveTranslationsForDeviceTypes(0, 0, 1, 1, "WEB", "Save", "Save it"),
         service.ReplaceTranslations(1, 1, 1, False, "it", "all", 0, 9, Nothing, total), service.GetAllTranslation(1, 1, 1, False, "", "sav", 0, 9, Nothing, total).Single().ResourceValue, service.GetTranslation(2).ClientId,
-        service.SaveClientTranslations(1, 1, "Keep", False), service.SaveImportTranslation(1, 1, "d", 1, 1, path, "", "", "", 1, key, newId), newId,
-        service.SaveImportTranslation(1, 1, "d", 1, 1, path, "", "", "", 1, key, newId), service.GetReplaceTranslations(1, 1, 1, False, "", 0, 9, Nothing, total).Count})
+        service.SaveClientTranslations(1, 1, "Keep", False), service.SaveImportTranslation(1, 1, "d", 1, 1, harness.DataDirectory, "t", "", "t", 1, key, newId), newId,
+        service.SaveImportTranslation(1, 1, "d", 1, 1, harness.DataDirectory, "t", "", "t", 1, key, newId), service.SaveImportTranslation(1, 1, "e", 1, 1, harness.DataDirectory, "x", "", "x", 1, key, newId), key, service.GetReplaceTranslations(1, 1, 1, False, "", 0, 9, Nothing, total).Count})
     End Sub
 End Class

@@ -36,11 +36,11 @@ Public Class PropertyInspector6Tests
     <Fact>
     Sub ReportGeneration()
         Run(Sub(service)
-            Dim number As String = Nothing, key As String = Nothing
+            Dim number As String = Nothing, key As String = Nothing, count As Integer
             Dim report As New BLGerarRelatorio With {.CheckListExecutionId = 6, .ReportDate = #3/1/2026#}
             Assert.Equal({True, False, True, True}, {service.InsertReprotInProgress("T", 1), service.InsertReprotInProgress("T", 1), service.IsReportInProgress(1), service.DeleteReprotInProgress(1)})
             Assert.Equal({"RecordSavedSuccessfully", "2026/0001", "RecordAlreadyExists", 1L}, {service.InsertGerarRelatorios(report, number), number, service.InsertGerarRelatorios(report, number), service.InsertStaticContent(New BLStaticContent With {.RptGenId = 1}, key)})
-            Assert.Equal({"RecordDeletedSuccessfully", 0}, {service.DeleteGerarRelatorios(1), service.GetStaticReportGenData(1).Count})
+            Assert.Equal({1, 1, "RecordNotFound", "RecordDeletedSuccessfully", 0}, {service.GetGerarRelatorioPagingData(1, 10, count, "2026", 0).Count, count, service.DeleteGerarRelatorios(0), service.DeleteGerarRelatorios(1), service.GetStaticReportGenData(1).Count})
         End Sub)
     End Sub
 

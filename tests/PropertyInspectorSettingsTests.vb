@@ -46,6 +46,11 @@ Public Class PropertyInspectorSettingsTests
         Run(Inspection, Sub(s) Assert.Equal({1, 1L, Nothing, False, "admin"}, {s.GetUnscheduledInspectionList(1).Count, s.ReInspection(1, 1, Today, Today, 1, 1, "").parentScheduleId, s.ReInspection(1, 9, Today, Today, 1, 1, ""), s.UpdateSchduleTiming(1, 1, Now, Today, 1), s.GetQuickInspectionInfo(2).Technician}))
     End Sub
 
+    <Fact> Sub InspectionsLocation()
+        Run(Inspection & "UPDATE Schedule SET verticalId = 1, establishmentId = 1; INSERT INTO Establishment (establishmentName, Lattitude) VALUES ('Shop', 1); INSERT INTO ChecklistExecution (ID_CH_tblAgendamentor) VALUES (1); INSERT INTO ChecklistExecutionDetails (ID_PI_ChecklistExecution, Lattitude, Longitude) VALUES (1, '40.2', '8.1')",
+            Sub(s) Assert.Equal({"40.2", 1}, {s.GetInspectionsLocationData(1, 1, 1, 0, "", "", Nothing, "", "", 1, 9, n).Tables(0).Rows(0)("Lattitude"), n}))
+    End Sub
+
     <Fact> Sub ResultsAndCertificates()
         Run(Inspection & "UPDATE Schedule SET status = 'Completed', scheduleDate = date(); INSERT INTO CheckListConfig (ID, ParentId, IsPositive) VALUES (1, 0, 0), (2, 0, 1); INSERT INTO ChecklistExecutionDetails (ID_PI_ChecklistConfiguration) VALUES (1)",
             Sub(s) Assert.Equal({1L, 0L, 1}, {s.ChangeResponseToPositive(1, 1, 1, 1, 1), s.ChangeResponseToPositive(1, 1, 1, 1, 1), s.GetCertificateGenerationList(0, 1, 9, n, "", Today, Today, "", "", False, False, "", 0, "", "", Nothing, Nothing, Nothing, 0, "", 0).Count}))

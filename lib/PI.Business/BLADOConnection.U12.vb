@@ -35,7 +35,7 @@ Namespace PI.Business
             Return TablePage("SELECT o.*, (SELECT group_concat(Value, ', ') FROM ProjectObjectAttributes WHERE ProjectObjectId = o.establishmentId AND ? <> 0) AS AttributeValues FROM Establishment o WHERE o.clientId = ? AND ? IN (0, o.entityId) AND ifnull(o.establishmentName, '') LIKE ? " &
                 "AND (? = 0 AND ? = 0 AND NOT ? AND ? = '' AND ? = '' OR EXISTS (SELECT 1 FROM Schedule s WHERE s.establishmentId = o.establishmentId AND ? IN (0, s.scheduleId) AND ? IN (0, s.productId) AND (NOT ? OR ? IN (0, s.inspectorId)) " &
                 "AND (? = '' OR date(s.scheduleDate) >= date(?)) AND (? = '' OR date(s.scheduleDate) <= date(?)))) ORDER BY o.establishmentName", pageIndex, pageSize, recordCount,
-                attributesFamilyId, clientId, projectId, DataHelper.Contains(filterCondition), scheduleId, productId, onlyUserInspections, If(startDate, ""), If(endDate, ""),
+                attributesFamilyId, clientId, projectId, DataHelper.Contains(filterCondition), scheduleId, productId, onlyUserInspections AndAlso userId <> 0, If(startDate, ""), If(endDate, ""),
                 scheduleId, productId, onlyUserInspections, userId, If(startDate, ""), startDate, If(endDate, ""), endDate)
         End Function
 

@@ -30,7 +30,9 @@ Namespace PI.TranslationLayer
         ''' A line "key,value" a text, the client's own; uploadType 2: mobile texts. A description is imported once.
         Function SaveImportTranslation(clientId As Integer, verticalId As Integer, description As String, languageId As Integer, uploadType As Integer, strFilePath As String, filenamewithoutExtension As String, fileExtension As String, savedFilename As String, loginUserId As Integer, ByRef messageKeyCode As String, ByRef importTranslationId As Long) As Boolean
             If Convert.ToInt32(DataHelper.Scalar("SELECT count(*) FROM ImportTranslation WHERE ClientId = ? AND VerticalId = ? AND LanguageId = ? AND Description = ?", clientId, verticalId, languageId, description)) > 0 Then messageKeyCode = "RecordAlreadyExists" : Return False
-            Dim lines = File.ReadAllLines(strFilePath).Where(Function(line) line.Contains(","))
+            Dim filePath = Path.Combine(strFilePath, savedFilename)
+            If Not File.Exists(filePath) Then messageKeyCode = "InvalidFile" : Return False
+            Dim lines = File.ReadAllLines(filePath).Where(Function(line) line.Contains(","))
             importTranslationId = Convert.ToInt64(DataHelper.Scalar("INSERT INTO ImportTranslation (ClientId, VerticalId, LanguageId, Description, UploadType, FileName, CreatedBy, ImportDate) VALUES (?, ?, ?, ?, ?, ?, ?, ?); SELECT last_insert_rowid()", clientId, verticalId, languageId, description, uploadType, savedFilename, loginUserId, Date.Now))
             For Each line In lines
                 SaveForClient(New Business.Translation With {.VerticalId = verticalId, .LanguageId = languageId, .IsMobile = uploadType = 2, .ResourceKey = line.Split(","c)(0), .ResourceValue = line.Substring(line.IndexOf(","c) + 1)}, clientId)

@@ -41,7 +41,7 @@ Namespace TELTATRA.Business
         End Function
 
         Function GetLastExecutedData(executionId As Long) As String
-            Return GetExecutionDetailsdata(0, 0, 0, executionId, 0, 0, 0).LastOrDefault()?.ID_PI_ChecklistConfiguration
+            Return GetExecutionDetailsdata(0, 0, 0, executionId, 0, 0, 0).LastOrDefault()?.ID_PI_ChecklistConfiguration.ToString()
         End Function
 
         Function UpdateFormulaResult(executionDetailsId As Long, formulaResultsHeaderId As Long) As Boolean

@@ -43,11 +43,11 @@ Namespace TELTATRA.Business
 
         Shared Function DeleteGerarRelatorio(GerarRelatorioId As Long) As String
             DataHelper.Execute("DELETE FROM StaticContent WHERE RptGenId = ?", GerarRelatorioId)
-            Return DeleteWhere("? IN (GerarRelatorioId, ParentId)", GerarRelatorioId)
+            Return DeleteWhere("? IN (GerarRelatorioId, ParentId) AND ? <> 0", GerarRelatorioId, GerarRelatorioId)
         End Function
 
         Shared Function GetGerarRelatorioPagingData(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, pAgendamentorStatus As Integer) As List(Of BLGerarRelatorio)
-            Return DataHelper.Page(Of BLGerarRelatorio)("SELECT g.* FROM GerarRelatorio g LEFT JOIN Schedule ON scheduleId = AgendamentorId WHERE ParentId = 0 AND ? IN (0, StatusID) AND ifnull(ReportNumber, '') || ifnull(Description, '') LIKE ?",
+            Return DataHelper.Page(Of BLGerarRelatorio)("SELECT g.* FROM GerarRelatorio g LEFT JOIN Schedule ON scheduleId = AgendamentorId WHERE ParentId = 0 AND ? IN (0, StatusID) AND ifnull(ReportNumber, '') || ifnull(g.Description, '') LIKE ?",
                 pageIndex, pageSize, recordCount, "ReportNumber", pAgendamentorStatus, DataHelper.Contains(filterCondition))
         End Function
 

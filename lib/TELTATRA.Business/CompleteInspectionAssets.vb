@@ -8,7 +8,7 @@ Namespace TELTATRA.Business
 
         ''' An asset is valid when each question of the inspection's checklist has its answer. errorCode: 4 where an id is not the inspection's asset, 5 where answers are missing, else 0.
         Function ValidateInspectionAssetDefaultAnswers(scheduleId As Long, lstInspectionAssetIds As List(Of Long), clientId As Integer, ByRef errorCode As String) As List(Of AssetDefaultAnswersInfo)
-            Dim checks = DataHelper.Query(Of AssetDefaultAnswersInfo)("SELECT a.InspectionAssetsId, a.AssetId, (SELECT count(*) FROM CheckListConfig WHERE ID_PI_Checklist = s.checklistId) AS QuestionCount, " & AnsweredCount &
+            Dim checks = DataHelper.Query(Of AssetDefaultAnswersInfo)("SELECT a.InspectionAssetsId, a.AssetId, (SELECT count(*) FROM CheckListConfig WHERE ID_PI_Checklist = s.checklistId AND ID IN (SELECT ParentId FROM CheckListConfig)) AS QuestionCount, " & AnsweredCount &
                 " FROM InspectionAssets a JOIN Schedule s ON s.scheduleId = a.ScheduleId WHERE a.ScheduleId = ? AND a.ClientId = ? AND a.InspectionAssetsId IN (" & Placeholders(lstInspectionAssetIds) & ")", {CObj(scheduleId), clientId}.Concat(lstInspectionAssetIds.Cast(Of Object)).ToArray())
             checks.ForEach(Sub(check) check.IsValid = check.AnsweredCount >= check.QuestionCount)
             errorCode = If(checks.Count < lstInspectionAssetIds.Distinct().Count(), Business.ErrorCode.ErrorType.ObjectNotExists, If(checks.All(Function(check) check.IsValid), 0, Business.ErrorCode.ErrorType.SuccessWithInvalidResultmessage))
