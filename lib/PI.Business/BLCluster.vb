@@ -23,5 +23,10 @@ Namespace PI.Business
             If CInt(DataHelper.Scalar("SELECT count(*) FROM ClusterRendas WHERE ClusterId = ?", clusterId)) > 0 Then Return False
             Return Delete(clusterId)
         End Function
+
+        ''' The rent (achievement) logs of objects in the cluster: a cluster that has any is in use.
+        Function CheckClusterRendasDependency(clusterId As Integer) As Integer
+            Return DataHelper.Scalar("SELECT count(*) FROM ObjectClusterLog WHERE ClusterID = ?", clusterId)
+        End Function
     End Class
 End Namespace

@@ -1,4 +1,5 @@
 Imports PI.Entity.Transactions
+Imports PI.Entity
 
 Namespace PI.Business
     Public Class BLEntity
@@ -64,6 +65,37 @@ Namespace PI.Business
         ''' The client's entity with the NIF (Nothing: the NIF is free to register).
         Function ValidateEntityRegistrationNIF(clientId As Integer, verticalId As Integer, languageId As Integer, nif As String) As PI.Entity.Entity
             Return DataHelper.QueryFirst(Of PI.Entity.Entity)("SELECT * FROM Entity WHERE clientId = ? AND NIF = ?", clientId, nif)
+        End Function
+
+        ''' The entity's inspections of today; Nothing where there is no such entity.
+        Function ViewEntityDailyReport(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Integer, entityId As Long) As String
+            Dim today = TELTATRA.Business.BaseBusiness.GetCurrentDateTime().Date
+            Dim title = DataHelper.Scalar("SELECT ifnull(entityName, '') || ' ' || ? FROM Entity WHERE entityId = ?", today.ToString("yyyy-MM-dd"), entityId)
+            If title Is Nothing Then Return Nothing
+            Return BLReport.WriteReport("EntityDaily" & entityId, title, DataHelper.Table(BLReport.ProjectInspections & " AND date(s.scheduleDate) = ? ORDER BY s.scheduleDate", entityId, today.ToString("yyyy-MM-dd")), "DOCX")
+        End Function
+
+        Function GetEntitybyId(clientId As Integer, languageId As Integer, verticalId As Long, attFamily As Integer, id As Long) As Dictionary(Of String, Object)
+            Return BLADOConnection.Record(AttributeFamily.Entity, attFamily, clientId, id)
+        End Function
+
+        Function GetAllLookupEntity(clientId As Integer, filterCondition As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer) As List(Of Lookup)
+            Return DataHelper.Page(Of Lookup)("SELECT entityId AS Id, entityName AS Name FROM Entity WHERE clientId = ? AND ifnull(entityName, '') LIKE ?", pageIndex, pageSize, recordCount, "Name", clientId, DataHelper.Contains(filterCondition))
+        End Function
+
+        Function SaveEntity(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Integer, attFamily As Integer, lstAttributeValues As List(Of CustomDictionary)) As Long
+            Return BLADOConnection.SaveRecord(AttributeFamily.Entity, attFamily, clientId, verticalId, userId, lstAttributeValues, 0, 0)
+        End Function
+
+        ''' An entity with objects is kept.
+        Function DeleteEntity(clientId As Integer, verticalId As Integer, id As Long) As Boolean
+            Return DataHelper.Scalar("SELECT count(*) FROM Establishment WHERE entityId = ?", id) = 0 AndAlso BLADOConnection.DeleteRecord(AttributeFamily.Entity, clientId, id) > 0
+        End Function
+
+        ''' The entities mapped to the user; every entity of the user's client where the user has none mapped.
+        Function GetAllEntity(userId As Integer) As List(Of PI.Entity.Entity)
+            Return DataHelper.Query(Of PI.Entity.Entity)("SELECT * FROM Entity WHERE entityId IN (SELECT EntityId FROM UserEntity WHERE UserId = ?) OR (NOT EXISTS (SELECT 1 FROM UserEntity WHERE UserId = ?) " &
+                                                         "AND clientId = (SELECT clientId FROM Users WHERE UserId = ?)) ORDER BY entityName", userId, userId, userId)
         End Function
     End Class
 End Namespace

@@ -1,4 +1,7 @@
 Imports PI.Entity.Transactions
+Imports PI.Entity
+Imports Establishment = PI.Entity.Transactions.Establishment
+Imports TELTATRA.Business
 
 Namespace PI.Business
     Public Class BLObject
@@ -46,6 +49,44 @@ Namespace PI.Business
 
         Function GetEstablishmentEmailbyId(establishmentId As Long) As String
             Return DataHelper.Scalar("SELECT email FROM Establishment WHERE establishmentId = ?", establishmentId)
+        End Function
+
+        ''' The client's entities, objects or assets (by attributes family) of the ids, each as its column values.
+        Function GetBulkObjectbyIds(clientId As Integer, languageId As Integer, verticalId As Long, userId As Integer, attFamily As AttributeFamily, ids() As Long) As List(Of Dictionary(Of String, Object))
+            Dim idList = String.Join(", ", ids.Select(Function(id) "?"))
+            Dim sql = If(attFamily = AttributeFamily.Entity, "SELECT * FROM Entity WHERE clientId = ? AND entityId IN (", If(attFamily = AttributeFamily.Asset, "SELECT * FROM AssetMaster WHERE ClientId = ? AND AssetMasterId IN (", "SELECT * FROM Establishment WHERE clientId = ? AND establishmentId IN ("))
+            Return BLAssets.AsDictionaries(DataHelper.Table(sql & idList & ")", {CObj(clientId)}.Concat(ids.Cast(Of Object)).ToArray()))
+        End Function
+
+        ''' The object's type (its objectTypeId); Nothing for an unknown object.
+        Function GetObjectTypebyId(establishmentId As Integer) As String
+            Return DataHelper.Scalar("SELECT objectTypeId FROM Establishment WHERE establishmentId = ?", establishmentId)?.ToString()
+        End Function
+
+        ''' The client's object with that id; Nothing where none.
+        Function GetObjectDetails(id As Long, clientId As Integer) As PI.Entity.Establishment
+            Return DataHelper.QueryFirst(Of PI.Entity.Establishment)("SELECT * FROM Establishment WHERE establishmentId = ? AND clientId = ?", id, clientId)
+        End Function
+
+        ''' The client's object, else (id 0) the inspection's.
+        Function GetObjectbyId(clientId As Integer, languageId As Integer, verticalId As Long, attFamily As Integer, id As Long, scheduleId As Integer) As Dictionary(Of String, Object)
+            Return BLADOConnection.Record(AttributeFamily.Object, attFamily, clientId, If(id = 0, CLng(If(DataHelper.Scalar("SELECT establishmentId FROM Schedule WHERE scheduleId = ?", scheduleId), 0)), id))
+        End Function
+
+        ''' The entity's objects whose name contains the filter.
+        Function GetAllLookupObject(entityId As Long, filterCondition As String, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer) As List(Of Lookup)
+            Return DataHelper.Page(Of Lookup)("SELECT establishmentId AS Id, establishmentName AS Name FROM Establishment WHERE entityId = ? AND ifnull(establishmentName, '') LIKE ?", pageIndex, pageSize, recordCount, "Name", entityId, DataHelper.Contains(filterCondition))
+        End Function
+
+        Function SaveObject(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Integer, lstAttributeValues As List(Of CustomDictionary), attFamily As Integer, objectGroupId As Integer) As Long
+            Return BLADOConnection.SaveRecord(AttributeFamily.Object, attFamily, clientId, verticalId, userId, lstAttributeValues, 0, objectGroupId)
+        End Function
+
+        ''' The consents the object's contacts gave (table ConsentData), newest first unless sorted.
+        Function GetConsentDataPaging(objectId As Long, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of PI.Entity.ConsentData)
+            Dim count As Integer
+            GetConsentDataPaging = DataHelper.PageFrom(Of PI.Entity.ConsentData)("SELECT * FROM ConsentData WHERE ObjectId = ?", jtStartIndex, jtPageSize, count, If(jtSorting, "ConsentDate DESC"), objectId)
+            recordCount = count
         End Function
     End Class
 End Namespace

@@ -63,5 +63,54 @@ Namespace PI.Business
         Function GetUnscheduledInspectionList(clientId As Long) As List(Of TELTATRA.Business.UnscheduleInspection)
             Return DataHelper.Query(Of TELTATRA.Business.UnscheduleInspection)(Info & "v.clientId = ? AND scheduleDate IS NULL", clientId)
         End Function
+
+        ''' The mail template of the type (EmailType code) for the inspection's product, else for any product.
+        Private Shared Function InspectionTemplate(scheduleId As Long, templateCode As String) As BLEmailTemplate
+            Return DataHelper.QueryFirst(Of BLEmailTemplate)("SELECT t.* FROM EmailTemplate t JOIN EmailType y ON y.EmailTypeId = t.EmailTypeId JOIN Schedule s ON s.scheduleId = ? WHERE y.Code = ? AND ifnull(t.ProductId, 0) IN (0, s.productId) ORDER BY t.ProductId DESC", scheduleId, templateCode)
+        End Function
+
+        ''' Mails the template to the inspection's entity; False where there is no template or address.
+        Function SendEmail(scheduleId As Long, templateCode As String) As Boolean?
+            Dim template = InspectionTemplate(scheduleId, templateCode)
+            Dim address = Convert.ToString(DataHelper.Scalar("SELECT e.email FROM Schedule JOIN Establishment o USING (establishmentId) JOIN Entity e ON e.entityId = o.entityId WHERE scheduleId = ?", scheduleId))
+            If template Is Nothing OrElse address = "" Then Return False
+            TELTATRA.Business.BaseBusiness.SendMail(address, template.Subject, template.Body)
+            Return True
+        End Function
+
+        ''' Notifies the technician of the inspection with the template (a Notifications row and a push); False where there is no template.
+        Function SendNotifications(scheduleId As Long, technicianId As Integer, userId As Long, templateCode As String) As Boolean
+            Dim template = InspectionTemplate(scheduleId, templateCode)
+            If template Is Nothing Then Return False
+            DataHelper.Execute("INSERT INTO Notifications (ClientId, VerticalId, UserId, Title, Message, CreatedDate) SELECT clientId, verticalId, ?, ?, ?, ? FROM Schedule WHERE scheduleId = ?", technicianId, template.Subject, template.Body, TELTATRA.Business.BaseBusiness.GetCurrentDateTime(), scheduleId)
+            Call New BLNotifications().PushNotificationInternalTables(technicianId, template.Subject)
+            Return True
+        End Function
+
+        ''' The technician takes the client's inspection that has no date yet: it is his, scheduled now. Nothing where the client has no such inspection.
+        Function UpdateUnScheduledStatus(clientId As Integer, scheduleId As Integer, technicoId As Integer) As PI.Entity.Schedule
+            DataHelper.Execute("UPDATE Schedule SET inspectorId = ?, scheduleDate = ?, status = 'Scheduled' WHERE scheduleId = ? AND clientId = ? AND scheduleDate IS NULL", technicoId, TELTATRA.Business.BaseBusiness.GetCurrentDateTime(), scheduleId, clientId)
+            Return DataHelper.QueryFirst(Of PI.Entity.Schedule)("SELECT * FROM Schedule WHERE scheduleId = ? AND clientId = ?", scheduleId, clientId)
+        End Function
+
+        Function GetSchedulebyId(id As Long, clientId As Integer) As PI.Entity.Schedule
+            Return DataHelper.QueryFirst(Of PI.Entity.Schedule)("SELECT * FROM Schedule WHERE scheduleId = ? AND clientId = ?", id, clientId)
+        End Function
+
+        ''' An inspection of one of the client's objects, new (Scheduled) while its id is 0; 0 where the object or inspection is not the client's. code gets its code, made from its id where it has none.
+        Function SaveSchedule(clientId As Integer, languageId As Integer, verticalId As Integer, loData As PI.Entity.Schedule, ByRef code As String) As Integer
+            If DataHelper.Scalar("SELECT count(*) FROM Establishment WHERE establishmentId = ? AND clientId = ?", loData.establishmentId, clientId) = 0 OrElse
+                loData.scheduleId <> 0 AndAlso GetSchedulebyId(loData.scheduleId, clientId) Is Nothing Then Return 0
+            loData.clientId = clientId : loData.verticalId = verticalId
+            loData.status = If(loData.status, "Scheduled")
+            Dim scheduleId = DataHelper.Save("Schedule", loData)
+            code = DataHelper.Scalar("UPDATE Schedule SET scheduleCode = ifnull(nullif(scheduleCode, ''), ?) WHERE scheduleId = ?; SELECT scheduleCode FROM Schedule WHERE scheduleId = ?", "INS" & scheduleId, scheduleId, scheduleId)
+            Return scheduleId
+        End Function
+
+        ''' True where an active activity of the inspection or of its sub-inspections is disagreed.
+        Function IsDisagreeInspection(clientId As Integer, parentScheduleId As Integer) As Boolean
+            Return DataHelper.Scalar("SELECT count(*) FROM BPMActivity a JOIN Schedule s ON s.scheduleId = a.ScheduleId WHERE s.clientId = ? AND ? IN (s.scheduleId, s.parentScheduleId) AND a.Disagree = 1 AND a.IsActive = 1", clientId, parentScheduleId) > 0
+        End Function
     End Class
 End Namespace

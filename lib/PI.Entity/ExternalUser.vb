@@ -6,5 +6,9 @@ Namespace PI.Entity
         Property Name As String
         Property EmailId As String
         Property UserType As String
+
+        Property Password As String
+        Property EstablishmentId As Long?
+        Property ContactId As Long?
     End Class
 End Namespace

@@ -8,5 +8,9 @@ Namespace PI.Entity
         Property address As String
         Property email As String
         Property ID_PI_BPMDefinition As Long
+
+        Property scheduleDate As Date?
+        Property status As String
+        Property Observation As String
     End Class
 End Namespace

@@ -26,5 +26,11 @@ Namespace PI.Entity
         Function GetPagingUserEquipment(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String, userId As Integer) As List(Of UserEquipments)
             Return DataHelper.Page(Of UserEquipments)(Sql & "SerialNumber LIKE ?", pageIndex, pageSize, recordCount, "SerialNumber", userId, DataHelper.Contains(filterCondition))
         End Function
+
+        Friend Const WithEquipment = "SELECT u.UserEquipmentId, u.UserId, u.EquipmentId, e.Code, e.Description, u.SerialNumber FROM UserEquipments u JOIN Equipment e USING (EquipmentId) "
+
+        Function GetUserEquipmentsInfo(userId As Integer) As List(Of TELTATRA.Business.UserEquipmentsData)
+            Return DataHelper.Query(Of TELTATRA.Business.UserEquipmentsData)(WithEquipment & "WHERE u.UserId = ? ORDER BY e.Code", userId)
+        End Function
     End Class
 End Namespace

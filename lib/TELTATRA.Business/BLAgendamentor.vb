@@ -1,4 +1,5 @@
 Namespace TELTATRA.Business
+    ''' The iPad's names of the inspection's columns; the service is the checklist.
     Public Class BLAgendamentor
         Property dbID As Long
         Property dbCode As String
@@ -90,6 +91,188 @@ Namespace TELTATRA.Business
         ''' There are such inspections and all are completed.
         Shared Function AllServicesCompletedForPI(projectId As Integer, projectObjectId As Integer, technicoId As Integer, projectServiceId As Integer) As Boolean
             Return Convert.ToInt32(DataHelper.Scalar("SELECT min(status IS 'Completed')" & OfTechnician, projectId, projectObjectId, technicoId, projectServiceId)) = 1
+        End Function
+
+        ''' 1 scheduled, 2 reopened, 3 completed, 4 cancelled; 0 where there is no such inspection.
+        Function GetInspectionStatus(scheduleId As Long) As Integer
+            Return CInt(If(DataHelper.Scalar("SELECT CASE status WHEN 'Reopened' THEN 2 WHEN 'Completed' THEN 3 WHEN 'Cancelled' THEN 4 ELSE 1 END FROM Schedule WHERE scheduleId = ?", scheduleId), 0))
+        End Function
+
+        ''' Closed: completed or cancelled.
+        Function GetInspectionClosedStatus(scheduleId As Long) As Boolean
+            Return GetInspectionStatus(scheduleId) >= 3
+        End Function
+
+        ''' Stores the price, VAT rate and price with VAT of the technician's inspection; False where it is not the technician's.
+        Function SaveInspectionPrice(technicianId As Integer, scheduleId As Integer, inspectionPrice As Decimal, vatPercentage As Decimal, inspectionPriceWithVAT As Decimal) As Boolean
+            Return DataHelper.Execute("UPDATE Schedule SET price = ?, vatPercent = ?, priceWithVat = ? WHERE scheduleId = ? AND inspectorId = ?", inspectionPrice, vatPercentage, inspectionPriceWithVAT, scheduleId, technicianId) > 0
+        End Function
+
+        Private Const AgendaRows = "SELECT * FROM (SELECT v.scheduleId, v.clientId, v.verticalId, v.entityId AS ProjectId, establishmentId AS ProjectObjectId, productId, checklistId, inspectorId AS TechnicoId, scheduleCode, scheduleDate, status, " &
+            "CASE status WHEN 'Reopened' THEN 2 WHEN 'Completed' THEN 3 WHEN 'Cancelled' THEN 4 ELSE 1 END AS StatusId, entityName AS ProjectName, establishmentCode AS ObjectCode, establishmentName AS ObjectName, checklistName, technician AS TechnicoName" & Joins & "1) WHERE "
+        ''' The technician's own inspections, or (AllInspection 1) all of the technician's client.
+        Private Const OwnOrClient = "(TechnicoId = ? OR ? = 1 AND clientId = (SELECT clientId FROM Users WHERE UserId = ?))"
+        Private Const Filters = " AND ifnull(ProjectName, '') LIKE ? AND (ScheduleDate IS NULL OR date(ScheduleDate) BETWEEN date(?) AND date(?)) AND ifnull(ScheduleCode, '') || ' ' || ifnull(ObjectName, '') || ' ' || ifnull(ProjectName, '') LIKE ? AND (? OR StatusId < 3) AND ? IN (0, StatusId) AND ? IN (0, ProductId) AND ? IN (0, ProjectId)"
+
+        ''' The inspections who names, with the project (entity) name, dates, text, status (0: any), product and project (0: any) filters; closed ones (completed, cancelled) only where asked for.
+        Friend Shared Function Agenda(who As String, whoValues As Object(), entityName As String, dateFrom As Date, dateTo As Date, searchText As String, isShowClosedInspection As Boolean, statusId As Integer, productId As Integer, projectId As Integer, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer) As List(Of ScheduledProjects)
+            Return DataHelper.PageFrom(Of ScheduledProjects)(AgendaRows & who & Filters, startIndex, pageSize, recordCount, "ScheduleDate",
+                whoValues.Concat({DataHelper.Contains(entityName), dateFrom, dateTo, DataHelper.Contains(searchText), isShowClosedInspection, statusId, productId, projectId}).ToArray())
+        End Function
+
+        Function GetScheduledProjectsWithPaging(technicianId As Integer, entityName As String, dateFrom As Date, dateTo As Date, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, searchText As String, isShowClosedInspection As Boolean, statusId As Integer, productId As Integer, allInspection As Integer, Optional projectId As Integer = 0) As List(Of ScheduledProjects)
+            Return Agenda(OwnOrClient, {technicianId, allInspection, technicianId}, entityName, dateFrom, dateTo, searchText, isShowClosedInspection, statusId, productId, projectId, startIndex, pageSize, recordCount)
+        End Function
+
+        ''' The inspections of the object with the code.
+        Function GetScheduledProjectsUsingObjectCode(userId As Integer, code As String, statusId As Integer, searchText As String, dateFrom As Date, dateTo As Date, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, allInspection As Integer) As List(Of ScheduledProjects)
+            Return Agenda(OwnOrClient & " AND ObjectCode = ?", {userId, allInspection, userId, code}, "", dateFrom, dateTo, searchText, True, statusId, 0, 0, startIndex, pageSize, recordCount)
+        End Function
+
+        ''' The inspections of the members of the technician's user groups (of one member, where filterTechnicianId is not 0).
+        Function GetGroupUsersScheduledListWithPaging(technicianId As Integer, entityName As String, dateFrom As Date, dateTo As Date, startIndex As Integer, pageSize As Integer, searchText As String, isShowClosedInspection As Boolean, inspectionStatusId As Integer, filterTechnicianId As Integer, ByRef recordCount As Integer, productId As Integer, allInspection As Integer) As List(Of ScheduledProjects)
+            Return Agenda("(TechnicoId IN (SELECT UserId FROM UserGroupUsers WHERE UserGroupId IN (SELECT UserGroupId FROM UserGroupUsers WHERE UserId = ?)) OR " & OwnOrClient & ") AND ? IN (0, TechnicoId)",
+                {technicianId, technicianId, allInspection, technicianId, filterTechnicianId}, entityName, dateFrom, dateTo, searchText, isShowClosedInspection, inspectionStatusId, productId, 0, startIndex, pageSize, recordCount)
+        End Function
+
+        ''' The open inspections of the technician's client that no technician has yet.
+        Function GetUnScheduledProjectsWithPaging(technicianId As Integer, entityName As String, dateFrom As Date, dateTo As Date, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, searchText As String) As List(Of ScheduledProjects)
+            Return Agenda("ifnull(TechnicoId, 0) = 0 AND clientId = (SELECT clientId FROM Users WHERE UserId = ?)", {technicianId}, entityName, dateFrom, dateTo, searchText, False, 0, 0, 0, startIndex, pageSize, recordCount)
+        End Function
+
+        ''' Started once the inspection has an execution with a start date, or (status given) once it has that status.
+        Function IsExecutionStarted(scheduleId As Integer, Optional inspectionStatus As StatusInformation = Nothing) As Boolean
+            Return CInt(DataHelper.Scalar("SELECT (SELECT count(*) FROM ChecklistExecution WHERE ID_CH_tblAgendamentor = ? AND StartDate IS NOT NULL) + (SELECT count(*) FROM Schedule WHERE scheduleId = ? AND status = ?)", scheduleId, scheduleId, inspectionStatus?.Status)) > 0
+        End Function
+
+        ''' The re-inspections listed that have not started go.
+        Function RemoveReInspection(userId As Integer, scheduleIds As List(Of Integer)) As Boolean
+            Return Remove(userId, "parentScheduleId > 0 AND scheduleId IN (SELECT value FROM json_each(?))", "[" & String.Join(",", scheduleIds) & "]") > 0
+        End Function
+
+        ''' The other inspections of the project service's object and checklist.
+        Function GetProjectObjectSchedules(projectServiceId As Integer, currentScheduleId As Integer) As List(Of LookupData)
+            Return DataHelper.Query(Of LookupData)("SELECT scheduleId AS Id, scheduleCode AS Name FROM Schedule s JOIN ProjectServices p ON p.ProjectObjectId = s.establishmentId AND p.ServiceId = s.checklistId WHERE p.ProjectServicesId = ? AND s.scheduleId <> ? ORDER BY s.scheduleDate, s.scheduleId",
+                projectServiceId, currentScheduleId)
+        End Function
+
+        ''' Times the inspection (dated at the start), given to technicoId where not 0; False where the end is before the start or no inspection has the id.
+        Function UpdateScheduleTime(scheduleId As Integer, startTime As Date, endTime As Date, technicoId As Integer, loginUserId As Integer) As Boolean
+            Return endTime >= startTime AndAlso DataHelper.Execute("UPDATE Schedule SET scheduleDate = ?, startTime = ?, endTime = ?, inspectorId = coalesce(nullif(?, 0), inspectorId), UpdatedBy = ? WHERE scheduleId = ?",
+                startTime, startTime, endTime, technicoId, loginUserId, scheduleId) > 0
+        End Function
+
+        Property StatusID As Integer
+
+        Property dbAgendamentorStatusId As Integer
+            Get
+                Return StatusID
+            End Get
+            Set(value As Integer)
+                StatusID = value
+            End Set
+        End Property
+
+        Property dbProjectId As Long
+            Get
+                Return entityId
+            End Get
+            Set(value As Long)
+                entityId = value
+            End Set
+        End Property
+
+        Property dbProjectObjectId As Long
+            Get
+                Return establishmentId
+            End Get
+            Set(value As Long)
+                establishmentId = value
+            End Set
+        End Property
+
+        Property dbProjectServiceId As Integer
+            Get
+                Return checklistId
+            End Get
+            Set(value As Integer)
+                checklistId = value
+            End Set
+        End Property
+
+        Property dbScheduleDate As Date
+            Get
+                Return scheduleDate
+            End Get
+            Set(value As Date)
+                scheduleDate = value
+            End Set
+        End Property
+
+        Property dbReferenceNumber As String
+            Get
+                Return scheduleCode
+            End Get
+            Set(value As String)
+                scheduleCode = value
+            End Set
+        End Property
+
+        Property dbTechnicoId As Integer
+            Get
+                Return inspectorId
+            End Get
+            Set(value As Integer)
+                inspectorId = value
+            End Set
+        End Property
+
+        Property dbCreatedUserId As Long
+            Get
+                Return createdBy
+            End Get
+            Set(value As Long)
+                createdBy = value
+            End Set
+        End Property
+
+        ''' An answer from the iPad opens the unfinished inspection.
+        Shared Function UpdateStatusPI_IPad(scheduleId As Integer) As Integer
+            Return DataHelper.Execute("UPDATE Schedule SET status = 'Opened' WHERE scheduleId = ? AND " & Unfinished, scheduleId)
+        End Function
+
+        Function GetScheduledProjectsByPaging(technicianId As Integer, entityName As String, dateFrom As Date, dateTo As Date, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, allInspection As Integer) As List(Of ScheduledProjects)
+            Return GetScheduledProjectsWithPaging(technicianId, entityName, dateFrom, dateTo, startIndex, pageSize, recordCount, "", False, 0, 0, allInspection)
+        End Function
+
+        ''' The technician's open inspections, all of them.
+        Function GetScheduledProjects(technicianId As Integer, entityName As String, dateFrom As Date, dateTo As Date) As List(Of ScheduledProjects)
+            Return GetScheduledProjectsWithPaging(technicianId, entityName, dateFrom, dateTo, 0, Integer.MaxValue, 0, "", False, 0, 0, 0)
+        End Function
+
+        ''' The technician's unfinished inspections whose reference contains the text.
+        Function GeAdHocSchedules(referenceNo As String, technicianId As Integer) As List(Of BLAgendamentor)
+            Return Find(Of BLAgendamentor)("inspectorId = ? AND ifnull(scheduleCode, '') LIKE ? AND " & Unfinished & " ORDER BY scheduleDate", technicianId, DataHelper.Contains(referenceNo))
+        End Function
+
+        ''' ScheduleFilter names what pScheduleFilterId is: 1 a project, 2 an object, 3 a checklist, else a technician; inspections dated dateFrom to dateTo.
+        Function GetAgendamentorByScheduleFilter(pScheduleFilterId As Integer, ScheduleFilter As Integer, dateFrom As DateTime, dateTo As DateTime) As List(Of BLAgendamentor)
+            Return Find(Of BLAgendamentor)("CASE ? WHEN 1 THEN v.entityId WHEN 2 THEN v.establishmentId WHEN 3 THEN v.checklistId ELSE v.inspectorId END = ? AND date(scheduleDate) BETWEEN date(?) AND date(?) ORDER BY scheduleDate", ScheduleFilter, pScheduleFilterId, dateFrom, dateTo)
+        End Function
+
+        Function GetScheduleByScheduleID(pScheduleID As Long) As BLAgendamentor
+            Return Find(Of BLAgendamentor)("scheduleId = ?", pScheduleID).FirstOrDefault()
+        End Function
+
+        ''' The checklist's inspections of those technicians on the preferred day from the preferred time on (what keeps them busy then).
+        Function GetScheduleByChecklistID(pChecklistID As Long, lstEmployee As List(Of BLEmployeeBasics), pPreferenceDate As Date, pPreferenceTime As Date) As List(Of BLAgendamentor)
+            Return Find(Of BLAgendamentor)("v.checklistId = ? AND inspectorId IN (SELECT value FROM json_each(?)) AND date(scheduleDate) = date(?) AND time(ifnull(endTime, scheduleDate)) >= time(?) ORDER BY startTime",
+                pChecklistID, BLEmployeeBasics.Ids(If(lstEmployee, New List(Of BLEmployeeBasics)).Select(Function(employee) CInt(employee.UserId))), pPreferenceDate, pPreferenceTime)
+        End Function
+
+        ''' The technician's inspection with the code (employeeId 0: anyone's); 0 where none.
+        Function GetScheduleIdByScheduleCode(pScheduleCode As String, employeeId As Long) As Long
+            Return Convert.ToInt64(If(DataHelper.Scalar("SELECT scheduleId FROM Schedule WHERE scheduleCode = ? AND ? IN (0, inspectorId)", pScheduleCode, employeeId), 0))
         End Function
     End Class
 End Namespace

@@ -164,5 +164,18 @@ Namespace TELTATRA.Business
         Function CheckListConfigurationBookMarkExistChecking(checkListId As Long, questionId As Long, checkListConfigId As Long, bookmark As String) As Boolean
             Return DataHelper.Scalar("SELECT 1 FROM CheckListConfig WHERE ID_PI_Checklist = ? AND BookMark = ? AND ID NOT IN (?, ?)", checkListId, bookmark, questionId, checkListConfigId) IsNot Nothing
         End Function
+
+        ''' As the Lite list, each node with the inspection's answer to it.
+        Function GetChecklistConfigurations(checklistId As Integer, scheduleId As Integer, pageSize As Integer, startIndex As Integer, ByRef recordCount As Long) As List(Of BLCheckListConfig)
+            Return Answers(GetChecklistConfigurationsLite(checklistId, scheduleId, pageSize, startIndex, recordCount), scheduleId)
+        End Function
+
+        ''' The active nodes of the checklist (0: the inspection's), from row startIndex (from 0); recordCount gets them all.
+        Function GetChecklistConfigurationsLite(checklistId As Integer, scheduleId As Integer, pageSize As Integer, startIndex As Integer, ByRef recordCount As Long) As List(Of BLCheckListConfig)
+            Dim count As Integer
+            GetChecklistConfigurationsLite = DataHelper.PageFrom(Of BLCheckListConfig)("SELECT * FROM CheckListConfig WHERE ID_PI_Checklist = coalesce(nullif(?, 0), (SELECT checklistId FROM Schedule WHERE scheduleId = ?)) AND IsActive ORDER BY ParentId, SortOrder, ID",
+                startIndex, pageSize, count, Nothing, checklistId, scheduleId)
+            recordCount = count
+        End Function
     End Class
 End Namespace

@@ -25,5 +25,11 @@ Namespace TELTATRA.Business
         Function DeleteServiceExecutionObservation(detailsId As Long, rowNumber As Long) As Boolean
             Return DataHelper.Execute("DELETE FROM CheckListExeObservation WHERE dbDetailsId = ? AND ? IN (0, dbRowNumber)", detailsId, rowNumber) > 0
         End Function
+
+        ''' Removes the one row of the answer's table and moves the rows below it up; False where there is no such row.
+        Function DeleteTableData_row(executionDetailsId As Long, rowNumber As Long) As Boolean
+            DeleteTableData_row = DataHelper.Execute("DELETE FROM CheckListExeObservation WHERE dbDetailsId = ? AND dbRowNumber = ?", executionDetailsId, rowNumber) > 0
+            DataHelper.Execute("UPDATE CheckListExeObservation SET dbRowNumber = dbRowNumber - 1 WHERE dbDetailsId = ? AND dbRowNumber > ? AND ?", executionDetailsId, rowNumber, DeleteTableData_row)
+        End Function
     End Class
 End Namespace

@@ -85,5 +85,28 @@ Namespace TELTATRA.Business
             Return DataHelper.Page(Of BLClients)("SELECT * FROM Client WHERE ifnull(" & String.Join(", '') || '|' || ifnull(", searched) & ", '') LIKE ? AND ? IN (0, EmployeeId) AND ? IN (0, ClientTypeId) AND ? IN (0, PerfilOfClientId) AND ClientName LIKE ?",
                                                  pageIndex, pageSize, recordCount, "ClientName", DataHelper.Contains(searchText), pEmployeeId, pClientTypeId, pPerfilOfClientId, DataHelper.Contains(filterCondition))
         End Function
+
+        ''' The client of the inspection the answer belongs to; 0 where there is none.
+        Function GetClientIdbyExecutionDetailId(executionDetailsId As Long) As Integer
+            Return CInt(If(DataHelper.Scalar("SELECT clientId FROM Schedule JOIN ChecklistExecution e ON e.ID_CH_tblAgendamentor = scheduleId JOIN ChecklistExecutionDetails d ON d.ID_PI_ChecklistExecution = e.ID WHERE d.ID = ?", executionDetailsId), 0))
+        End Function
+
+        Property dbClientName As String
+
+        ''' Nothing where no client has the id.
+        Function GetDataByClientid(clientId As Integer) As BLClients
+            Return DataHelper.QueryFirst(Of BLClients)("SELECT *, ClientName AS dbClientName FROM Client WHERE ClientId = ?", clientId)
+        End Function
+
+        Property dbEnableSSO As Boolean? = False
+
+        ''' The clients whose name contains the text, those where it comes first at the top.
+        Function GetClientsLookupSortBySearchResults(searchText As String) As List(Of LookupData)
+            Return DataHelper.Query(Of LookupData)("SELECT clientId AS Id, clientName AS Name FROM Client WHERE clientName LIKE ? ORDER BY instr(lower(clientName), lower(?)), clientName", DataHelper.Contains(searchText), If(searchText, ""))
+        End Function
+
+        Function UpdateClientBasics(clientBasics As BLClients) As String
+            Return UpdateClients(clientBasics)
+        End Function
     End Class
 End Namespace

@@ -18,5 +18,10 @@ Namespace TELTATRA.Business
         Function DeleteCompany(id As Long) As Boolean
             Return DeleteRows(id) > 0
         End Function
+
+        ''' The employee's (first) branch address; 0 where none.
+        Function GetAddressIdByEmployeeId(employeeId As Integer) As Integer
+            Return Rows("EmployeeId = ? ORDER BY CompanyBranchUsersId", employeeId).Select(Function(branch) branch.ClientAddressId).FirstOrDefault()
+        End Function
     End Class
 End Namespace

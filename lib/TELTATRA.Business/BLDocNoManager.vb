@@ -45,5 +45,10 @@ Namespace TELTATRA.Business
             Dim sequence = DataHelper.QueryFirst(Of BLDocNoManager)("UPDATE DocNoManager SET LastNumber = LastNumber + 1 WHERE DocNoManagerId = (SELECT DocNoManagerId FROM DocNoManager WHERE DocumentType = ? AND Year = ? AND ProductId IN (0, ?) ORDER BY ProductId DESC LIMIT 1) RETURNING *", pDocumentType, year, productId)
             Return If(sequence Is Nothing, "", sequence.Prefix & sequence.LastNumber.ToString(sequence.NumberFormat))
         End Function
+
+        ''' Whether the document type has a number sequence for this year.
+        Shared Function GetDocumentNoExist(documentType As String) As Boolean
+            Return Rows("DocumentType = ? AND Year = ?", documentType, BaseBusiness.GetCurrentDateTime().Year).Any()
+        End Function
     End Class
 End Namespace

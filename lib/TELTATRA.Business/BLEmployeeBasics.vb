@@ -180,5 +180,50 @@ Namespace TELTATRA.Business
         Function GetEmployeeInProjectService(pProjectId As Integer, pProjectObjectId As Integer) As List(Of BLEmployeeBasics)
             Return Rows("UserId IN (SELECT inspectorId FROM Schedule JOIN Establishment USING (establishmentId) WHERE entityId = ? AND ? IN (0, establishmentId))", pProjectId, pProjectObjectId)
         End Function
+
+        Property dbEmployeeId As Long
+        Property dbUserName As String
+        Property UserToken As String
+
+        ''' The user with the name and password, of the client (0: any); empty where none matches.
+        Function GetValidEmployeeDetail(userName As String, password As String, pClientId As Integer) As List(Of BLEmployeeBasics)
+            Return DataHelper.Query(Of BLEmployeeBasics)("SELECT *, UserId AS dbEmployeeId, UserName AS dbUserName FROM Users WHERE UserName = ? AND Password = ? AND ? IN (0, clientId)", userName, password, pClientId)
+        End Function
+
+        ''' The inspectors of the object's inspections.
+        Function GetObjectWiseEmployee(ProjectObjectId As Integer) As List(Of BLEmployeeBasics)
+            Return Rows("UserId IN (SELECT inspectorId FROM Schedule WHERE establishmentId = ?)", ProjectObjectId)
+        End Function
+
+        ''' The employee with his images (signature).
+        Function GetEmployeeImagesByID(employeeId As Integer) As List(Of BLEmployeeBasics)
+            Return DataHelper.Query(Of BLEmployeeBasics)("SELECT UserId, UserName, EmployeeName, SignatureImage FROM Users WHERE UserId = ?", employeeId)
+        End Function
+
+        Function IsActiveUser(userId As Integer) As Boolean
+            Return DataHelper.Scalar("SELECT count(*) FROM Users WHERE UserId = ? AND IsActive = 1", userId) > 0
+        End Function
+
+        ''' The employee whose sign-in service user (ErpUserId) is uid; 0 where none.
+        Function GetEmployeeByErpUserId(uid As Long) As Long
+            Return Convert.ToInt64(DataHelper.Scalar("SELECT UserId FROM Users WHERE ErpUserId = ?", uid))
+        End Function
+
+        ''' The technicians of the checklist's client.
+        Function GetTechniciansLookup(checklistID As Integer) As List(Of LookupData)
+            Return DataHelper.Query(Of LookupData)("SELECT UserId AS Id, ifnull(EmployeeName, UserName) AS Name FROM Users WHERE IsTecnico AND clientId = (SELECT clientId FROM Checklist WHERE checklistId = ?) ORDER BY 2", checklistID)
+        End Function
+
+        ''' Technicians whose name or code contains the text, less those already chosen (data): pageSize of them from row existingRecordCount on; dataCount gets all.
+        Function GetEmployeesBySelection(data As List(Of BLEmployeeBasics), searchText As String, existingRecordCount As Integer, pageSize As Integer, ByRef dataCount As Integer) As List(Of BLEmployeeBasics)
+            Dim chosen = Ids(If(data, New List(Of BLEmployeeBasics)).Select(Function(employee) CInt(employee.UserId)))
+            Return DataHelper.PageFrom(Of BLEmployeeBasics)("SELECT *, UserId AS dbEmployeeId, UserName AS dbUserName FROM Users WHERE IsTecnico AND ifnull(EmployeeName, '') || ' ' || ifnull(EmployeeCode, '') LIKE ? AND UserId NOT IN (SELECT value FROM json_each(?))",
+                existingRecordCount, pageSize, dataCount, "EmployeeName", DataHelper.Contains(searchText), chosen)
+        End Function
+
+        ''' The employee the user signs in as (Users holds both): 0 where there is no such user.
+        Function GetEmployeeDefaultId(pUserId As Integer) As Integer
+            Return CInt(If(DataHelper.Scalar("SELECT UserId FROM Users WHERE UserId = ?", pUserId), 0))
+        End Function
     End Class
 End Namespace

@@ -59,5 +59,41 @@ Namespace TELTATRA.Business
             Return DataHelper.Page(Of BLEntity)("SELECT e.* FROM Entity e JOIN EntityType t USING (EntityTypeId) WHERE t.EntityType = ? AND IFNULL(CASE ? WHEN 1 THEN NIF ELSE entityName END, '') LIKE ?",
                 existingRecordCount \ pageSize + 1, pageSize, dataCount, "entityName", entityType.ToString(), searchOption, DataHelper.Contains(searchText))
         End Function
+
+        ''' clientId and createdBy (0: as the entity has them) become the saved entity's.
+        Private Shared Function Owned(entityId As Long, createdBy As Integer) As Long
+            If createdBy <> 0 Then DataHelper.Execute("UPDATE Entity SET createdBy = ? WHERE entityId = ?", createdBy, entityId)
+            Return entityId
+        End Function
+
+        Function InsertPIEntity(entity As BLEntity, ByRef messageKey As String, ByRef fieldKey As String, createdBy As Integer, clientId As Integer) As Long
+            If clientId <> 0 Then entity.clientId = clientId
+            Return Owned(InsertPIEntity(entity, messageKey, fieldKey), createdBy)
+        End Function
+
+        Function UpdatePIEntity(entity As BLEntity, ByRef messageKey As String, ByRef fieldKey As String, createdBy As Integer, clientId As Integer) As Long
+            If clientId <> 0 Then entity.clientId = clientId
+            Return Owned(UpdatePIEntity(entity, messageKey, fieldKey), createdBy)
+        End Function
+
+        Function GetPIEntity(entityId As Long) As List(Of BLEntity)
+            Return DataHelper.Query(Of BLEntity)("SELECT * FROM Entity WHERE entityId = ?", entityId)
+        End Function
+
+        Private Const WithType = "SELECT e.* FROM Entity e LEFT JOIN EntityType t ON t.EntityTypeId = e.entityTypeId WHERE "
+
+        ''' The entities the user may work on: all of his client's where IsAccessAllEntities is set, else those given to him (UserEntity).
+        Function GetLoggedinUserClients(userId As Integer) As List(Of BLEntity)
+            Return DataHelper.Query(Of BLEntity)("SELECT e.* FROM Entity e JOIN Users u ON u.UserId = ? WHERE CASE WHEN u.IsAccessAllEntities THEN e.clientId = u.clientId ELSE e.entityId IN (SELECT EntityId FROM UserEntity WHERE UserId = u.UserId) END ORDER BY entityName", userId)
+        End Function
+
+        ''' pEntityType: the entity type's one-letter code (EntityType.EntityType).
+        Function GetAllPIEntitiesByType(pEntityType As Char) As List(Of BLEntity)
+            Return DataHelper.Query(Of BLEntity)(WithType & "t.EntityType = ? ORDER BY entityName", pEntityType.ToString())
+        End Function
+
+        Function GetAllPIEntitiesNameAndNIF(searchText As String) As List(Of BLEntity)
+            Return DataHelper.Query(Of BLEntity)("SELECT * FROM Entity WHERE ifnull(entityName, '') || ' ' || ifnull(NIF, '') LIKE ? ORDER BY entityName", DataHelper.Contains(searchText))
+        End Function
     End Class
 End Namespace

@@ -79,5 +79,36 @@ Namespace TELTATRA.Business
                 "AND (? IS NULL OR date(CASE ? WHEN 1 THEN validityDate ELSE nextDate END) BETWEEN date(?) AND date(?))", pageIndex, pageSize, recordCount, "establishmentName",
                 DataHelper.Contains(filterCondition), entityId, DataHelper.Contains(addressFilter), DataHelper.Contains(validityDateFilter), DataHelper.Contains(nextDateFilter), isValidateDateRange, isValidateDateRange, fromDate, toDate)
         End Function
+
+        Function GetPagingEstablishmentByProjectID(pProjectID As Long, pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLEstablishment)
+            Return DataHelper.Page(Of BLEstablishment)("SELECT * FROM Establishment WHERE entityId = ? AND ifnull(establishmentCode, '') || ifnull(establishmentName, '') LIKE ?", pageIndex, pageSize, recordCount, "establishmentName", pProjectID, DataHelper.Contains(filterCondition))
+        End Function
+
+        ''' The inspection's object is valid until the date, due again the interval (D days, M months, else years) after it; returns the rows changed.
+        Function UpdateEstablishmentValidityDate(userId As Integer, scheduleId As Long, validityDate As DateTime, validityIntervalType As String, validityInterval As Integer) As Long
+            Return DataHelper.Execute("UPDATE Establishment SET validityDate = ?, nextDate = datetime(?, '+' || ? || CASE upper(?) WHEN 'D' THEN ' days' WHEN 'M' THEN ' months' ELSE ' years' END) WHERE establishmentId = (SELECT establishmentId FROM Schedule WHERE scheduleId = ?)",
+                validityDate, validityDate, validityInterval, validityIntervalType, scheduleId)
+        End Function
+
+        ''' The name and address the NIF lookup service has for the tax number; Nothing (strMessage RecordNotFound) where it has none.
+        Function GetEstablishmentFromNIFService(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Long, pCountryCode As String, pNIFNumber As String, pEstablishmentId As Long, pTitleId As Long, ByRef strMessage As String) As EstablishmentService
+            Dim registered = New PI.Business.BLNIFService().CheckNifExists(pCountryCode, pNIFNumber)
+            strMessage = If(registered.Count = 0, "RecordNotFound", String.Empty)
+            If registered.Count = 0 Then Return Nothing
+            Return New EstablishmentService With {.EstablishmentId = pEstablishmentId, .TitleId = pTitleId, .CountryCode = pCountryCode, .NIF = pNIFNumber, .Name = registered(0), .Address = registered(1), .PostalCode = registered(2), .Town = registered(3)}
+        End Function
+
+        Function GetEstablishmentByEntity(pEntityId As Integer) As List(Of BLEstablishment)
+            Return DataHelper.Query(Of BLEstablishment)("SELECT * FROM Establishment WHERE entityId = ? ORDER BY establishmentName", pEntityId)
+        End Function
+
+        Function GetEstablishmentByProjectObjectID(pProjectObjectID As Long) As List(Of BLEstablishment)
+            Return DataHelper.Query(Of BLEstablishment)("SELECT * FROM Establishment WHERE establishmentId = ?", pProjectObjectID)
+        End Function
+
+        ''' Objects whose name or their entity's NIF contains the text.
+        Function GetAllEstablishmentByNameAndNIF(searchText As String) As List(Of BLEstablishment)
+            Return DataHelper.Query(Of BLEstablishment)("SELECT o.* FROM Establishment o LEFT JOIN Entity e USING (entityId) WHERE ifnull(establishmentName, '') || ' ' || ifnull(e.NIF, '') LIKE ? ORDER BY establishmentName", DataHelper.Contains(searchText))
+        End Function
     End Class
 End Namespace

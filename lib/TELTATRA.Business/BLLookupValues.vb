@@ -16,5 +16,20 @@ Namespace TELTATRA.Business
         Shared Function DeleteLookupValues(pLookupValuesId As Long) As Boolean
             Return DeleteRows(pLookupValuesId) > 0
         End Function
+
+        Function GetAllLookUpValuesPaging(search As String, lookUpMasterId As Long, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of PI.Entity.LookUpValues)
+            Dim count As Integer
+            GetAllLookUpValuesPaging = DataHelper.PageFrom(Of PI.Entity.LookUpValues)("SELECT * FROM LookupValues WHERE LookupMasterId = ? AND Description LIKE ?", jtStartIndex, jtPageSize, count, jtSorting, lookUpMasterId, DataHelper.Contains(search))
+            recordCount = count
+        End Function
+
+        Function GetLookUpValuesbyID(ID As Long) As PI.Entity.LookUpValues
+            Return DataHelper.QueryFirst(Of PI.Entity.LookUpValues)("SELECT * FROM LookupValues WHERE LookupValuesId = ?", ID)
+        End Function
+
+        ''' 0 where the master has another value of that description.
+        Function SaveLookUpValues(pLookUpValues As PI.Entity.LookUpValues) As Long
+            Return If(CountOthers(pLookUpValues.LookupValuesId, "LookupMasterId = ? AND Description = ?", pLookUpValues.LookupMasterId, pLookUpValues.Description) > 0, 0, DataHelper.Save("LookupValues", pLookUpValues))
+        End Function
     End Class
 End Namespace

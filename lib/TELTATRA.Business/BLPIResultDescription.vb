@@ -32,5 +32,10 @@ Namespace TELTATRA.Business
         Function DeleteResultData(resultId As Long) As String
             Return DeleteRecord(resultId)
         End Function
+
+        ''' The results of the user's products.
+        Function GetAllResultDescriptionbyUserId(userId As Integer) As List(Of BLPIResultDescription)
+            Return Rows("ProductId IN (SELECT ProductId FROM UserSettingsDetails WHERE UserId = ?) ORDER BY ProductId, Description", userId)
+        End Function
     End Class
 End Namespace

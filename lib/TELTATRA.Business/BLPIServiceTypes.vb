@@ -46,5 +46,22 @@ Namespace TELTATRA.Business
         Shared Function GetPagingPIServiceType(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLPIServiceTypes)
             Return PageOf(pageIndex, pageSize, recordCount, "Description", filterCondition)
         End Function
+
+        Shared Function GetAllPIDepartment() As List(Of BLPIDepartment)
+            Return GetDepartmentByDesc("")
+        End Function
+
+        Shared Function GetDepartmentByDesc(description As String) As List(Of BLPIDepartment)
+            Return DataHelper.Query(Of BLPIDepartment)("SELECT * FROM PIDepartment WHERE ifnull(Description, '') LIKE ? ORDER BY Description", DataHelper.Contains(description))
+        End Function
+
+        Function GetProductsLookupData() As List(Of LookupData)
+            Return DataHelper.Query(Of LookupData)("SELECT PIServiceTypesId AS Id, Description AS Name FROM PIServiceTypes ORDER BY Description")
+        End Function
+
+        ''' The product flagged IsDefault, else the first one.
+        Function GetDefaultProduct() As BLPIServiceTypes
+            Return Rows("1 ORDER BY IsDefault DESC, PIServiceTypesId LIMIT 1").FirstOrDefault()
+        End Function
     End Class
 End Namespace

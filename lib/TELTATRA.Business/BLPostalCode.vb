@@ -55,5 +55,10 @@ Namespace TELTATRA.Business
         Function GetPostalCodeIDbyPostalCode(code As String) As BLPostalCode
             Return Rows("Code = ?", code).FirstOrDefault()
         End Function
+
+        ''' The postal codes that begin with the code typed.
+        Function GetAllPostalCode(pCode As String) As List(Of BLPostalCode)
+            Return DataHelper.Query(Of BLPostalCode)("SELECT * FROM PostalCode WHERE Code LIKE ? ORDER BY Code", pCode & "%")
+        End Function
     End Class
 End Namespace

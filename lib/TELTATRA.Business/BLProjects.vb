@@ -137,5 +137,23 @@ Namespace TELTATRA.Business
         Shared Function GetProjectObjectByProjectIdAndType(ProjectId As Integer, ProjectType As String, GetOption As String) As Integer
             Return CInt(DataHelper.Scalar("SELECT ifnull(CASE ? WHEN 'Count' THEN count(*) ELSE min(establishmentId) END, 0) FROM Establishment o WHERE entityId = ? AND EXISTS (SELECT 1 FROM Establishment WHERE parentId = o.establishmentId) = ?", GetOption, ProjectId, ProjectType = "GO"))
         End Function
+
+        ''' The employee's name, else his user name; Nothing where no such employee.
+        Shared Function GetEmployeename(employeeId As Long) As String
+            Return DataHelper.Scalar("SELECT ifnull(EmployeeName, UserName) FROM Users WHERE UserId = ?", employeeId)
+        End Function
+
+        ''' The open projects of the client whose name contains the text; the client and project (entityId) 0: any.
+        Function GetProjectsLookup(clientId As Integer, entityId As Long, searchText As String) As List(Of LookupData)
+            Return DataHelper.Query(Of LookupData)("SELECT entityId AS Id, entityName AS Name FROM Entity WHERE ? IN (0, clientId) AND ? IN (0, entityId) AND ifnull(entityName, '') LIKE ? AND ProjectStatus IS NULL ORDER BY entityName", clientId, entityId, DataHelper.Contains(searchText))
+        End Function
+
+        Function GetProjectDetails(projectID As Integer) As List(Of ProjectDetails)
+            Return DataHelper.Query(Of ProjectDetails)("SELECT * FROM Entity WHERE entityId = ?", projectID)
+        End Function
+
+        Shared Function GetProjects(ProjectsID As Long) As List(Of BLProjects)
+            Return Projects("entityId = ?", ProjectsID)
+        End Function
     End Class
 End Namespace

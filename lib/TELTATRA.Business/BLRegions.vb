@@ -35,5 +35,10 @@ Namespace TELTATRA.Business
         Shared Function GetPagingRegions(pageIndex As Integer, pageSize As Integer, ByRef recordCount As Integer, filterCondition As String) As List(Of BLRegions)
             Return PageOf(pageIndex, pageSize, recordCount, "Description", filterCondition)
         End Function
+
+        ''' pageSize regions whose description contains the text, from row existingRecordCount on; dataCount gets all.
+        Function GetRegionsBySelection(searchText As String, existingRecordCount As Integer, pageSize As Integer, ByRef dataCount As Integer) As List(Of BLRegions)
+            Return DataHelper.PageFrom(Of BLRegions)("SELECT * FROM Regions WHERE ifnull(Description, '') LIKE ?", existingRecordCount, pageSize, dataCount, "Description", DataHelper.Contains(searchText))
+        End Function
     End Class
 End Namespace

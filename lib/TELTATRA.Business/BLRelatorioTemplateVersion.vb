@@ -33,5 +33,15 @@ Namespace TELTATRA.Business
         Shared Function GetDocumentMainVersion(pRelatorioTemplateVersionId As Integer) As String
             Return ById(pRelatorioTemplateVersionId).Select(Function(version) version.Document).FirstOrDefault()
         End Function
+
+        ''' The project keeps when and by whom its report was last mailed.
+        Function UpdateProjectReportMailSentDate(loginUserId As Integer, projectId As Integer) As Boolean
+            Return DataHelper.Execute("UPDATE Entity SET ReportMailSentDate = ?, ReportMailSentBy = ? WHERE entityId = ?", BaseBusiness.GetCurrentDateTime(), loginUserId, projectId) > 0
+        End Function
+
+        ''' Name: the version's number within its template.
+        Function GetTemplateVersions(reportTemplateId As Integer) As List(Of LookupData)
+            Return DataHelper.Query(Of LookupData)("SELECT RelatorioTemplateVersionId AS Id, 'Version ' || (SELECT count(*) FROM RelatorioTemplateVersion o WHERE o.RelatorioTemplateId = v.RelatorioTemplateId AND o.RelatorioTemplateVersionId <= v.RelatorioTemplateVersionId) AS Name FROM RelatorioTemplateVersion v WHERE RelatorioTemplateId = ? ORDER BY RelatorioTemplateVersionId", reportTemplateId)
+        End Function
     End Class
 End Namespace

@@ -15,5 +15,9 @@ Namespace TELTATRA.Business
         Function DeleteRigMaster(rigId As Long) As Boolean
             Return Delete(rigId)
         End Function
+
+        Function GetRigByID(ID As Long) As PI.Entity.Rig
+            Return ById(ID)
+        End Function
     End Class
 End Namespace

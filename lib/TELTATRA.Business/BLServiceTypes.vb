@@ -29,5 +29,15 @@ Namespace TELTATRA.Business
         Shared Function GetAllChecklistIndex(filter As String, pageIndex As Integer, pageSize As Integer, jtSorting As String, ByRef recordCount As Integer, filterCondition As String, productId As Long) As List(Of BLServiceTypes)
             Return DataHelper.Page(Of BLServiceTypes)("SELECT * FROM Checklist WHERE ? IN (0, PIServiceTypeId) AND checklistName LIKE ? AND checklistName LIKE ?", pageIndex, pageSize, recordCount, jtSorting, productId, DataHelper.Contains(filter), DataHelper.Contains(filterCondition))
         End Function
+
+        ''' The product's checklists; productId 0: those of the user's products.
+        Function GetChecklistByProductId(userId As Integer, productId As Integer) As List(Of BLServiceTypes)
+            Return Checklists("(PIServiceTypeId = ? OR ? = 0 AND PIServiceTypeId IN (SELECT ProductId FROM UserSettingsDetails WHERE UserId = ?))", productId, productId, userId)
+        End Function
+
+        ''' The template checklists, open to every client.
+        Shared Function GetPublicServiceTypes() As List(Of BLServiceTypes)
+            Return Checklists("IsTemplate")
+        End Function
     End Class
 End Namespace

@@ -19,5 +19,9 @@ Namespace TELTATRA.Business
         Function GetTitlePagingData(page As Integer, size As Integer, ByRef count As Integer, filter As String) As List(Of BLTitle)
             Return PageOf(page, size, count, "Description", filter)
         End Function
+
+        Function GetAllTitle() As List(Of BLTitle)
+            Return Rows("1 ORDER BY Description")
+        End Function
     End Class
 End Namespace

@@ -22,5 +22,10 @@ Namespace TELTATRA.Business
         Shared Function GetAllZona() As List(Of BLZona)
             Return Rows("1 ORDER BY ZonaName")
         End Function
+
+        ''' The zones the project service's executions at the object name.
+        Shared Function GetServiceWiseZona(ProjectServiceId As Integer, ProjectObjectID As Integer) As List(Of BLZona)
+            Return Rows("ZonaId IN (SELECT ZonaId FROM ProjectServiceExecution WHERE ProjectServiceId = ? AND ProjectObjectId = ?) ORDER BY ZonaName", ProjectServiceId, ProjectObjectID)
+        End Function
     End Class
 End Namespace

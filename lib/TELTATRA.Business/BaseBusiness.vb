@@ -34,5 +34,14 @@ Namespace TELTATRA.Business
                 client.Send(message)
             End Using
         End Sub
+
+        Public Shared Function IsEnabledModule(clientId As Long, moduleCode As Modules) As Boolean
+            Return DataHelper.Scalar("SELECT 1 FROM Modules WHERE ClientId = ? AND ModuleCode = ?", clientId, CInt(moduleCode)) IsNot Nothing
+        End Function
+
+        ''' The key's text in the database (PILanguage), else the default given.
+        Public Shared Function GetDBString(resourceKey As String, defaultValue As String) As String
+            Return If(DataHelper.Scalar("SELECT ResourceValue FROM PILanguage WHERE ResourceKey = ?", resourceKey), defaultValue)
+        End Function
     End Class
 End Namespace

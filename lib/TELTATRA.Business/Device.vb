@@ -13,5 +13,17 @@ Namespace TELTATRA.Business
         Function LogOutDevice(pDeviceId As String) As Long
             Return DataHelper.Execute("UPDATE Device SET IsLoggedIn = 0, LogoutDate = ? WHERE DeviceId = ? AND IsLoggedIn", BaseBusiness.GetCurrentDateTime(), pDeviceId)
         End Function
+
+        ''' Table DeviceTracking.
+        Function TrackDevice(UDID As String, UserId As Integer, Longitude As String, Lattitude As String, LogText As String, appVersion As String, inspectionCode As String, ByRef errorCode As String) As Boolean
+            TrackDevice = DataHelper.Execute("INSERT INTO DeviceTracking (UDID, UserId, Longitude, Lattitude, LogText, AppVersion, InspectionCode, TrackedDate) VALUES (?, ?, ?, ?, ?, ?, ?, ?)", UDID, UserId, Longitude, Lattitude, LogText, appVersion, inspectionCode, BaseBusiness.GetCurrentDateTime()) > 0
+            errorCode = "0"
+        End Function
+
+        ''' Records the device with the user signed in on it; no user, or an error code below 0 from the app, leaves it signed out.
+        Function Register(pDeviceId As String, pDeviceFamily As String, employeeId As Long?, technicianDeviceId As String, errorCode As String, pAppVersion As String) As Boolean
+            Return DataHelper.Execute("INSERT INTO Device (DeviceId, DeviceFamily, UserId, AppVersion, IsLoggedIn) VALUES (?, ?, ?, ?, ?) ON CONFLICT (DeviceId) DO UPDATE SET DeviceFamily = excluded.DeviceFamily, UserId = excluded.UserId, AppVersion = excluded.AppVersion, IsLoggedIn = excluded.IsLoggedIn",
+                                      pDeviceId, pDeviceFamily, employeeId, pAppVersion, employeeId.HasValue AndAlso Val(errorCode) >= 0) > 0
+        End Function
     End Class
 End Namespace
