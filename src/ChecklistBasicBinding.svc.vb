@@ -337,6 +337,8 @@ Public Class ChecklistBasicBinding
                 CheckUploadMethod = objBlFile.UploadFile(signatureImage, [String].Format("CUS_{0}.png", executionId), BLFile.FileDirectory.ImageSignatureModule)
             ElseIf signatureFor = "D" Then
                 CheckUploadMethod = objBlFile.UploadFile(signatureImage, [String].Format("DIS_{0}.png", executionId), BLFile.FileDirectory.ImageSignatureModule)
+            Else
+                Return False
             End If
             If CheckUploadMethod = 0 Then
                 Return True
@@ -802,11 +804,13 @@ Public Class ChecklistBasicBinding
     Public Function SaveInspectionData(ByVal data As List(Of ProjectDetails), ByVal userId As Integer, ByRef messageKey As String) As Long Implements IChecklistBasicBinding.SaveInspectionData
         Dim objQuickInspection As New QuickInspection()
         Dim result = objQuickInspection.SaveInspectionData(data.FirstOrDefault(), userId, messageKey)
+        Return result
     End Function
 
     Public Function SaveClientData(ByVal data As List(Of ProjectObjectDetails), ByVal userId As Integer, ByRef messageKey As String) As Boolean Implements IChecklistBasicBinding.SaveClientData
         Dim objQuickInspection As New QuickInspection()
         Dim result = objQuickInspection.SaveClientData(data.FirstOrDefault(), userId, messageKey)
+        Return result
 
     End Function
 

@@ -99,7 +99,7 @@ Public Class ChecklistBasicBindingDataTests
             Dim details = service.GetInspectionDetails(scheduleId).Single()
             Assert.Equal("Beta Lab 0 RecordAlreadyExists", String.Join(" ", details.dbEntityName, details.dbObjectName,
             service.SaveInspectionDetails(data, key, field, type), key))
-            Assert.Equal("0 False Gama Depot", String.Join(" ", service.SaveInspectionData({New ProjectDetails With {.entityName = "Gama"}}.ToList(), 1, key), service.SaveClientData({New ProjectObjectDetails With {.ProjectId = 3, .ProjectObjectName = "Depot"}}.ToList(), 1, key),
+            Assert.Equal("3 True Gama Depot", String.Join(" ", service.SaveInspectionData({New ProjectDetails With {.entityName = "Gama"}}.ToList(), 1, key), service.SaveClientData({New ProjectObjectDetails With {.ProjectId = 3, .ProjectObjectName = "Depot"}}.ToList(), 1, key),
             service.GetPIEntity(3).Single().entityName, service.GetEstablishmentByEntity(3).Single().establishmentName))
         End Sub)
     End Sub
