@@ -619,7 +619,7 @@ Public Class Configuration
     End Function
 
     Public Function IsExisParseStyle(parsestyleId As Integer, PraseTableId As Integer, InspectionTypeId As Integer) As Boolean Implements IConfiguration.IsExisParseStyle
-        Return New BLParseTextStyle().IsExisParseStyle(PraseTableId, InspectionTypeId)
+        Return New BLParseTextStyle().IsExisParseStyle(PraseTableId, InspectionTypeId, parsestyleId)
     End Function
 
     Public Function GetDataByParseTableId(ParseTextId As Integer) As List(Of BLParseTextStyle) Implements IConfiguration.GetDataByParseTableId

@@ -46,6 +46,7 @@ Public Class ConfigurationLookupTests
         Dim st As New BLParseTextStyle With {.ParseTextId = p, .InspectionTypeId = 2}
         Dim id = C(Function(s) s.SaveParseTextStyle(st, k))
         Assert.Equal(0L, C(Function(s) s.SaveParseTextStyle(st, k)))
+        Assert.Equal({True, False}, {C(Function(s) s.IsExisParseStyle(0, p, 2)), C(Function(s) s.IsExisParseStyle(id, p, 2))})
         Assert.Equal(1L, C(Function(s) s.DeleteParseStyleByid(id)))
     End Sub
 
