@@ -122,7 +122,7 @@ Public Class Feedback
 
             If (Not String.IsNullOrEmpty(UserToken)) Then
                 Dim objServiceToken As New PI.Business.BLServiceToken()
-                userAgent = System.Web.HttpContext.Current.Request.UserAgent.ToString.ToLower()
+                If System.Web.HttpContext.Current.Request.UserAgent IsNot Nothing Then userAgent = System.Web.HttpContext.Current.Request.UserAgent.ToLower()
                 HostIP = System.Web.HttpContext.Current.Request.UserHostAddress
                 If (Not objServiceToken.SaveFeedbackServiceToken("Feedback", UserToken, HostIP)) Then
                     Return Nothing
