@@ -235,6 +235,9 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
 
                     Dim scheduleIdList As New List(Of String)
                     ErrorList = oQuickProcess.CreateQuickSchedule(loQuickScheduleList, strDateFormat, scheduleIdList)
+                    If ErrorList IsNot Nothing AndAlso ErrorList.Count > 0 Then
+                        Return False
+                    End If
 
                     scheduleId = scheduleIdList.FirstOrDefault
 
@@ -244,7 +247,7 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
                         scheduleCode = objAgendamentor.dbCode
                     End If
                 End If
-                Return True
+                Return quickSchedule.dbProjectId > 0
             Else
                 Throw ExceptionContainer.PIException(
                     "Authentication Failed", "SaveQuickSchedule")
@@ -362,6 +365,8 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
                 Throw ExceptionContainer.PIException(
                     "Authentication Failed", "UploadSignatureImage")
             End If
+        Catch webx As WebFaultException(Of ExceptionContainer)
+            Throw webx
         Catch ex As Exception
             Return False
         End Try
@@ -373,7 +378,12 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
     Public Function GetAllDocumentsList(ProductId As Integer, clientId As Integer, search As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of Documents) Implements IProInspectorJson.GetAllDocumentsList
 
         Try
-            Return New BLDocuments().GetAllDocumentList(ProductId, clientId, search, jtStartIndex, jtPageSize, jtSorting, recordCount)
+            If IsValidateUserWithToken() = True Then
+                Return New BLDocuments().GetAllDocumentList(ProductId, clientId, search, jtStartIndex, jtPageSize, jtSorting, recordCount)
+            Else
+                Throw ExceptionContainer.PIException(
+                    "Authentication Failed", "GetAllDocumentsList")
+            End If
 
         Catch webx As WebFaultException(Of ExceptionContainer)
             Throw webx
@@ -390,7 +400,12 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
 
     Public Function GetAdvanceScheduleData(ClientId As Integer, VerticalId As Integer, LanguageId As Integer, UserId As Integer, ScheduleId As Long) As AdvanceSchedule Implements IProInspectorJson.GetAdvanceScheduleData
         Try
-            Return New BLAdvanceSchedule().GetAdvanceScheduleData(ClientId, VerticalId, LanguageId, UserId, ScheduleId)
+            If IsValidateUserWithToken() = True Then
+                Return New BLAdvanceSchedule().GetAdvanceScheduleData(ClientId, VerticalId, LanguageId, UserId, ScheduleId)
+            Else
+                Throw ExceptionContainer.PIException(
+                    "Authentication Failed", "GetAdvanceScheduleData")
+            End If
 
         Catch webx As WebFaultException(Of ExceptionContainer)
             Throw webx
@@ -401,7 +416,12 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
 
     Public Function CreateAdvanceSchedule(AdvanceSchedule As AdvanceSchedule, ClientId As Integer, VerticalId As Integer, LanguageId As Integer, UserId As Integer) As Boolean Implements IProInspectorJson.CreateAdvanceSchedule
         Try
-            Return New BLAdvanceSchedule().CreateAdvanceSchedule(AdvanceSchedule, ClientId, VerticalId, LanguageId, UserId)
+            If IsValidateUserWithToken() = True Then
+                Return New BLAdvanceSchedule().CreateAdvanceSchedule(AdvanceSchedule, ClientId, VerticalId, LanguageId, UserId)
+            Else
+                Throw ExceptionContainer.PIException(
+                    "Authentication Failed", "CreateAdvanceSchedule")
+            End If
 
         Catch webx As WebFaultException(Of ExceptionContainer)
             Throw webx
@@ -412,7 +432,12 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
 
     Public Function SaveInvoiceObjectAddress(clientId As Integer, verticalId As Integer, languageId As Integer, userId As Integer, scheduleId As Integer, objectId As Long, changeInvoiceAddress As Integer, lstInvoiceEntity As System.Collections.Generic.List(Of PI.Entity.CustomDictionary), lstInvoiceObject As System.Collections.Generic.List(Of PI.Entity.CustomDictionary), ByRef invoiceObjectId As Long) As Boolean Implements IProInspectorJson.SaveInvoiceObjectAddress
         Try
-            Return New BLAdvanceSchedule().SaveInvoiceAddress(clientId, verticalId, languageId, userId, scheduleId, objectId, changeInvoiceAddress, lstInvoiceEntity, lstInvoiceObject, invoiceObjectId)
+            If IsValidateUserWithToken() = True Then
+                Return New BLAdvanceSchedule().SaveInvoiceAddress(clientId, verticalId, languageId, userId, scheduleId, objectId, changeInvoiceAddress, lstInvoiceEntity, lstInvoiceObject, invoiceObjectId)
+            Else
+                Throw ExceptionContainer.PIException(
+                    "Authentication Failed", "SaveInvoiceObjectAddress")
+            End If
 
         Catch webx As WebFaultException(Of ExceptionContainer)
             Throw webx
