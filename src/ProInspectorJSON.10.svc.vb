@@ -150,7 +150,7 @@ Partial Public Class ProInspectorJson
                     requestURl = "/v1/recognize"
                     Dim fileUrl As String = (New BLReportGeneration).GetFileURL(fileFullPath)
 
-                    queryString = String.Format("secret_key={0}&tasks={1}&image={2}&image_bytes={3}&image_url={4}&country={5}&state={6}&return_image={7}&topn={8}&prewarp={9}", {"YOUR_OPENALPR_SECRET_KEY", "plate", "", "", fileUrl, "eu", "", 0, 10, ""})
+                    queryString = String.Format("secret_key={0}&tasks={1}&image={2}&image_bytes={3}&image_url={4}&country={5}&state={6}&return_image={7}&topn={8}&prewarp={9}", {"YOUR_OPENALPR_SECRET_KEY", "plate", "", "", Uri.EscapeDataString(fileUrl), "eu", "", 0, 10, ""})
                     Return True
                 End If
 
@@ -173,6 +173,8 @@ Partial Public Class ProInspectorJson
                 Return (New BLPIObjectAttributes()).SaveOrUpdateObjectAttributes(userID, objAttributes, messageKey)
             End If
             Throw ExceptionContainer.PIException("Authentication Failed", "SaveOrUpdateObjectAttributes")
+        Catch ex As WebFaultException(Of ExceptionContainer)
+            Throw ex
         Catch ex As Exception
             Throw ExceptionContainer.PIException(ex, "SaveOrUpdateObjectAttributes")
         End Try
@@ -184,6 +186,8 @@ Partial Public Class ProInspectorJson
                 Return (New BLPIObjectAttributes()).GetObjectAttributesValues(objectID)
             End If
             Throw ExceptionContainer.PIException("Authentication Failed", "GetObjectAttributeValues")
+        Catch ex As WebFaultException(Of ExceptionContainer)
+            Throw ex
         Catch ex As Exception
             Throw ExceptionContainer.PIException(ex, "GetObjectAttributeValues")
         End Try
@@ -438,6 +442,8 @@ Partial Public Class ProInspectorJson
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "GetAllUsersinUserGroup")
             End If
+        Catch ex As WebFaultException(Of ExceptionContainer)
+            Throw ex
         Catch ex As Exception
             Throw ExceptionContainer.PIException(ex, "GetAllUsersinUserGroup")
         End Try
