@@ -468,6 +468,8 @@ Partial Public Class ProInspectorJson
         If (IsValidateUserWithToken()) Then
             Dim objdevice As New Device
             Return objdevice.TrackDevice(UDID, UserId, Longitude, Lattitude, LogText, appVersion, inspectionCode, errorCode)
+        Else
+            Throw ExceptionContainer.PIException("Authentication Failed", "TrackDevice")
         End If
     End Function
 
