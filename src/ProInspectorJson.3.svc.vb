@@ -270,7 +270,7 @@ Partial Public Class ProInspectorJson
 
             If (IsValidateUserWithToken()) Then
                 Dim completeInspection As New BLCompleteInspection
-                Return completeInspection.PublishInspection(technicianId, scheduleId, transactionId, idEntity, idEstablishment_InvoiceAddress, transactionCode, transactionDesc, price, idPaymentMethod, paymentMethodReference, deviceUDID, isTicketPrinting, isInvoicePrinting, isPDFReportEmail, 0, templateCode, mailTo, mailCC, messageKey, errorCode, isDistributorEmail, "", 0, 0)
+                Return completeInspection.PublishInspection(technicianId, scheduleId, transactionId, idEntity, idEstablishment_InvoiceAddress, transactionCode, transactionDesc, price, idPaymentMethod, paymentMethodReference, deviceUDID, isTicketPrinting, isInvoicePrinting, isPDFReportEmail, isDistributorEmail, templateCode, mailTo, mailCC, messageKey, errorCode, 0, "", 0, 0)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "PublishInspection")
             End If
