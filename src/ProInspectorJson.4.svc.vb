@@ -70,11 +70,11 @@ Partial Public Class ProInspectorJson
                 lImageTable.dbUploadDocumentTo = IIf(String.IsNullOrEmpty(pUploadDocTo), Nothing, pUploadDocTo)
                 lImageTable.dbIsResponseImage = isResponseImage
 
-                newImageID = lImageTable.InsertChecklistImages(lImageTable)
-
                 imageBase64String = Base64StringApplyFormat(imageBase64String)
                 Dim oblFile As New BLFile
                 Dim result As Byte() = Base64Decode(imageBase64String)
+
+                newImageID = lImageTable.InsertChecklistImages(lImageTable)
                 oblFile.UploadFile(result, newImageID & "_" & pImageName, 3)
 
 
@@ -133,9 +133,9 @@ Partial Public Class ProInspectorJson
                 lImageTable.dbObserId_PI_TblMastObservation = ObservationID
                 lImageTable.dbRowNumber = RowNo
 
-                newImageID = lImageTable.InsertChecklistImages(lImageTable)
                 Dim oblFile As New BLFile
                 Dim result As Byte() = Base64Decode(imageBase64String)
+                newImageID = lImageTable.InsertChecklistImages(lImageTable)
                 oblFile.UploadFile(result, newImageID & "_" & pImageName, 3)
                 lResult = pImageName
             Else
@@ -199,6 +199,8 @@ Partial Public Class ProInspectorJson
                     responseCode = oBLFile.UploadFile(result, String.Format("CUS_{0}.png", executionId), 4)
                 ElseIf signatureFor = "D" Then
                     responseCode = oBLFile.UploadFile(result, String.Format("DIS_{0}.png", executionId), 4)
+                Else
+                    Return False
                 End If
 
                 If responseCode = 0 Then
@@ -209,6 +211,8 @@ Partial Public Class ProInspectorJson
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "UploadSignatureImage")
             End If
+        Catch ex As WebFaultException(Of ExceptionContainer)
+            Throw ex
         Catch ex As Exception
             Return False
         End Try

@@ -78,7 +78,7 @@ Public Class ProInspectorJson4Tests
             Assert.Single(c.GetObservationImageData(1))
             Assert.Single(c.GetObservationImageDataByScheduleId(1, 1))
             Assert.Single(c.UploadExecutionAttachments({1, 9}.Select(Function(id) New BLCheckListExeImages With {.dbID_PI_ChecklistExecutionDetails = id, .ImageBase64String = image}).ToList(), errorCode))
-            Assert.True(c.UploadSignatureImage(1, "C", image))
+            Assert.Equal({True, False}, {c.UploadSignatureImage(1, "C", image), c.UploadSignatureImage(1, "X", image)})
         End Sub)
         Assert.Equal("RecordNotFound", errorCode)
     End Sub
