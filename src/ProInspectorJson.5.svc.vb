@@ -376,6 +376,8 @@ Partial Public Class ProInspectorJson
             Else
                 Throw Business.ExceptionContainer.PIException("Authentication Failed", "GetChecklistIdFromChecklistManagement")
             End If
+        Catch ex As ServiceModel.Web.WebFaultException(Of Business.ExceptionContainer)
+            Throw ex
         Catch ex As Exception
             Throw Business.ExceptionContainer.PIException(ex, "GetChecklistIdFromChecklistManagement")
         End Try
@@ -388,6 +390,8 @@ Partial Public Class ProInspectorJson
             Else
                 Throw Business.ExceptionContainer.PIException("Authentication Failed", "GetAllResultDescriptionbyUserId")
             End If
+        Catch ex As ServiceModel.Web.WebFaultException(Of Business.ExceptionContainer)
+            Throw ex
         Catch ex As Exception
             Throw Business.ExceptionContainer.PIException(ex, "GetAllResultDescriptionbyUserId")
         End Try
