@@ -128,6 +128,8 @@ Partial Public Class ProInspectorJson
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "GetAttributeValuesbyId")
             End If
+        Catch exweb As WebFaultException(Of ExceptionContainer)
+            Throw exweb
         Catch ex As Exception
             Throw ExceptionContainer.PIException(ex, "GetAttributeValuesbyId")
         End Try
