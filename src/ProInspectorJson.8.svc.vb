@@ -420,7 +420,7 @@ Partial Public Class ProInspectorJson
                     End If
                 End If
 
-                Return blV2Report.GenerateReport(scheduleId, 0, 0, 0, errorCode, 0, "PDF", "", 0, 0, False)
+                Return blV2Report.GenerateReport(scheduleId, 0, 0, 0, errorCode, 0, reportOutputFormat, "", 0, 0, False)
             Else
                 Throw TELTATRA.Business.ExceptionContainer.PIException(TELTATRA.Business.ErrorCode.ErrorType.IncorrectOTP, "Authentication Failed", "V3GenerateProjectReport")
             End If

@@ -75,8 +75,8 @@ Public Class ProInspectorJson8Tests
     Sub ReportsHoldTheirData()
         DataHelper.Execute("INSERT INTO CheckListConfig (SortOrder) VALUES (1); INSERT INTO ChecklistExecution (ID_CH_tblAgendamentor) VALUES (1); INSERT INTO TM_Task (ID_PI_ChecklistExecutionDetails) VALUES (1);
             INSERT INTO ChecklistExecutionDetails (ID_PI_ChecklistExecution, ID_PI_ChecklistConfiguration, NonConfirmation) VALUES (1, 1, 'Leak')")
-        Assert.True(Run(Function(c) String.Concat({c.V3GenerateReport(1, 1, 1, 1, 0, errorCode, "DOCX", ""), c.GetACTReport(1, 1, 1, 1, 1, 1, 0, errorCode), c.GenerateSPFTReprot(1).ReportPath, c.TaskNonConformityReport(1, 1, 1, 1, 1),
-            c.V3GenerateProjectReport(1, 1, 1, 1, 1, 1, 0, errorCode, "DOCX", "FO"), c.EntityDailyReport(1, 1, 1, 1, 1)}.Select(AddressOf DocumentText))) Like "*Leak*Leak*Leak*Leak*I1Plant*I1Plant*")
+        Assert.True(Run(Function(c) String.Concat({c.V3GenerateProjectReport(1, 1, 1, 1, 2, 1, 0, errorCode, "DOCX", "FO"), c.V3GenerateReport(1, 1, 1, 1, 0, errorCode, "DOCX", ""), c.GetACTReport(1, 1, 1, 1, 1, 1, 0, errorCode), c.GenerateSPFTReprot(1).ReportPath, c.TaskNonConformityReport(1, 1, 1, 1, 1),
+            c.V3GenerateProjectReport(1, 1, 1, 1, 1, 1, 0, errorCode, "DOCX", "FO"), c.EntityDailyReport(1, 1, 1, 1, 1)}.Select(AddressOf DocumentText))) Like "*Leak*Leak*Leak*Leak*Leak*I1Plant*I1Plant*")
         Assert.Equal("4", Run(Function(c) c.GetACTReport(1, 1, 1, 1, 1, 9, 0, errorCode)) & errorCode)
     End Sub
 
