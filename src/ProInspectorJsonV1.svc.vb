@@ -85,9 +85,13 @@ Public Class ProInspectorJsonV1
 
     Public Function GetNotificationDetails(userID As Integer, pageSize As Integer, pageIndex As Integer, ByRef recordCount As Long) As NotificationList Implements IProInspectorJsonV1.GetNotificationDetails
         Try
-            Dim returnValue As New NotificationList
-            returnValue = New BLBPMDefinition().GetNotificationList(userID, pageSize, pageIndex, recordCount)
-            Return returnValue
+            If IsValidateUserWithToken() = True Then
+                Dim returnValue As New NotificationList
+                returnValue = New BLBPMDefinition().GetNotificationList(userID, pageSize, pageIndex, recordCount)
+                Return returnValue
+            Else
+                Throw ExceptionContainer.PIException("Authentication Failed", "GetnotificationDetails")
+            End If
         Catch ex As ServiceModel.Web.WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception
@@ -163,20 +167,29 @@ Public Class ProInspectorJsonV1
                                                 ByRef IsChecklistExecuted As Boolean, ByRef ErrorMessage As String) As Boolean Implements IProInspectorJsonV1.UpdateSubAgendamentorStatus
         Try
             If IsValidateUserWithToken() = True Then
-                Call (New BLBPMDefinition()).UpdateScheduleStatus(agendamentorId, clientId, LanguageId, VerticalId, False, IsChecklistExecuted, ErrorMessage)
+                Return (New BLBPMDefinition()).UpdateScheduleStatus(agendamentorId, clientId, LanguageId, VerticalId, False, IsChecklistExecuted, ErrorMessage)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "UpdateSubAgendamentorStatus")
             End If
+        Catch ex As ServiceModel.Web.WebFaultException(Of ExceptionContainer)
+            Throw ex
         Catch ex As Exception
-            Throw ExceptionContainer.PIException(ErrorMessage, "UpdateSubAgendamentorStatus")
+            If Not String.IsNullOrEmpty(ErrorMessage) Then
+                Throw ExceptionContainer.PIException(ErrorMessage, "UpdateSubAgendamentorStatus")
+            End If
+            Throw ExceptionContainer.PIException(ex, "UpdateSubAgendamentorStatus")
         End Try
     End Function
     Public Function GetBPMDefinitionByID(userID As Integer, id_BPMDefinition As Long) As PI.Entity.GetActivitiesResult Implements IProInspectorJsonV1.GetBPMDefinitionByID
         Try
-            Dim returnvalue As GetActivitiesResult = New GetActivitiesResult()
-            Dim _objtwBpmDefinition = New BLBPMDefinition
-            returnvalue = _objtwBpmDefinition.GetBPMDefinitionByID(userID, id_BPMDefinition)
-            Return returnvalue
+            If IsValidateUserWithToken() = True Then
+                Dim returnvalue As GetActivitiesResult = New GetActivitiesResult()
+                Dim _objtwBpmDefinition = New BLBPMDefinition
+                returnvalue = _objtwBpmDefinition.GetBPMDefinitionByID(userID, id_BPMDefinition)
+                Return returnvalue
+            Else
+                Throw ExceptionContainer.PIException("Authentication Failed", "GetBPMDefinitionByID")
+            End If
         Catch ex As ServiceModel.Web.WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception
@@ -383,7 +396,7 @@ Public Class ProInspectorJsonV1
                 Dim businesslayer = New BLADOConnection()
                 Dim dt As New DataTable()
 
-                dt = businesslayer.GetInspectionActivityDetails(clientId, languageId, verticalId, userId, projectID, "", 500, pageIndex, recordCount)
+                dt = businesslayer.GetInspectionActivityDetails(clientId, languageId, verticalId, userId, projectID, "", pageSize, pageIndex, recordCount)
                 Return JsonConvert.SerializeObject(dt)
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "GetInspectionDetails")
@@ -687,7 +700,7 @@ Public Class ProInspectorJsonV1
             If IsValidateUserWithToken() = True Then
                 Dim blProject As New BLProjectBasics()
                 Dim isCancelAccepted As Boolean = blProject.SaveCancelProject(projectId, userId, reason, clientId, verticalId)
-                Return True
+                Return isCancelAccepted
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "SaveCancelProject")
             End If
@@ -747,9 +760,13 @@ Public Class ProInspectorJsonV1
 
     Public Function GetAuditScheduleDetails(projectId As Integer) As PI.Entity.ProjectBasics Implements IProInspectorJsonV1.GetAuditScheduleDetails
         Try
-            Dim returnvalue As PI.Entity.ProjectBasics = New PI.Entity.ProjectBasics()
-            returnvalue = New BLADOConnection().GetAuditScheduleDetails(projectId)
-            Return returnvalue
+            If IsValidateUserWithToken() = True Then
+                Dim returnvalue As PI.Entity.ProjectBasics = New PI.Entity.ProjectBasics()
+                returnvalue = New BLADOConnection().GetAuditScheduleDetails(projectId)
+                Return returnvalue
+            Else
+                Throw ExceptionContainer.PIException("Authentication Failed", "GetAuditScheduleDetails")
+            End If
         Catch ex As ServiceModel.Web.WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception
@@ -854,6 +871,9 @@ Public Class ProInspectorJsonV1
     End Function
     Public Function SaveUserProfile(employeeId As Long, userName As String, companyName As String, profileImage As String, ClientId As Integer) As ProfileDetails Implements IProInspectorJsonV1.SaveUserProfile
         Try
+            If IsValidateUserWithToken() = False Then
+                Throw ExceptionContainer.PIException("Authentication Failed", "SaveUserProfile")
+            End If
             Dim blFile As New BLFile()
             Dim blUser As New BLUsers()
             Dim returnvalue As New ProfileDetails
@@ -873,6 +893,9 @@ Public Class ProInspectorJsonV1
     End Function
     Public Function GetUserProfile(EmployeeId As Integer) As ProfileDetails Implements IProInspectorJsonV1.GetUserProfile
         Try
+            If IsValidateUserWithToken() = False Then
+                Throw ExceptionContainer.PIException("Authentication Failed", "GetUserProfile")
+            End If
             Dim blUser As New BLUsers()
             Dim blFile As New BLFile()
             Dim returnvalue As New ProfileDetails

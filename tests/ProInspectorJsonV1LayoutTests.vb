@@ -34,6 +34,7 @@ Public Class ProInspectorJsonV1LayoutTests
         DataHelper.Execute("UPDATE BPMActivity SET Disagree = 1 WHERE ID = 1")
         Assert.Equal("TrueTrueFalseMoved0", Run(Function(c) c.IsDisagreeInspection(1, 1) & c.SaveCancelProject(1, 1, 1, 1, projectId, "Moved") & c.IsDisagreeInspection(1, 1) &
             c.GetCancelInspectionDetails(1, 1, 1, 1, projectId).Single().Reason & c.GetCancelInspectionDetails(2, 1, 1, 1, projectId).Count))
+        Assert.False(Run(Function(c) c.SaveCancelProject(1, 1, 1, 1, 99, "Moved")))
         harness.Token = Nothing
         Assert.Equal("Authentication Failed", Assert.ThrowsAny(Of FaultException)(Sub() Run(Function(c) c.SaveCancelProject(1, 1, 1, 1, projectId, ""))).Message)
     End Sub
@@ -55,6 +56,8 @@ Public Class ProInspectorJsonV1LayoutTests
     Public Sub UserProfile()
         Assert.Equal("Admin OneAcme4", Run(Function(c) c.SaveUserProfile(1, "Admin One", "Acme", image, 1).UserName & c.GetUserProfile(1).CompanyName & File.ReadAllBytes(New Uri(c.GetUserProfile(1).UserImage).LocalPath).Length))
         Assert.ThrowsAny(Of FaultException)(Sub() Run(Function(c) c.GetUserProfile(99)))
+        harness.Token = Nothing
+        Assert.Equal("Authentication Failed", Assert.ThrowsAny(Of FaultException)(Sub() Run(Function(c) c.GetUserProfile(1))).Message)
     End Sub
 
     <Fact>

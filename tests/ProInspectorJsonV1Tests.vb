@@ -45,7 +45,7 @@ Public Class ProInspectorJsonV1Tests
         Has("Hall A", Run(Function(c) c.GetScheduleDetails(1, 1, 1, 1, 10, 1, count, enabled, status, "A")))
         Assert.Equal("1TruePending", count & enabled & status)
         DataHelper.Execute("INSERT INTO ChecklistExecution (ID_CH_tblAgendamentor) VALUES (?)", subId)
-        Run(Function(c) c.UpdateSubAgendamentorStatus(subId, 1, 1, 1, executed, message))
+        Assert.True(Run(Function(c) c.UpdateSubAgendamentorStatus(subId, 1, 1, 1, executed, message)))
         Assert.Equal("True", executed & message)
         Assert.False(Run(Function(c) c.DeleteSchdule(subId)))
         Assert.True(Run(Function(c) c.DeleteSchdule(c.SavesubAgendamentor(1, 1, 1, 1, "", 0))))
