@@ -430,7 +430,7 @@ Partial Public Class PropertyInspector
         Catch ex As WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception
-            Throw ExceptionContainer.PIException(ex, "GetProductsbyUserID")
+            Throw ExceptionContainer.PIException(ex, "GetUsersDefaultProductChecklist")
 
         End Try
     End Function
