@@ -117,7 +117,7 @@ Partial Public Class PropertyInspector
 
     Public Function DeleteDocument(id As Guid) As Boolean Implements CH.ServiceContract.IPropertyInspector.DeleteDocument
         Try
-            Call New PI.Business.BLDocuments().DeleteDocument(id)
+            Return New PI.Business.BLDocuments().DeleteDocument(id)
         Catch ex As System.ServiceModel.Web.WebFaultException(Of ExceptionContainer)
             Throw
         Catch ex As Exception

@@ -64,7 +64,7 @@ Public Class PropertyInspector13Tests
         Run("INSERT INTO PIServiceTypes (PIServiceTypesId, ClientId, Description) VALUES (4, 1, 'Gas'), (5, 1, 'Lift'); INSERT INTO Schedule (scheduleId, productId) VALUES (1, 5)", Sub(service)
             Dim manual = Function() New Documents With {.ProductId = 4, .Description = "Manual"}
             Dim saved = service.SaveDocument(1, 1, 1, manual())
-            service.DeleteDocument(Guid.Parse(service.SaveDocument(1, 1, 1, New Documents With {.ProductId = 4, .Description = "Guide"}).DocumentGuid))
+            Assert.True(service.DeleteDocument(Guid.Parse(service.SaveDocument(1, 1, 1, New Documents With {.ProductId = 4, .Description = "Guide"}).DocumentGuid)))
             Assert.Equal("True Manual 1 1 True True False False True False True", String.Join(" ", service.SaveDocument(1, 1, 1, manual()) Is Nothing, service.EditDocument(saved.DocumentGuid).Description, service.GetAllDocumentsList(4, 1, "", 0, 5, Nothing, count).Count, count, service.CheckProductDependencyRecords(4, "Documents"),
                 service.DeleteProductRecords(4, "Documents"), service.CheckProductDependencyRecords(4, ""), service.DeleteProduct(1, 1, 1, 5), service.DeleteProduct(1, 1, 1, 4), service.DeleteProduct(1, 1, 1, 4), service.EditDocument(saved.DocumentGuid) Is Nothing))
         End Sub)
