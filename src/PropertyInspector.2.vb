@@ -30,7 +30,7 @@ Partial Public Class PropertyInspector
         Try
 
             Dim objBSCertificateList As New BLInspectionPendingList
-            Dim sReturn As String = objBSCertificateList.SendNotificationToPendingInspection(RelatorioTemplateID, lstCertificate, IsEmail, errcode, 0, 0)
+            Dim sReturn As String = objBSCertificateList.SendNotificationToPendingInspection(RelatorioTemplateID, lstCertificate, IsEmail, errcode, clientID, languageId)
             Return sReturn
         Catch ex As WebFaultException(Of ExceptionContainer)
             Throw
