@@ -48,7 +48,7 @@ Partial Public Class PropertyInspector
         Catch ex As WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception
-            Throw ExceptionContainer.PIException(ex, "GetMailMessagebyId")
+            Throw ExceptionContainer.PIException(ex, "GetEmailNotificationsList")
         End Try
     End Function
 
