@@ -178,11 +178,11 @@ Partial Public Class PropertyInspector
     End Function
 
     Public Function insertShlokReportService(objBlShlokReportService As BLShlokReportService) As Long Implements IPropertyInspector.insertShlokReportService
-        BLShlokReportService.insertShlokReportService(objBlShlokReportService)
+        Return BLShlokReportService.insertShlokReportService(objBlShlokReportService)
     End Function
 
     Public Function updateShlokReportService(objBlShlokReportService As BLShlokReportService) As Long Implements IPropertyInspector.updateShlokReportService
-        BLShlokReportService.updateShlokReportService(objBlShlokReportService)
+        Return BLShlokReportService.updateShlokReportService(objBlShlokReportService)
     End Function
 
     Public Function GetAllGerarRelatorioForCombo() As System.Collections.Generic.List(Of CH.Business.BLGerarRelatorio) Implements IPropertyInspector.GetAllGerarRelatorioForCombo
