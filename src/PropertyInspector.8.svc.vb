@@ -167,6 +167,7 @@ Partial Public Class PropertyInspector
         Catch ex As System.ServiceModel.Web.WebFaultException(Of CH.Business.ExceptionContainer)
             Throw ex
         Catch ex As Exception
+            Throw ExceptionContainer.PIException(ex, "DeleteImportInspectionRecords")
         End Try
     End Function
 
