@@ -502,7 +502,7 @@ Partial Public Class PropertyInspector
     End Function
 
     Public Function GetAllProjectDocumentsByProjectObjectId(ProjectObjectId As System.Nullable(Of Integer), Projectid As Integer, EstablishmentId As System.Nullable(Of Long)) As List(Of BLProjectDocuments) Implements IPropertyInspector.GetAllProjectDocumentsByProjectObjectId
-        Return BLProjectDocuments.GetAllProjectDocumentsByProjectObjectId(ProjectObjectId, Projectid, EstablishmentId.Value)
+        Return BLProjectDocuments.GetAllProjectDocumentsByProjectObjectId(ProjectObjectId, Projectid, EstablishmentId.GetValueOrDefault())
     End Function
 
     Public Function GetAllEquipmentHistory(EquipmentId As System.Nullable(Of Integer)) As List(Of BLEquipmentHistory) Implements IPropertyInspector.GetAllEquipmentHistory
