@@ -19,6 +19,9 @@ Public Class TaskManager : Implements CH.ServiceContract.ITaskManager
                                    ByVal taskDetails As Global.TaskManager.TaskDetails, ByVal imageData As String, Optional ByVal clientID As Integer = 0,
                                    Optional ByVal languageId As Integer = 0, Optional ByVal verticalId As Integer = 0) As Global.TaskManager.Task Implements ITaskManager.SaveTaskManager
         Try
+            If Not IsValidateUserWithToken() Then
+                Throw CH.Business.ExceptionContainer.PIException("Authentication Failed", "SaveTaskManager")
+            End If
 
             Dim taskWithStatus As New Global.TaskManager.Task
             Dim objBlLookups As New BLLookup
@@ -74,6 +77,9 @@ Public Class TaskManager : Implements CH.ServiceContract.ITaskManager
     Public Function SaveTaskList(ByVal technicianId As Integer, ByVal task As Global.TaskManager.Task, ByVal taskDetails As List(Of Global.TaskManager.TaskDetails), Optional ByVal clientID As Integer = 0,
                                  Optional ByVal languageId As Integer = 0, Optional ByVal verticalId As Integer = 0) As Global.TaskManager.Task Implements ITaskManager.SaveTaskList
         Try
+            If Not IsValidateUserWithToken() Then
+                Throw CH.Business.ExceptionContainer.PIException("Authentication Failed", "SaveTaskList")
+            End If
             Dim taskWithStatus As New Global.TaskManager.Task
             Dim objBlLookups As New BLLookup
             Dim existingTask As New Global.TaskManager.Task
@@ -132,6 +138,9 @@ Public Class TaskManager : Implements CH.ServiceContract.ITaskManager
     Public Function SaveTask(ByVal technicianId As Integer, ByVal task As Global.TaskManager.Task, Optional ByVal clientID As Integer = 0,
                              Optional ByVal languageId As Integer = 0, Optional ByVal verticalId As Integer = 0) As Global.TaskManager.Task Implements ITaskManager.SaveTask
         Try
+            If Not IsValidateUserWithToken() Then
+                Throw CH.Business.ExceptionContainer.PIException("Authentication Failed", "SaveTask")
+            End If
             Dim ObjTask As New Global.TaskManager.Task
             Dim verticalbusinessID As Long = New BLBusinessVerticals().GetBusinessVerticalId(clientID, verticalId)
             Return ObjTask.SaveOrUpdateTask(technicianId, task, verticalbusinessID)
@@ -145,6 +154,9 @@ Public Class TaskManager : Implements CH.ServiceContract.ITaskManager
 
     Public Function SaveTaskManagerList(ByVal clientId As Integer, ByVal languageId As Integer, ByVal verticalId As Integer, ByVal technicianId As Integer, ByVal ID_PI_ChecklistExecutionDetails As Long, ByVal AgendamentorId_CH_tblAgendamentor As Long, ByVal lstTask As List(Of PI.Entity.CustomDictionary), ByVal taskDetails As List(Of Global.TaskManager.TaskDetails), ByRef ErrorMessage As String, Optional ByVal EntityId As Long = 0, Optional ByVal ProductId As Integer = 0, Optional ByVal latitude As Double = 0, Optional ByVal longitude As Double = 0) As Global.TaskManager.Task Implements ITaskManager.SaveTaskManagerList
         Try
+            If Not IsValidateUserWithToken() Then
+                Throw CH.Business.ExceptionContainer.PIException("Authentication Failed", "SaveTaskManagerList")
+            End If
             Dim objBLADOConnection As New BLADOConnection
             Dim objTask As New Global.TaskManager.Task
             Dim verticalbusinessID As Long = New BLBusinessVerticals().GetBusinessVerticalId(clientId, verticalId)
@@ -260,7 +272,7 @@ Public Class TaskManager : Implements CH.ServiceContract.ITaskManager
             End If
         ElseIf notifyType = NotificationType.NotifyOnTaskCompleted Then
             'Notify when task status change complete
-            If currentTask.ID <> 0 Then
+            If currentTask.ID <> 0 AndAlso currentTask.StatusType.Trim = "C" Then
                 If NotifyByWho = "CONTACT" Then
                     TOMailID = objBLCommon.GetTOContactEmailId(NotifiyBasicDetail.ObjectID)
                     CCMailID = objBLCommon.GetCCContactEmailId(NotifiyBasicDetail.ObjectID)
@@ -343,6 +355,7 @@ Public Class TaskManager : Implements CH.ServiceContract.ITaskManager
                     Dim objTempTask As Global.TaskManager.Task = GetTaskById(0, tskId.Value, verticalbusinessID)
                     If Not IsNothing(objTempTask) Then
                         notifyProductDeatils = New BLCommon().GetProductId(objTempTask.AgendamentorId_CH_tblAgendamentor.GetValueOrDefault)
+                        notifiSetting = Nothing
                         If notifyProductDeatils IsNot Nothing Then
                             notifiSetting = New BLNotificationSetting().GetNotificationSetting(notifyProductDeatils.ProductID)
                         End If
@@ -672,6 +685,9 @@ Public Class TaskManager : Implements CH.ServiceContract.ITaskManager
 
     Public Function GetAllTaskManagerListPagingIPAD(ByVal ClientId As Integer, ByVal VerticalId As Long, ByVal scheduleId As Integer, ByVal filterCondition As String, ByVal pageIndex As Integer, ByVal pageSize As Integer, ByVal sortingOrder As String, ByRef recordCount As Integer) As String Implements ITaskManager.GetAllTaskManagerListPagingIPAD
         Try
+            If Not IsValidateUserWithToken() Then
+                Throw CH.Business.ExceptionContainer.PIException("Authentication Failed", "GetAllTaskManagerListPagingIPAD")
+            End If
             Dim ObjTask As New Global.TaskManager.Task
             Dim verticalbusinessID As Long = New BLBusinessVerticals().GetBusinessVerticalId(ClientId, VerticalId)
             Dim lstTasks As New List(Of Global.TaskManager.Task)

@@ -49,6 +49,12 @@ Public Class TaskManagerTests
         task.Title = "Paint"
         Assert.Equal(2, Run(Function(c) c.SaveTaskList(1, task, New List(Of TaskDetails) From {New TaskDetails With {.Description = "Done"}})).lstTaskDetails.Count)
         Assert.Equal("Paint", Run(Function(c) c.SaveTask(1, task)).Title)
+        PI.Data.DataHelper.Execute("UPDATE NotificationSetting SET Inspector = 3")
+        mailCount = mails.GetFiles().Length
+        Run(Function(c) c.SaveTaskManager(1, task, New TaskDetails With {.Description = "Again"}, ""))
+        task.StatusType = "C"
+        Run(Function(c) c.SaveTaskManager(1, task, New TaskDetails With {.Description = "Shut"}, ""))
+        Assert.Equal(mailCount + 1, mails.GetFiles().Length)
         task.ID = 99
         Assert.Null(Run(Function(c) c.SaveTask(1, task)))
         Dim pairs As New List(Of CustomDictionary) From {New CustomDictionary With {.Key = "dueDate", .Value = "2026-02-01"}}
@@ -56,6 +62,8 @@ Public Class TaskManagerTests
         pairs(0).Key = "Hue"
         Assert.Null(Run(Function(c) c.SaveTaskManagerList(1, 1, 1, 1, 10, 6, pairs, Nothing, errorMessage)))
         Assert.Equal("Unknown task fields: Hue", errorMessage)
+        harness.Token = Nothing
+        Assert.Equal("Authentication Failed", Assert.ThrowsAny(Of FaultException)(Sub() Run(Function(c) c.SaveTask(1, task))).Message)
     End Sub
 
     <Fact>
