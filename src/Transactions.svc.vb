@@ -55,6 +55,8 @@ Public Class Transactions
                         Return String.Empty
                     End If
                 End If
+            Else
+                Return String.Empty
             End If
             Return UserToken
         Catch ex As Exception

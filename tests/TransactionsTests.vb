@@ -29,6 +29,7 @@ Public Class TransactionsTests
     Public Sub Login_GivesTokenOnlyForRightPassword()
         Assert.Equal(String.Empty, Run(Function(c) c.UserLoginGenerateToken("admin", "wrong")))
         Assert.Equal(String.Empty, Run(Function(c) c.UserLoginGenerateToken("nobody", "admin")))
+        Assert.Equal(String.Empty, Run(Function(c) c.UserLoginGenerateToken("admin", "")))
         harness.Login()
         Assert.True(Guid.TryParse(harness.Token, Nothing))
     End Sub
