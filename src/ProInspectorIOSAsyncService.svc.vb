@@ -322,7 +322,7 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
         Catch webx As WebFaultException(Of ExceptionContainer)
             Throw webx
         Catch ex As Exception
-            Throw ExceptionContainer.PIException(ex, "GenerateV4Report")
+            Throw ExceptionContainer.PIException(ex, "GetValiditySettingbySchedule")
         End Try
     End Function
 

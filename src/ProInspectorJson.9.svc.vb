@@ -283,7 +283,7 @@ Partial Public Class ProInspectorJson
         Catch ex As WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ee As Exception
-            Throw PIException(ee, "GetAllCustomChecklist")
+            Throw PIException(ee, "GetProjectObjectsChecklists")
         End Try
     End Function
     ''' <summary>

@@ -857,7 +857,7 @@ Public Class ProInspectorJsonV1
         Catch ex As ServiceModel.Web.WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception
-            Throw ExceptionContainer.PIException(ex, "InsertReviewAll")
+            Throw ExceptionContainer.PIException(ex, "ResendMailVerification")
         End Try
     End Function
     Public Function AccountActivation(UniqueGuid As String) As Long Implements IProInspectorJsonV1.AccountActivation
@@ -1187,7 +1187,7 @@ Public Class ProInspectorJsonV1
         Catch ex As ServiceModel.Web.WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception
-            Throw ExceptionContainer.PIException(ex, "UpdateEntityUserDetails")
+            Throw ExceptionContainer.PIException(ex, "ImportActivityExecutionBOM")
         End Try
     End Function
     Public Function GetChecklistExecutionDetailsBOM(ScheduleId As Long, ChecklistExecutionId As Long, PageSize As Integer, PageIndex As Integer, ByRef RecordCount As Long) As List(Of PI.Entity.ChecklistExecutionDetailsBOM) Implements IProInspectorJsonV1.GetChecklistExecutionDetailsBOM

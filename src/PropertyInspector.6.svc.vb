@@ -355,7 +355,7 @@ Partial Public Class PropertyInspector
         Catch ex As WebFaultException(Of ExceptionContainer)
             Throw ex
         Catch ex As Exception
-            Throw ExceptionContainer.PIException(ex, "GenerateAndEmailReport")
+            Throw ExceptionContainer.PIException(ex, "GenerateAndMergeEmail")
         End Try
     End Function
 

@@ -314,7 +314,7 @@ Partial Public Class PropertyInspector
     Catch ex As WebFaultException(Of CH.Business.ExceptionContainer)
       Throw ex
     Catch ex As Exception
-      Throw CH.Business.ExceptionContainer.PIException(ex, "AddQuestion")
+      Throw CH.Business.ExceptionContainer.PIException(ex, "SaveFormula")
     End Try
 
   End Function
