@@ -129,7 +129,7 @@ Public Class ChecklistBasicBinding
     ''' <param name="pCheckListId">ChecklistId</param>
     ''' <param name="pAgendaMendorId">ScheduleId</param>
     ''' <returns></returns>
-    ''' <remarks>Modified for RM#412</remarks>
+    ''' <remarks></remarks>
     Public Function GetCheckListConfigurationQuestionForIPad(ByVal pCheckListId As Long, ByVal pAgendaMendorId As Integer) As System.Collections.Generic.List(Of BLSimpleExecution) Implements IChecklistBasicBinding.GetCheckListConfigurationQuestionForIPad
         Return New BLSimpleExecution().GetCheckListConfigurationQuestionForIPad(pCheckListId, pAgendaMendorId)
     End Function
@@ -549,7 +549,7 @@ Public Class ChecklistBasicBinding
     ''' <param name="pCheckListID"></param>
     ''' <param name="pAgendamentoId"></param>
     ''' <returns></returns>
-    ''' <remarks>Modified for RM#437</remarks>
+    ''' <remarks></remarks>
     Public Function GetQuestionAnswers(pCheckListID As Long, pAgendamentoId As Integer) As System.Collections.Generic.List(Of BLSimpleExecution) Implements IChecklistBasicBinding.GetQuestionAnswers
         Return New BLSimpleExecution().GetQuestionAnswers(pCheckListID, pAgendamentoId)
     End Function
@@ -562,7 +562,7 @@ Public Class ChecklistBasicBinding
     ''' <param name="pageSize"></param>
     ''' <param name="pStartIndex"></param>
     ''' <returns></returns>
-    ''' <remarks>Modified for RM#437</remarks>
+    ''' <remarks></remarks>
     Public Function GetQuestionAnswers_Paging(pCheckListID As Long, pAgendamentoId As Integer, pageSize As Integer, pStartIndex As Integer) As System.Collections.Generic.List(Of BLSimpleExecution) Implements IChecklistBasicBinding.GetQuestionAnswers_Paging
         Return New BLSimpleExecution().GetQuestionAnswers_Paging(pCheckListID, pAgendamentoId, pageSize, pStartIndex)
     End Function
@@ -834,7 +834,7 @@ Public Class ChecklistBasicBinding
     ''' <param name="pTitleId"></param>
     ''' <param name="strMessage"></param>
     ''' <returns></returns>
-    ''' <remarks>Modified for RM#410 ----ImplementationID</remarks>
+    ''' <remarks></remarks>
 
     Public Function GetEstablishmentFromNIFService(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Long, pCountryCode As String, pNIFNumber As String, ByVal pEstablishmentId As Long, pTitleId As Long, ByRef strMessage As String) As EstablishmentService Implements IChecklistBasicBinding.GetEstablishmentFromNIFService
         Return New BLEstablishment().GetEstablishmentFromNIFService(clientId, languageId, verticalId, userId, pCountryCode, pNIFNumber, pEstablishmentId, pTitleId, strMessage)
@@ -889,7 +889,7 @@ Public Class ChecklistBasicBinding
     ''' <param name="endTime"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    ''' <remarks>Code modified due to change in 'UpdateScheduleTime' method - RM#1315</remarks>
+    ''' <remarks>Code modified due to change in 'UpdateScheduleTime' method</remarks>
     Public Function UpdateScheduleTime(scheduleId As Integer, startTime As DateTime, endTime As DateTime, Optional technicoId As Integer = 0, Optional loginUserId As Integer = 0) As Boolean Implements IChecklistBasicBinding.UpdateScheduleTime
         Return New BLAgendamentor().UpdateScheduleTime(scheduleId, startTime, endTime, technicoId, loginUserId)
     End Function
@@ -1020,7 +1020,7 @@ Public Class ChecklistBasicBinding
     ''' <param name="executionId"></param>
     ''' <param name="filePath"></param>
     ''' <returns></returns>
-    ''' <remarks>Modified for CH#1891</remarks>
+    ''' <remarks></remarks>
     Public Function SPFTCertificate(ByVal executionId As Long, ByRef filePath As String) As Boolean Implements IChecklistBasicBinding.SPFTCertificate
         Try
             Dim objReportGeneration As New CHReports.ReportGeneration()
@@ -1041,7 +1041,7 @@ Public Class ChecklistBasicBinding
     ''' <param name="lstCertificates"></param>
     ''' <param name="filePath"></param>
     ''' <returns></returns>
-    ''' <remarks>Modified for CH#1891</remarks>
+    ''' <remarks></remarks>
     Public Function SPFTCertificatesGeneration(lstCertificates As List(Of BLCertificateGeneration), ByRef filePath As String, ByRef strMessage As String, Optional ByVal loginUserId As Integer? = Nothing) As Boolean Implements IChecklistBasicBinding.SPFTCertificatesGeneration
         Try
             Dim objReportGeneration As New CHReports.ReportGeneration()
@@ -1061,7 +1061,7 @@ Public Class ChecklistBasicBinding
     ''' <param name="filePath"></param>
     ''' <param name="messageKey"></param>
     ''' <returns></returns>
-    ''' <remarks>Modified for CH#1891</remarks>
+    ''' <remarks></remarks>
     Public Function SPFTCertificateGeneration(ByVal executionId As Long, ByRef filePath As String, ByRef messageKey As String, Optional ByVal loginUserId As Integer? = Nothing) As Boolean Implements IChecklistBasicBinding.SPFTCertificateGeneration
         Try
             Dim objReportGeneration As New CHReports.ReportGeneration()

@@ -64,9 +64,7 @@ Partial Public Class ProInspectorJson
                 If pData.dbClientID Then
                     blClientSource = blClientSource.GetDataByClientid(pData.dbClientID)
                 End If
-                '!-> PC-149 20/08/2015
                 pData.ValidatePostalcode = True
-                '<!- PC-149 20/08/2015
                 If pData.dbProjectObjectId = 0 Then
                     ''''''''''''''''''''''''Complete List View change
                     '''''Getting the Client name 
@@ -77,16 +75,12 @@ Partial Public Class ProInspectorJson
                     End If
                 End If
 
-                '''''Changes made for MOB-100
-                '<!- PC-149 20/08/2015
                 If (pData.dbTechnicalAssignedID > 0) Then
                     pData.dbClientAddressId = loBLCompanyBranchUsers.GetAddressIdByEmployeeId(pData.dbTechnicalAssignedID)
                     If pData.dbClientAddressId = 0 Then
                         pData.dbClientAddressId = Nothing
                     End If
                 End If
-                '<!- PC-149 20/08/2015
-                'End
                 If pData.dbScheduleDate.HasValue AndAlso pData.dbScheduleDate.Value <> Date.MinValue Then
                     pData.dbScheduleDate = BaseBusiness.GetCurrentDateTime(pData.dbScheduleDate.Value)
                 End If

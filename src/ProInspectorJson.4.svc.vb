@@ -152,7 +152,7 @@ Partial Public Class ProInspectorJson
         Return lResult
     End Function
 
-#Region "Upload Attachments(S2-366)"
+#Region "Upload Attachments"
 
     Public Function UploadExecutionAttachments(lstDocuments As List(Of BLCheckListExeImages), ByRef errorCode As String) As System.Collections.Generic.List(Of BLCheckListExeImages) Implements ServiceContract.IProInspectorJson.UploadExecutionAttachments
         If IsValidateUserWithToken() Then
@@ -414,7 +414,6 @@ Partial Public Class ProInspectorJson
             Throw ExceptionContainer.PIException(ex, "GetFormulaConfigDetailsForHeaderId")
         End Try
     End Function
-    ' S2-202
     Public Function GetPanelManagementData(ByVal technicianId As Integer, ByVal workshopId As Long, _
                                            ByVal isScheduleDate As Boolean, ByVal fromDate As Date, _
                                            ByVal toDate As Date, ByVal productId As Integer) As BLPanelManagement Implements ServiceContract.IProInspectorJson.GetPanelManagementData

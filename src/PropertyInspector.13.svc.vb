@@ -254,7 +254,6 @@ Partial Public Class PropertyInspector
             Throw ExceptionContainer.PIException(ex, "SaveContracts")
         End Try
     End Function
-    'PI48-Start 
     Public Function DeleteContract(ID As Long) As Boolean Implements ICoreBusinessService.DeleteContract
         Try
             Dim loBLContracts As New BLContracts
@@ -269,7 +268,6 @@ Partial Public Class PropertyInspector
             Throw ExceptionContainer.PIException(ex, "DeleteContract")
         End Try
     End Function
-    'PI48-End
     Public Function SendContractDetailMail(loMail As EmailDataSource) As Long Implements ICoreBusinessService.SendContractDetailMail
         Try
             Dim loEmailBusiness As New EmailBusiness
@@ -622,7 +620,7 @@ Partial Public Class PropertyInspector
 
     End Function
 
-    'PI60-Start-Changes for Renew Flow in AD/ Assets Contracts
+    'Renew Flow in AD/ Assets Contracts
     Public Function GetContractDetailsbyId(ID As Integer, isContract As Boolean) As ContractAssets Implements ICoreBusinessService.GetContractDetailsbyId
         Try
 
@@ -640,7 +638,6 @@ Partial Public Class PropertyInspector
             Throw ExceptionContainer.PIException(ex, "GetContractDetailsbyID")
         End Try
     End Function
-    'PI60-End
 
 #End Region
     'ContractAssets End

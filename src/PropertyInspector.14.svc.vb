@@ -22,7 +22,7 @@ Imports CommunityHealth.Report.Business
 Partial Public Class PropertyInspector
     Implements CH.ServiceContract.IPropertyInspector
 
-#Region "BC060 Batch Configuration"
+#Region "Batch Configuration"
     ''' <summary>
     ''' Every wrapped method in this class uses the same two catches. A WebFaultException(Of
     ''' ExceptionContainer) raised lower down is rethrown unchanged. Any other exception goes to

@@ -76,7 +76,6 @@ Partial Public Class PropertyInspector
     End Function
 #End Region
 
-    ' RND-2269 CreateReportMapping
 #Region "report mapping"
 
     Public Function GetReportMappingBasedOnReportTemplateID(ByVal reportTemplateId As Integer) As List(Of ReportMapping) Implements IPropertyInspector.GetReportMappingBasedOnReportTemplateID
@@ -90,7 +89,7 @@ Partial Public Class PropertyInspector
         End Try
     End Function
 
-    Public Function GetMainTemplateVersionIdV3(ByVal reportTemplateId As Integer) As Integer Implements IPropertyInspector.GetMainTemplateVersionIdV3  'RND-2274 
+    Public Function GetMainTemplateVersionIdV3(ByVal reportTemplateId As Integer) As Integer Implements IPropertyInspector.GetMainTemplateVersionIdV3
         Dim BL As New PI.Business.BLReportMapping
         Try
             ' The fault label keeps the V3 operation name even though the business method it calls
@@ -485,7 +484,7 @@ Partial Public Class PropertyInspector
     ''' fromDate and toDate are strings and are not parsed here. Any date format rules belong to the
     ''' business layer.
     ''' </summary>
-    Public Function GetEntityEmailList(producerId As Long, search As String, fromDate As String, toDate As String, readStatus As Integer, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of ServiceCommunication) Implements IPropertyInspector.GetEntityEmailList 'RND-3876
+    Public Function GetEntityEmailList(producerId As Long, search As String, fromDate As String, toDate As String, readStatus As Integer, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of ServiceCommunication) Implements IPropertyInspector.GetEntityEmailList
         Try
             ' recordCount is a Long here and is filled by the business layer like the other paging
             ' outputs.
