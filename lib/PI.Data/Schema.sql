@@ -130,7 +130,7 @@ CREATE VIEW ScheduleView AS SELECT s.*, o.entityId, o.countyId, o.naturezaId, r.
     coalesce((SELECT max(EndDate) FROM ChecklistExecution WHERE ID_CH_tblAgendamentor = scheduleId), scheduleDate) AS doneDate FROM Schedule s LEFT JOIN Establishment o USING (establishmentId)
     LEFT JOIN RequestType r USING (requestTypeId) LEFT JOIN Natureza n ON n.NaturezaId = o.naturezaId LEFT JOIN Users u ON u.UserId = s.inspectorId LEFT JOIN County c ON c.CountyId = o.countyId;
 
--- PropertyInspector part 2 (PropertyInspector.19 and .21)
+-- PropertyInspector (PropertyInspector.19 and .21)
 CREATE TABLE PaymentTerm (PaymentTermId INTEGER PRIMARY KEY, PICode TEXT, ERPCode TEXT, INTCode TEXT, Description TEXT);
 CREATE TABLE TaxRate (TaxRateId INTEGER PRIMARY KEY, ERPCode TEXT, INTCode TEXT, Description TEXT, Rate NUMERIC);
 CREATE TABLE Tag (TagId INTEGER PRIMARY KEY, Description TEXT);
@@ -145,17 +145,17 @@ CREATE TABLE BackupTypes (BackupTypesId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE BackupHistory (BackupHistoryId INTEGER PRIMARY KEY, BackupTypesId INTEGER, FileName TEXT, BackupDate DATETIME, DeletedBy INTEGER);
 CREATE TABLE TransparancyData (TransparancyDataId INTEGER PRIMARY KEY, UserId INTEGER, UserName TEXT);
 
--- PropertyInspector part 2 (clients and contacts)
+-- PropertyInspector (clients and contacts)
 CREATE TABLE ObjectChecklistSettings (ID INTEGER PRIMARY KEY, ProductID INTEGER, ChecklistID INTEGER, ObjectID INTEGER);
 CREATE TABLE Contacts (dbID INTEGER PRIMARY KEY, dbParentId INTEGER, dbType TEXT, dbContactName TEXT, dbEmail TEXT);
 CREATE TABLE ClientAddress (ClientAddressId INTEGER PRIMARY KEY, ClientId INTEGER, Address TEXT, IsMainAddress INTEGER);
 
--- PropertyInspector part 2 (employees)
+-- PropertyInspector (employees)
 CREATE TABLE PasswordHistory (PasswordHistoryId INTEGER PRIMARY KEY, UserId INTEGER REFERENCES Users, Password TEXT, ChangedDate DATETIME);
 CREATE TABLE LicenseInfo (LicenseInfoId INTEGER PRIMARY KEY, ClientId INTEGER, UserId INTEGER, LicenseKey TEXT, ExpiryDate DATETIME);
 CREATE TABLE UserEquipments (UserEquipmentId INTEGER PRIMARY KEY, UserId INTEGER REFERENCES Users, EquipmentId INTEGER REFERENCES Equipment, SerialNumber TEXT);
 
--- PropertyInspector part 2 (employee addresses ... project documents)
+-- PropertyInspector (employee addresses ... project documents)
 CREATE TABLE EmployeeAddress (EmployeeAddressId INTEGER PRIMARY KEY, EmployeeId INTEGER, Address TEXT);
 CREATE TABLE EmployeeRegions (EmployeeRegionsId INTEGER PRIMARY KEY, EmployeeId INTEGER, RegionId INTEGER);
 CREATE TABLE EmployeeServices (EmployeeServicesId INTEGER PRIMARY KEY, EmployeeId INTEGER, ServiceId INTEGER);
@@ -166,7 +166,7 @@ CREATE TABLE CoverageValues (CoverageValuesId INTEGER PRIMARY KEY, ProjectObject
 CREATE TABLE ProjectDocuments (ProjectDocumentsId INTEGER PRIMARY KEY, ProjectId INTEGER, ParentId INTEGER, DocumentName TEXT, FilePath TEXT, ProjectObjectId INTEGER DEFAULT 0, ObjectId INTEGER DEFAULT 0, EntityId INTEGER DEFAULT 0, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, ValidatedBy INTEGER, ValidatedOn DATETIME);
 CREATE TABLE ProjectObjectDocuments (ProjectObjectDocumentsId INTEGER PRIMARY KEY, ProjectDocumentsId INTEGER, ProjectObjectId INTEGER);
 
--- PropertyInspector part 3 (address types ... project attributes)
+-- PropertyInspector (address types ... project attributes)
 CREATE TABLE Scale (ScaleId INTEGER PRIMARY KEY, Description TEXT, ScaleValue NUMERIC);
 CREATE TABLE ImageTypeMaster (ImageTypeMasterId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE ImageMaster (ImageMasterId INTEGER PRIMARY KEY, ImageTypeMasterId INTEGER, Description TEXT, ImageName TEXT);
@@ -174,15 +174,15 @@ CREATE TABLE ObservationDetails (ObservationDetailsId INTEGER PRIMARY KEY, Obser
 CREATE TABLE CorrectiveActions (CorrectiveActionsId INTEGER PRIMARY KEY, CorrectiveActionsGroupId INTEGER, PIServiceTypesId INTEGER, TechnicianId INTEGER, Description TEXT);
 CREATE TABLE ProjectAttributes (ProjectAttributesId INTEGER PRIMARY KEY, Description TEXT);
 
--- PropertyInspector part 3 (service types and projects)
+-- PropertyInspector (service types and projects)
 CREATE TABLE ProjectRelatarioType (ProjectRelatarioTypeId INTEGER PRIMARY KEY, ProjectId INTEGER, RelatorioTypeId INTEGER);
 
--- PropertyInspector part 3 (report templates, entities, establishments)
+-- PropertyInspector (report templates, entities, establishments)
 CREATE TABLE RelatorioTemplate (RelatorioTemplateId INTEGER PRIMARY KEY, Description TEXT, ProductId INTEGER, ChecklistId INTEGER DEFAULT 0, IsCustom INTEGER DEFAULT 0);
 CREATE TABLE Designation (DesignationId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE EntityProduct (ID INTEGER PRIMARY KEY, EntityID INTEGER, ProductID INTEGER, UserId INTEGER);
 
--- PropertyInspector part 3 (PropertyInspector.3.vb)
+-- PropertyInspector (PropertyInspector.3.vb)
 CREATE TABLE ContractAssets (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT, Email TEXT, ExpiryDate DATETIME, ServiceDate DATETIME);
 CREATE TABLE ServiceCommunicationTemplate (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, Description TEXT, Subject TEXT, Body TEXT);
 CREATE TABLE NotificationHistory (ID INTEGER PRIMARY KEY, JobId INTEGER, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, ContractAssetId INTEGER, ServiceTemplateId INTEGER, MailTo TEXT, Subject TEXT, Body TEXT, SentDate DATETIME);
@@ -191,7 +191,7 @@ CREATE TABLE CriticalCombinations (ID INTEGER PRIMARY KEY, ClientId INTEGER, Ver
 CREATE TABLE CriticalCombinationsDetails (ID INTEGER PRIMARY KEY, CriticalCombinationsId INTEGER, ChecklistConfigId INTEGER, ResultTypeId INTEGER, Description TEXT);
 CREATE TABLE LookupValues (LookupValuesId INTEGER PRIMARY KEY, LookupMasterId INTEGER, Description TEXT);
 
--- ProInspectorJson part 1 (ProInspectorIOSAsyncService.svc.vb)
+-- ProInspectorJson (ProInspectorIOSAsyncService.svc.vb)
 CREATE TABLE Notifications (NotificationId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, UserId INTEGER REFERENCES Users, DeviceId TEXT, Title TEXT, Message TEXT, Status TEXT DEFAULT 'Unread', CreatedDate DATETIME, ReadDate DATETIME);
 CREATE TABLE Documents (DocumentsId INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER, Description TEXT, FileName TEXT);
 CREATE TABLE DynamicAttributeConfig (DynamicAttributeConfigId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER DEFAULT 0, ObjectTypeId INTEGER, AttributeName TEXT, Label TEXT, DataType TEXT, SortOrder INTEGER);
@@ -200,7 +200,7 @@ CREATE TABLE ValidityDateSetting (ID INTEGER PRIMARY KEY, ChecklistId INTEGER, I
 CREATE TABLE CED_Signatures (dbID INTEGER PRIMARY KEY, dbID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, dbImageType TEXT, dbSignFileName TEXT, dbName TEXT, dbActivityExecutionId INTEGER, dbUserId INTEGER);
 CREATE TABLE BPMActivitySignatureImages (ID INTEGER PRIMARY KEY, ActivityExecutionId INTEGER, FileName TEXT, UserId INTEGER);
 
--- ProInspectorJson part 1 (ProInspectorJson.2.svc.vb)
+-- ProInspectorJson (ProInspectorJson.2.svc.vb)
 CREATE TABLE ProjectDefaultValues (ProjectDefaultValuesId INTEGER PRIMARY KEY, UserId INTEGER DEFAULT 0, State TEXT, Country TEXT, Distance NUMERIC);
 CREATE TABLE DefaultSettings (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, ComponentId INTEGER, State TEXT, Country TEXT, RangeKm NUMERIC);
 CREATE TABLE PI_ResultDescription (ID INTEGER PRIMARY KEY, ChecklistId INTEGER, Result TEXT, Description TEXT, EnableValidityDate INTEGER, MandatoryValidityDate INTEGER);
@@ -210,7 +210,7 @@ CREATE TABLE DocumentsList (DocumentsListId INTEGER PRIMARY KEY, ProductId INTEG
 CREATE TABLE Transactions (TransactionId INTEGER PRIMARY KEY, EmployeeId INTEGER, ScheduleId INTEGER, TransactionTypeId INTEGER, PIServiceTypeID INTEGER, TransactionDate DATETIME, Amount NUMERIC, Description TEXT);
 CREATE TABLE DeviceTracking (DeviceTrackingId INTEGER PRIMARY KEY, UDID TEXT, UserId INTEGER, Longitude TEXT, Lattitude TEXT, LogText TEXT, AppVersion TEXT, InspectionCode TEXT, TrackedDate DATETIME);
 
--- ProInspectorJson part 1 (ProInspectorJson.4.svc.vb)
+-- ProInspectorJson (ProInspectorJson.4.svc.vb)
 CREATE TABLE Device (ID INTEGER PRIMARY KEY, DeviceId TEXT UNIQUE, DeviceFamily TEXT, UserId INTEGER REFERENCES Users, AppVersion TEXT, IsLoggedIn INTEGER DEFAULT 0, LogoutDate DATETIME);
 CREATE TABLE VersionManagement (VersionManagementId INTEGER PRIMARY KEY, DeviceType TEXT, Version TEXT, Description TEXT, DownloadUrl TEXT, IsMandatory INTEGER DEFAULT 0, ReleaseDate DATETIME);
 CREATE TABLE FormulaConfigDetails (FormulaConfigDetailsId INTEGER PRIMARY KEY, FormulaHeaderId INTEGER, SortOrder INTEGER, Expression TEXT, IsDynamic INTEGER DEFAULT 0, ChecklistConfigId INTEGER REFERENCES CheckListConfig);
@@ -219,7 +219,7 @@ CREATE TABLE _WELMERIA_UI_AccessLevels (Id INTEGER PRIMARY KEY, ClientId INTEGER
 CREATE TABLE InspectionCompleteSettings (InspectionCompleteSettingsId INTEGER PRIMARY KEY, ProductId INTEGER, Code TEXT, Description TEXT, IsEnabled INTEGER DEFAULT 0, SortOrder INTEGER);
 CREATE TABLE DocumentHeader (DocumentHeaderId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, DocumentType TEXT, DocumentNumber TEXT, PrintCount INTEGER DEFAULT 0, LastPrintedDate DATETIME);
 
--- ProInspectorJson part 1 (ProInspectorJSON.10.svc.vb)
+-- ProInspectorJson (ProInspectorJSON.10.svc.vb)
 CREATE TABLE ICarIntegration (ICarIntegrationId INTEGER PRIMARY KEY, ClientId INTEGER UNIQUE, SearchProcess INTEGER DEFAULT 0, ModifyClientAccess INTEGER DEFAULT 0, UploadDocument INTEGER DEFAULT 0, SearchClientAccess INTEGER DEFAULT 0, SearchAsseteAccess INTEGER DEFAULT 0);
 CREATE TABLE CascadingDropdown (ID INTEGER PRIMARY KEY, CascadingMasterID INTEGER, ParentID INTEGER DEFAULT 0, Description TEXT);
 CREATE TABLE PIObjectAttributes (PIObjectAttributesId INTEGER PRIMARY KEY, ObjectId INTEGER UNIQUE REFERENCES Establishment, BrandId INTEGER, ModelId INTEGER, LicensePlate TEXT, UpdatedBy INTEGER);
@@ -241,7 +241,7 @@ CREATE VIEW TM_TaskView AS SELECT t.*, s.scheduleCode AS ScheduleCode, s.establi
 CREATE TABLE NotificationSetting (NotificationSettingId INTEGER PRIMARY KEY, ProductID INTEGER, ObjectMainContact INTEGER, ObjectContact INTEGER, Inspector INTEGER);
 CREATE TABLE Lookup (Id INTEGER PRIMARY KEY, LookupType INTEGER, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, Name TEXT, Description TEXT, SubDescription TEXT);
 
--- PropertyInspector part 4 (PropertyInspector.3.svc.vb)
+-- PropertyInspector (PropertyInspector.3.svc.vb)
 ALTER TABLE ProjectServices ADD COLUMN Carga NUMERIC;
 ALTER TABLE RelatorioTemplate ADD COLUMN Document TEXT;
 ALTER TABLE RelatorioTemplate ADD COLUMN Resumo TEXT;
@@ -265,7 +265,7 @@ CREATE VIEW RelatorioMappingView AS SELECT entityName, establishmentName, o.addr
 CREATE VIEW CertificateMappingView AS SELECT * FROM ScheduleView;
 CREATE VIEW InvoiceMappingView AS SELECT clientName, InvoiceNumber, InvoiceDate, InvoiceAmount, price, vatPercent FROM Schedule JOIN Client USING (clientId);
 
--- PropertyInspector part 4 (PropertyInspector.16.svc.vb)
+-- PropertyInspector (PropertyInspector.16.svc.vb)
 CREATE TABLE ReportTemplate (ID INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER, ReportType TEXT, Description TEXT);
 CREATE TABLE ReportTemplateVersion (ID INTEGER PRIMARY KEY, ReportTemplateId INTEGER, TemplateDocument TEXT, VersionDate DATETIME);
 CREATE TABLE ReportMapping (ID INTEGER PRIMARY KEY, ReportTemplateId INTEGER, Placeholder TEXT, FieldName TEXT, GroupName TEXT);
@@ -278,7 +278,7 @@ CREATE TABLE PI_Subjects (ID INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE Complaints (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, SubjectId INTEGER, Name TEXT, Email TEXT, Message TEXT, ShowIn TEXT, CreatedDate DATETIME);
 CREATE TABLE ServiceCommunication (ID INTEGER PRIMARY KEY, EntityId INTEGER, MailTo TEXT, Subject TEXT, Body TEXT, SentDate DATETIME, ReadStatus INTEGER DEFAULT 0);
 
--- PropertyInspector part 4 (PropertyInspector.17.svc.vb)
+-- PropertyInspector (PropertyInspector.17.svc.vb)
 CREATE TABLE BusinessVerticals (BusinessVerticalsId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, CreatedBy INTEGER, QRScanner INTEGER DEFAULT 0, LPRScanner INTEGER DEFAULT 0,
     IsScannerEnable INTEGER DEFAULT 0, EnableFeedbackModule INTEGER DEFAULT 0, FeedbackGUIDKey TEXT, PortalLoginLink TEXT);
 CREATE TABLE EnterpriseSetting (EnterpriseSettingId INTEGER PRIMARY KEY, ClientId INTEGER, DefaultLanguageId INTEGER, WebHomeScreenId INTEGER, MobileHomeScreenId INTEGER);
@@ -288,14 +288,13 @@ CREATE TABLE ListsFilterDetails (ListsFilterDetailsId INTEGER PRIMARY KEY, Lists
 CREATE TABLE Translation (Id INTEGER PRIMARY KEY, ClientId INTEGER DEFAULT 0, VerticalId INTEGER, LanguageId INTEGER, IsMobile INTEGER DEFAULT 0, DeviceType TEXT, ResourceKey TEXT, ResourceValue TEXT);
 CREATE TABLE ImportTranslation (ImportTranslationId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, LanguageId INTEGER, Description TEXT, UploadType INTEGER, FileName TEXT, CreatedBy INTEGER, ImportDate DATETIME);
 
--- PropertyInspector part 5 (PropertyInspector.4.svc.vb up to line 598)
+-- PropertyInspector (PropertyInspector.4.svc.vb)
 CREATE TABLE ProjectRelatorio (ProjectRelatorioId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER DEFAULT 0, ParentId INTEGER DEFAULT 0, RelatorioTemplateId INTEGER DEFAULT 0, RelatorioSubTemplateId INTEGER DEFAULT 0,
     RelatorioTypeId INTEGER DEFAULT 0, ServiceId INTEGER DEFAULT 0, ReportName TEXT, ProjectRelatorioStatusId INTEGER DEFAULT 0, EmployeeId INTEGER DEFAULT 0, TargetDate DATETIME, ActualDeliveryDate DATETIME);
 CREATE TABLE ReportStatus (ReportStatusId INTEGER PRIMARY KEY, Description TEXT, TypeofReport TEXT, IsActive INTEGER DEFAULT 1);
 CREATE TABLE PhotoManagement (PhotoManagementId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, ServiceId INTEGER, AgendamentorId INTEGER, PhotoName TEXT, Description TEXT, ProjectServiceExecutionId INTEGER, ProjectServiceId INTEGER, ElementId INTEGER, ZonaId INTEGER, PhotoAttachement TEXT);
 CREATE TABLE ChecklistExecutionLoging (ChecklistExecutionLogingId INTEGER PRIMARY KEY, ChecklistExecutionId INTEGER, ChecklistConfigurationId INTEGER, UserId INTEGER, OldValue TEXT, NewValue TEXT, LogDate DATETIME);
 
--- PropertyInspector part 5 (PropertyInspector.4.svc.vb from line 599)
 CREATE TABLE AgendamentorTimings (AgendamentorTimingsId INTEGER PRIMARY KEY, AgendamentorId INTEGER REFERENCES Schedule, TechnicoId INTEGER, ScheduleDate DATETIME, StartTime DATETIME, EndTime DATETIME, Carga NUMERIC, IsWorking INTEGER DEFAULT 1);
 CREATE TABLE AgendamentorStatus (AgendamentorStatusId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE PEStatus (PEStatusId INTEGER PRIMARY KEY, Description TEXT);
@@ -304,18 +303,18 @@ CREATE TABLE DynamicControls (DynamicControlsId INTEGER PRIMARY KEY, ContainerNa
 CREATE TABLE Classification (ClassificationId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE SubTemplateMapping (SubTemplateMappingId INTEGER PRIMARY KEY, RelatorioTemplateId INTEGER, RelatorioSubTemplateId INTEGER, ServiceId INTEGER);
 
--- ProInspectorJson part 2 (ProInspectorJson.svc.vb)
+-- ProInspectorJson (ProInspectorJson.svc.vb)
 CREATE TABLE LoginLog (LoginLogId INTEGER PRIMARY KEY, UserName TEXT, UserId INTEGER, ClientBrowser TEXT, IpAddress TEXT, LoginDate DATETIME);
 CREATE TABLE FormulaResultHeader (FormulaResultHeaderId INTEGER PRIMARY KEY, ID_PI_FormulaHeader INTEGER, ResultValue NUMERIC);
 CREATE TABLE ExecDocumentPresent (ExecDocumentPresentId INTEGER PRIMARY KEY, ExecutionDetailsId INTEGER REFERENCES ChecklistExecutionDetails, DocumentsId INTEGER REFERENCES Documents, UserId INTEGER, CreatedDate DATETIME);
 CREATE TABLE ExecReportTemplate (ExecReportTemplateId INTEGER PRIMARY KEY, ExecutionDetailsId INTEGER REFERENCES ChecklistExecutionDetails, ReportTemplateId INTEGER REFERENCES ReportTemplate, UserId INTEGER, CreatedDate DATETIME);
 
--- ProInspectorJson part 2 (ProInspectorJson.3.svc.vb)
+-- ProInspectorJson (ProInspectorJson.3.svc.vb)
 CREATE TABLE ExecutionRecommendation (ExecutionRecommendationId INTEGER PRIMARY KEY, dbID_PI_ChecklistExecution INTEGER REFERENCES ChecklistExecution, dbID_PI_tblCorrectiveActions INTEGER REFERENCES CorrectiveActions, dbCreatorUserId INTEGER, dbCreatedDate DATETIME);
 CREATE TABLE CompleteInspection (CompleteInspectionId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, TechnicianId INTEGER, TransactionId INTEGER, EntityId INTEGER, InvoiceAddressId INTEGER, TransactionCode TEXT, TransactionDesc TEXT,
     Price NUMERIC, VatPercent NUMERIC, PriceWithVat NUMERIC, PaymentMethodId INTEGER, PaymentMethodReference TEXT, DeviceUDID TEXT, IsOnlineInvoice INTEGER, InvoiceNumber TEXT, InvoiceDate DATETIME, InvoicePath TEXT, ReportPath TEXT, PublishedDate DATETIME);
 
--- PropertyInspector part 7 (PropertyInspector.6.svc.vb)
+-- PropertyInspector (PropertyInspector.6.svc.vb)
 CREATE TABLE PIDepartment (PIDepartmentId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE Certificates (CertificatesId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, UserId INTEGER, Action TEXT, ActionDate DATETIME);
 CREATE TABLE ReopenHistory (ReopenHistoryId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, UserId INTEGER, ReopenDate DATETIME);
@@ -326,7 +325,7 @@ ALTER TABLE ChecklistManagement ADD COLUMN NewInspeccao INTEGER DEFAULT 0;
 ALTER TABLE ChecklistManagement ADD COLUMN Reinspeccao INTEGER DEFAULT 0;
 ALTER TABLE DocumentsList ADD COLUMN DocumentId GUID;
 
--- PropertyInspector part 7 (PropertyInspector.18.svc.vb)
+-- PropertyInspector (PropertyInspector.18.svc.vb)
 CREATE TABLE FileType (FileTypeId INTEGER PRIMARY KEY, Description TEXT, Headers TEXT);
 CREATE TABLE KpiMapping (KpiMappingId INTEGER PRIMARY KEY, KpiId INTEGER, KpiName TEXT, FileTypeId INTEGER REFERENCES FileType);
 CREATE TABLE ReportColumn (ReportColumnId INTEGER PRIMARY KEY, KpiId INTEGER, LanguageId INTEGER, ColumnName TEXT, DisplayColumnName TEXT, ColumnOrder INTEGER, IsFilter INTEGER DEFAULT 0, IsAggregator INTEGER DEFAULT 0, IsSummarize INTEGER DEFAULT 0);
@@ -338,7 +337,7 @@ CREATE TABLE ResponseType (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId 
 CREATE TABLE TagGroup (TagGroupId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE TagType (TagTypeId INTEGER PRIMARY KEY, Description TEXT);
 
--- PropertyInspector part 6 (PropertyInspector.5.svc.vb up to line 445)
+-- PropertyInspector (PropertyInspector.5.svc.vb)
 CREATE TABLE ReportInProgress (ReportInProgressId INTEGER PRIMARY KEY, ReportType TEXT, ReportId INTEGER UNIQUE, StartedDate DATETIME);
 CREATE TABLE GerarRelatorio (GerarRelatorioId INTEGER PRIMARY KEY, ReportNumber TEXT, CheckListExecutionId INTEGER, AgendamentorId INTEGER, ProjectId INTEGER, ProjectObjectId INTEGER, ChecklistId INTEGER,
     ParentId INTEGER DEFAULT 0, Description TEXT, ReportDate DATETIME);
@@ -348,7 +347,6 @@ CREATE TABLE StatusHistory (StatusHistoryId INTEGER PRIMARY KEY, ProjectId INTEG
 CREATE TABLE CorrectiveActionsGroup (CorrectiveActionsGroupId INTEGER PRIMARY KEY, PIServiceTypesId INTEGER, TechnicianId INTEGER, GroupType TEXT, Description TEXT);
 CREATE TABLE BookmarkConfigurationMapping (BookmarkConfigurationMappingId INTEGER PRIMARY KEY, BookMarkId INTEGER, CheckListConfigId INTEGER);
 
--- PropertyInspector part 6 (PropertyInspector.5.svc.vb from line 446)
 CREATE TABLE UserEnterprise (UserEnterpriseId INTEGER PRIMARY KEY, UserId INTEGER, ClientId INTEGER, VerticalId INTEGER);
 CREATE TABLE DocumentManagement (DocumentManagementId INTEGER PRIMARY KEY, DocumentId GUID UNIQUE, CheckListConfigID INTEGER, DocumentName TEXT, DocumentPath TEXT, CreatedDate DATETIME);
 CREATE TABLE FormulaConfigHeader (FormulaHeaderId INTEGER PRIMARY KEY, ClientId INTEGER, Id_businessverticals INTEGER, Description TEXT, FormulaPreview TEXT, ModifiedBy INTEGER);
@@ -356,7 +354,7 @@ CREATE TABLE FormulaResults (FormulaResultsHeaderID INTEGER PRIMARY KEY, Formula
 CREATE TABLE FormulaResultsDetails (FormulaResultsDetailsId INTEGER PRIMARY KEY, FormulaResultsHeaderID INTEGER, FormulaConfigDetailsId INTEGER, Value NUMERIC);
 CREATE TABLE TeamConfigurationEmployee (TeamConfigurationEmployeeId INTEGER PRIMARY KEY, LeadId INTEGER, EmployeeId INTEGER);
 
--- PropertyInspector part 6 (PropertyInspector.15.svc.vb)
+-- PropertyInspector (PropertyInspector.15.svc.vb)
 CREATE TABLE Jobs_Completed (Jobs_CompletedId INTEGER PRIMARY KEY, ScheduleName TEXT, JobStartTime DATETIME, JobEndTime DATETIME, IsDownloaded INTEGER DEFAULT 0, DownloadedDate DATETIME);
 CREATE TABLE Jobs_CompletedLog (Jobs_CompletedLogId INTEGER PRIMARY KEY, JobCompletedId INTEGER REFERENCES Jobs_Completed, ScheduleId INTEGER, ErrorMessage TEXT, LogDate DATETIME);
 CREATE TABLE InspectionCommunicationLog (InspectionCommunicationLogId INTEGER PRIMARY KEY, JobCompletedId INTEGER REFERENCES Jobs_Completed, ScheduleId INTEGER, MailTo TEXT, ErrorMessage TEXT, LogDate DATETIME);
@@ -371,7 +369,7 @@ CREATE TABLE MailType (MailTypeId INTEGER PRIMARY KEY, ParentId INTEGER DEFAULT 
 CREATE TABLE PI_EmailTemplates (Id INTEGER PRIMARY KEY, ClientID INTEGER, LanguageCode TEXT, MailType INTEGER REFERENCES MailType, Description TEXT, Product INTEGER, UserGroup INTEGER, Checklist INTEGER,
     Subject TEXT, NotificationType TEXT, MailMessage TEXT, IsFileAttachment INTEGER DEFAULT 0, IsStatic INTEGER DEFAULT 0, ProductCode INTEGER, TemplateType TEXT, Body TEXT);
 
--- PropertyInspector part 8 (PropertyInspector.7.svc.vb)
+-- PropertyInspector (PropertyInspector.7.svc.vb)
 CREATE TABLE CompanyUsers (CompanyUsersId INTEGER PRIMARY KEY, EmployeeId INTEGER, ClientbasicsId INTEGER, CreatedUserId INTEGER);
 CREATE TABLE ProductEntity (ProductEntityId INTEGER PRIMARY KEY, ProductId INTEGER, EntityTypeId INTEGER REFERENCES EntityType, IsMandatory INTEGER DEFAULT 0);
 CREATE TABLE ProductSettings (ProductSettingsId INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER, Fee NUMERIC, VatPercent NUMERIC, NifValidation INTEGER DEFAULT 0, ValidityMonths INTEGER);
@@ -379,7 +377,7 @@ CREATE TABLE Location (ID INTEGER PRIMARY KEY, ClientId INTEGER, PostalCodeId IN
 CREATE TABLE ObjectCategory (ID INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE ObjectSubCategory (ID INTEGER PRIMARY KEY, ID_ObjectCategory INTEGER REFERENCES ObjectCategory, Description TEXT);
 
--- PropertyInspector part 8 (PropertyInspector.8.svc.vb)
+-- PropertyInspector (PropertyInspector.8.svc.vb)
 CREATE TABLE Rig (ID INTEGER PRIMARY KEY, ID_LocationMaster INTEGER, Description TEXT);
 CREATE TABLE Region (ID INTEGER PRIMARY KEY, ClientId INTEGER, Description TEXT);
 CREATE TABLE Cluster (ID INTEGER PRIMARY KEY, Description TEXT);
@@ -393,7 +391,7 @@ ALTER TABLE QuarterlyObjectiveImport ADD COLUMN Year TEXT;
 ALTER TABLE QuarterlyObjectiveImport ADD COLUMN Quarter TEXT;
 ALTER TABLE QuarterlyObjectiveImport ADD COLUMN QuarterValue INTEGER;
 
--- PropertyInspector part 8 (PropertyInspector.9.svc.vb)
+-- PropertyInspector (PropertyInspector.9.svc.vb)
 ALTER TABLE Natureza ADD COLUMN ClientId INTEGER;
 ALTER TABLE GasType ADD COLUMN ClientId INTEGER;
 ALTER TABLE RequestType ADD COLUMN ClientId INTEGER;
@@ -440,19 +438,19 @@ ALTER TABLE CheckListConfig ADD COLUMN Interval NUMERIC;
 ALTER TABLE CheckListConfig ADD COLUMN IsForceComments INTEGER;
 ALTER TABLE CheckListConfig ADD COLUMN CopyResponse INTEGER;
 
--- ProInspectorJson part 4 (ProInspectorJson.8.svc.vb)
+-- ProInspectorJson (ProInspectorJson.8.svc.vb)
 CREATE TABLE TaskWorkflowExecution (TaskWorkflowExecutionId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, TaskTypeId INTEGER, ProductId INTEGER DEFAULT 0, EntityId INTEGER DEFAULT 0, ScheduleId INTEGER DEFAULT 0, WorkflowId INTEGER, Description TEXT);
 CREATE TABLE TaskWorkflowExecutionDetails (TaskWorkflowExecutionDetailsId INTEGER PRIMARY KEY, TaskWorkflowExecutionId INTEGER REFERENCES TaskWorkflowExecution, WorkflowActivityId INTEGER, TaskId INTEGER, UserId INTEGER, IsDefault INTEGER DEFAULT 0, ActivityName TEXT, Status TEXT);
 CREATE TABLE Transfers (TransfersId INTEGER PRIMARY KEY, EstablishmentId INTEGER REFERENCES Establishment, FromLocation TEXT, ToLocation TEXT, TransferDate DATETIME, Latitude TEXT, Longitude TEXT, UserId INTEGER);
 
--- ProInspectorJson part 4 (ProInspectorJson.9.svc.vb)
+-- ProInspectorJson (ProInspectorJson.9.svc.vb)
 CREATE TABLE AssetCategory (AssetCategoryId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, EntityId INTEGER, Description TEXT, UserId INTEGER);
 CREATE TABLE AssetMaster (AssetMasterId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, EntityId INTEGER, AssetCategoryId INTEGER REFERENCES AssetCategory, BrandId INTEGER, ContractAssetsId INTEGER REFERENCES ContractAssets, Description TEXT, SerialNumber TEXT, UserId INTEGER);
 CREATE TABLE InspectionAssets (InspectionAssetsId INTEGER PRIMARY KEY, ScheduleId INTEGER REFERENCES Schedule, AssetId INTEGER, ClientId INTEGER, UserId INTEGER, Status TEXT, CompletedDate DATETIME);
 CREATE TABLE PTCardDetails (PTCardDetailsId INTEGER PRIMARY KEY, DeviceID TEXT, CardNumber TEXT, CardHolderName TEXT, ExpiryDate TEXT);
 CREATE TABLE AddressDetails (AddressDetailsId INTEGER PRIMARY KEY, DeviceID TEXT UNIQUE, Pin TEXT, SavedDate DATETIME);
 
--- PropertyInspector part 9 (PropertyInspector.10.svc.vb)
+-- PropertyInspector (PropertyInspector.10.svc.vb)
 ALTER TABLE EntityType ADD COLUMN ClientId INTEGER;
 CREATE TABLE ContractType (ContractTypeId INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, Description TEXT);
 CREATE TABLE Seals (SealsId INTEGER PRIMARY KEY, SealNumber TEXT, Description TEXT);
@@ -463,7 +461,7 @@ ALTER TABLE EmployeeRegions ADD COLUMN DesignationId INTEGER;
 ALTER TABLE ExternalUser ADD COLUMN EstablishmentId INTEGER;
 ALTER TABLE ExternalUser ADD COLUMN ContactId INTEGER;
 
--- PropertyInspector part 9 (PropertyInspector.11.svc.vb)
+-- PropertyInspector (PropertyInspector.11.svc.vb)
 ALTER TABLE Users ADD COLUMN IsAccessAllEntities INTEGER NOT NULL DEFAULT 0;
 ALTER TABLE Users ADD COLUMN IsAccessAllEstablishment INTEGER NOT NULL DEFAULT 0;
 CREATE TABLE UserEntity (UserEntityId INTEGER PRIMARY KEY, UserId INTEGER REFERENCES Users, EntityId INTEGER REFERENCES Entity, CreatedBy INTEGER, UNIQUE (UserId, EntityId));
@@ -474,7 +472,7 @@ CREATE TABLE BrandAssociate (BrandAssociateId INTEGER PRIMARY KEY, ClientId INTE
 CREATE TABLE PIResultDescription (PIResultDescriptionId INTEGER PRIMARY KEY, ProductId INTEGER, Description TEXT);
 CREATE TABLE ProductChecklistGroup (ProductChecklistGroupId INTEGER PRIMARY KEY, ProductId INTEGER, Description TEXT, SortOrder INTEGER);
 
--- PropertyInspector part 9 (PropertyInspector.12.svc.vb)
+-- PropertyInspector (PropertyInspector.12.svc.vb)
 CREATE TABLE GroupInspectionResult (GroupInspectionResultId INTEGER PRIMARY KEY, ProductId INTEGER, Description TEXT, MinimumScore NUMERIC, MaximumScore NUMERIC);
 CREATE TABLE BudgetPlans (ID_PI_BudgetPlan INTEGER PRIMARY KEY, CommissionPlan TEXT, Year INTEGER, Month INTEGER, Quarter TEXT, Amount NUMERIC, ERPIntegrated INTEGER DEFAULT 0, ExportedFileName TEXT);
 CREATE TABLE BudgetPlanValues (BudgetPlanValuesId INTEGER PRIMARY KEY, ID_PI_BudgetPlan INTEGER REFERENCES BudgetPlans, UserId INTEGER, Value NUMERIC);
@@ -484,7 +482,7 @@ ALTER TABLE ExternalUser ADD COLUMN PasswordChangedDate DATETIME;
 ALTER TABLE Users ADD COLUMN PasswordChangedDate DATETIME;
 ALTER TABLE Lookup ADD COLUMN ParentId INTEGER DEFAULT 0;
 ALTER TABLE Lookup ADD COLUMN ParentId1 INTEGER DEFAULT 0;
--- ===== part X10a (issue 10) =====
+-- Users' ERP ids, single sign-on, inspections on hold, checklist brands and models, critical combinations, configuration parameters, pass cut-offs
 ALTER TABLE Users ADD COLUMN ErpUserId INTEGER;
 ALTER TABLE Client ADD COLUMN dbEnableSSO INTEGER DEFAULT 0;
 ALTER TABLE Schedule ADD COLUMN OnHold INTEGER NOT NULL DEFAULT 0;
@@ -493,7 +491,7 @@ ALTER TABLE ChecklistManagement ADD COLUMN ModelId INTEGER NOT NULL DEFAULT 0;
 CREATE TABLE CED_CriticalCombination (CED_CriticalCombinationId INTEGER PRIMARY KEY, TechnicianId INTEGER, ChecklistExecutionId INTEGER REFERENCES ChecklistExecution, ChecklistExecutionDetId INTEGER, PassCutoffConfigurationId INTEGER, CorrectiveActionsGroupId INTEGER, CorrectiveActionId INTEGER);
 CREATE TABLE ConfigurationParameters (ConfigurationParametersId INTEGER PRIMARY KEY, ClientId INTEGER, ProductId INTEGER NOT NULL DEFAULT 0, ChecklistId INTEGER NOT NULL DEFAULT 0, IsSignatureRequired INTEGER DEFAULT 0, IsPhotoRequired INTEGER DEFAULT 0, IsOfflineAllowed INTEGER DEFAULT 0);
 CREATE TABLE PassCutoffConfigurationDetails (PassCutoffConfigurationDetailsId INTEGER PRIMARY KEY, PassCutoffConfigurationId INTEGER REFERENCES PassCutoffConfiguration, ChecklistConfigId INTEGER, ResultTypeId INTEGER, CorrectiveActionsGroupId INTEGER, Description TEXT);
--- ===== part X10b (issue 10) =====
+-- Dynamic attribute settings, active lookups, task workflow statuses, internal tables, mobile menus
 ALTER TABLE DynamicAttributeConfig ADD COLUMN ATT_PRESENT_BO INTEGER DEFAULT 1;
 ALTER TABLE DynamicAttributeConfig ADD COLUMN ColumnType INTEGER DEFAULT 0;
 ALTER TABLE DynamicAttributeConfig ADD COLUMN AttributesFamilyId INTEGER DEFAULT 0;
@@ -506,7 +504,7 @@ ALTER TABLE Lookup ADD COLUMN IsActive INTEGER DEFAULT 1;
 CREATE TABLE TaskWorkFlowDetailsAttributesStatus (ID INTEGER PRIMARY KEY, TaskWorkFlowDetailsId INTEGER, StatusId INTEGER, TaskId INTEGER DEFAULT 0, UserId INTEGER DEFAULT 0, AttributeName TEXT, IsVisible INTEGER DEFAULT 1, IsEditable INTEGER DEFAULT 1, IsMandatory INTEGER DEFAULT 0);
 CREATE TABLE InternalTables (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, ParentId INTEGER DEFAULT 0, Code TEXT, Description TEXT);
 CREATE TABLE MobileDynamicMenus (MobileDynamicMenusId INTEGER PRIMARY KEY, BusinessVerticalsId INTEGER, UIType TEXT, EntityId INTEGER DEFAULT 0, UserId INTEGER DEFAULT 0, MenuCode TEXT, Description TEXT, SortOrder INTEGER);
--- ===== part X12a (issue 12) =====
+-- Workflows (BPM): definitions, activities, comments, reviews
 CREATE TABLE BPMDefinition (ID INTEGER PRIMARY KEY, ClientId INTEGER, Description TEXT);
 CREATE TABLE BPMDefinitionActivity (ID INTEGER PRIMARY KEY, BPMDefinitionId INTEGER REFERENCES BPMDefinition, ActivityName TEXT, SortOrder INTEGER, UserId INTEGER, ChecklistId INTEGER, IsAudit INTEGER DEFAULT 0);
 ALTER TABLE BPMActivity ADD COLUMN ProjectId INTEGER;
@@ -522,7 +520,7 @@ ALTER TABLE Schedule ADD COLUMN Description TEXT;
 ALTER TABLE Schedule ADD COLUMN Longitude_X TEXT;
 ALTER TABLE Schedule ADD COLUMN Lattitude_Y TEXT;
 ALTER TABLE Device ADD COLUMN DeviceToken TEXT;
--- ===== part X12b (issue 12) =====
+-- User registration, bills of materials, project publishing and cancelling, activity layouts
 CREATE TABLE UserRegistration (ID INTEGER PRIMARY KEY, FullName TEXT, CompanyName TEXT, Email TEXT, MobileNumber TEXT, Password TEXT, UniqueGuid TEXT, IsVerified INTEGER DEFAULT 0, RegistrationDate DATETIME);
 CREATE TABLE ChecklistExecutionDetailsBOM (Id INTEGER PRIMARY KEY, ScheduleId INTEGER, ChecklistExecutionId INTEGER, BPMExecutionId INTEGER, ItemCode TEXT, Description TEXT, Quantity NUMERIC, Unit TEXT, UserId INTEGER);
 CREATE TABLE PI_ProjectPublishStatusLog (ID INTEGER PRIMARY KEY, ProjectId INTEGER, Status TEXT, Comments TEXT, UserId INTEGER, CreatedDate DATETIME);
@@ -535,20 +533,20 @@ ALTER TABLE BPMActivity ADD COLUMN LayoutImage TEXT;
 ALTER TABLE BPMActivity ADD COLUMN OutputLayoutImage TEXT;
 ALTER TABLE BPMActivity ADD COLUMN ParentExecutionId INTEGER DEFAULT 0;
 ALTER TABLE BPMActivity ADD COLUMN BOMFile TEXT;
--- ===== part X13a (issue 13) =====
+-- Ad hoc executions and their images, object locations
 CREATE TABLE AdHocStatus (AdHocStatusId INTEGER PRIMARY KEY, Description TEXT);
 CREATE TABLE AdHocExecution (dbID INTEGER PRIMARY KEY, dbID_CH_tblAgendamentor INTEGER REFERENCES Schedule, dbID_PI_AdHocStatus INTEGER, dbDescription TEXT, dbCreatedUserId INTEGER, dbCreatedDate DATETIME, dbModifiedUserId INTEGER, dbModifiedDate DATETIME);
 CREATE TABLE AdHocExeImages (dbID INTEGER PRIMARY KEY, dbID_PI_AdHocExecution INTEGER REFERENCES AdHocExecution, dbFileBytes BLOB, dbCreatedUserId INTEGER, dbModifiedUserId INTEGER);
 ALTER TABLE Establishment ADD COLUMN Lattitude NUMERIC;
 ALTER TABLE Establishment ADD COLUMN Longitude NUMERIC;
--- ===== part X13b (issue 13) =====
+-- Inspection log, inspection entities, payments, default services
 CREATE TABLE InspectionLog (InspectionLogId INTEGER PRIMARY KEY, ProjectId INTEGER, ProjectObjectId INTEGER, ScheduleId INTEGER, IsErp INTEGER, CaptureLog TEXT, LogDate DATETIME);
 CREATE TABLE EntidadesInspection (EntidadesInspectionId INTEGER PRIMARY KEY, ProjectId INTEGER, EntityId INTEGER REFERENCES Entity, EntityTypeId INTEGER);
 ALTER TABLE Transactions ADD COLUMN PaymentId INTEGER;
 ALTER TABLE Transactions ADD COLUMN PaymentType TEXT;
 ALTER TABLE Transactions ADD COLUMN UpdatedBy INTEGER;
 ALTER TABLE PIServiceTypes ADD COLUMN IsDefault INTEGER DEFAULT 0;
--- ===== part X21a (issue 21) =====
+-- Contracts, asset seals, batches, document ids, section workshops, object entities
 CREATE TABLE Contracts (ID INTEGER PRIMARY KEY, ClientId INTEGER, VerticalId INTEGER, EntityId INTEGER, ContractTypeId INTEGER, ContractStatusId INTEGER, ContractNumber TEXT, Description TEXT, Email TEXT, StartDate DATETIME, ExpiryDate DATETIME, ServiceDate DATETIME, BrandId INTEGER, UserId INTEGER);
 ALTER TABLE ContractAssets ADD COLUMN ContractId INTEGER REFERENCES Contracts;
 ALTER TABLE ContractAssets ADD COLUMN AssetMasterId INTEGER REFERENCES AssetMaster;
@@ -558,7 +556,7 @@ ALTER TABLE Documents ADD COLUMN DocumentGuid TEXT;
 ALTER TABLE DocNoManager ADD COLUMN ClientId INTEGER;
 CREATE TABLE SectionWorkshop (SectionWorkshopId INTEGER PRIMARY KEY, EmployeeId INTEGER, ClientAddressId INTEGER, SectionValue TEXT, SectionDescription TEXT);
 CREATE TABLE ObjectAssociatedEntities (Id INTEGER PRIMARY KEY, EstablishmentId INTEGER REFERENCES Establishment, EntityId INTEGER REFERENCES Entity, StartDate DATETIME, EndDate DATETIME);
--- ===== part X21b (issue 21) =====
+-- Scheduled jobs, transparency data, periodic inspections, change log, consents, hierarchy, APIs, notifications, admin templates, charts
 CREATE TABLE Jobs_Schedule (Jobs_ScheduleId INTEGER PRIMARY KEY, ScheduleName TEXT, StartDate DATETIME, EndDate DATETIME, StartTime DATETIME, CommunicationType TEXT, Frequency TEXT, IsActive INTEGER DEFAULT 1);
 ALTER TABLE Jobs_Completed ADD COLUMN JobType INTEGER;
 ALTER TABLE Jobs_Completed ADD COLUMN IsScheduled INTEGER DEFAULT 0;
