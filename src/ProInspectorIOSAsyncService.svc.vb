@@ -337,9 +337,9 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
             If IsValidateUserWithToken() = True Then
                 checkListExecution = objCheckListExecution.GetAgendamentorExecution(AgendamentorId_CH_tblAgendamentor)
                 If (signatureFor.Trim() = "" Or signatureFor.Trim().ToUpper() = "TEC") Then
-                    resultFileId = objUpload.UploadFile(bytes, String.Format("{0}.png", checkListExecution), 4)
+                    resultFileId = objUpload.UploadFile(bytes, String.Format("{0}.png", checkListExecution), BLFile.FileDirectory.ImageSignatureModule)
                 Else
-                    resultFileId = objUpload.UploadFile(bytes, String.Format(signatureFor + "_{0}.png", checkListExecution), 4)
+                    resultFileId = objUpload.UploadFile(bytes, String.Format(signatureFor + "_{0}.png", checkListExecution), BLFile.FileDirectory.ImageSignatureModule)
                 End If
                 If resultFileId = 0 Then
                     Dim objCED_Singanture As New BLCED_Signatures

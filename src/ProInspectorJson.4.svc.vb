@@ -75,7 +75,7 @@ Partial Public Class ProInspectorJson
                 Dim result As Byte() = Base64Decode(imageBase64String)
 
                 newImageID = lImageTable.InsertChecklistImages(lImageTable)
-                oblFile.UploadFile(result, newImageID & "_" & pImageName, 3)
+                oblFile.UploadFile(result, newImageID & "_" & pImageName, BLFile.FileDirectory.ImageExeModule)
 
 
                 lResult = pImageName
@@ -136,7 +136,7 @@ Partial Public Class ProInspectorJson
                 Dim oblFile As New BLFile
                 Dim result As Byte() = Base64Decode(imageBase64String)
                 newImageID = lImageTable.InsertChecklistImages(lImageTable)
-                oblFile.UploadFile(result, newImageID & "_" & pImageName, 3)
+                oblFile.UploadFile(result, newImageID & "_" & pImageName, BLFile.FileDirectory.ImageExeModule)
                 lResult = pImageName
             Else
                 Throw ExceptionContainer.PIException("Authentication Failed", "UploadObservationImages")
@@ -194,11 +194,11 @@ Partial Public Class ProInspectorJson
                 Dim responseCode As Int32
                 executionId = oExecution.GetAgendamentorExecution(AgendamentorId_CH_tblAgendamentor)
                 If signatureFor = "T" Then
-                    responseCode = oBLFile.UploadFile(result, String.Format("{0}.png", executionId), 4)
+                    responseCode = oBLFile.UploadFile(result, String.Format("{0}.png", executionId), BLFile.FileDirectory.ImageSignatureModule)
                 ElseIf signatureFor = "C" Then
-                    responseCode = oBLFile.UploadFile(result, String.Format("CUS_{0}.png", executionId), 4)
+                    responseCode = oBLFile.UploadFile(result, String.Format("CUS_{0}.png", executionId), BLFile.FileDirectory.ImageSignatureModule)
                 ElseIf signatureFor = "D" Then
-                    responseCode = oBLFile.UploadFile(result, String.Format("DIS_{0}.png", executionId), 4)
+                    responseCode = oBLFile.UploadFile(result, String.Format("DIS_{0}.png", executionId), BLFile.FileDirectory.ImageSignatureModule)
                 Else
                     Return False
                 End If
