@@ -209,7 +209,12 @@ Partial Public Class ProInspectorJson : Implements IProInspectorJson
 
     Private Function IsValidateUserWithToken() As Boolean
         Try
-            Return True
+            Dim request As IncomingWebRequestContext = WebOperationContext.Current.IncomingRequest
+            Dim token As String = request.Headers("Authorization")
+            If String.IsNullOrEmpty(token) Then
+                token = request.UserAgent
+            End If
+            Return token IsNot Nothing AndAlso New BLServiceToken().CheckServiceTokenAvailableOrNot(token)
         Catch ex As Exception
             Throw ex
         End Try

@@ -8,6 +8,7 @@ Public Class ProInspectorJson10Tests
     Private count As Long
 
     Public Sub New()
+        harness.Login()
         DataHelper.Execute("INSERT INTO Entity (entityId, clientId, verticalId) VALUES (1,1,1); INSERT INTO Establishment (establishmentId, entityId, establishmentCode) VALUES (1,1,'OB'); " &
             "INSERT INTO Schedule (scheduleId, clientId, verticalId, establishmentId, inspectorId, scheduleDate) VALUES (1,1,1,1,1,'2026-05-01'),(2,1,1,1,1,'2026-06-01'); INSERT INTO Contacts (dbParentId, dbType) VALUES (1,'O'); " &
             "INSERT INTO Notifications (ClientId, VerticalId, UserId, CreatedDate) VALUES (1,1,1,'2026-01-02'); INSERT INTO Documents (ClientId, Description) VALUES (1,'A'),(2,'B'); INSERT INTO Setup (dbClientID_CH_TblClientBasic) VALUES (1); " &

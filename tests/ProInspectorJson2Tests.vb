@@ -9,6 +9,7 @@ Public Class ProInspectorJson2Tests
 
     ''' Inspection 1: Pipe (critical) not conform, Vent open.
     Public Sub New()
+        harness.Login()
         DataHelper.Execute("UPDATE Users SET Email = 'admin@x.pt'; INSERT INTO Entity (clientId, entityName, email) VALUES (1, 'Acme', 'acme@x.pt');
             INSERT INTO Establishment (entityId, establishmentName) VALUES (1, 'Shop'); INSERT INTO Checklist VALUES (1, 1, 'Gas', 0, 1, 0, 0, 1);
             INSERT INTO CheckListConfig (ID_PI_Checklist, Description) VALUES (1, 'Valve'), (1, 'Pipe'), (1, 'Vent'); INSERT INTO CriticalCombinationsDetails (ChecklistConfigId) VALUES (2);

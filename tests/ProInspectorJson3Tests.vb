@@ -7,6 +7,7 @@ Public Class ProInspectorJson3Tests
 
     ''' Technician 1's inspection 1 of object 1: question 1 (default answer), question 2 = 2 x question 1; execution 5.
     Public Sub New()
+        harness.Login()
         DataHelper.Execute("INSERT INTO Entity (clientId, entityName, NIF) VALUES (1, 'Acme', '500'); INSERT INTO Establishment (clientId, entityId, establishmentName, email) VALUES (1, 1, 'Plant', 'plant@x.pt');
             INSERT INTO CheckListConfig (ID, ID_PI_Checklist, Description, IsDefault, ID_PI_FormulaHeader) VALUES (1, 7, 'Width', 1, 0), (2, 7, 'Area', 0, 1); INSERT INTO FormulaConfigDetails (FormulaHeaderId, SortOrder, Expression, IsDynamic, ChecklistConfigId) VALUES (1, 1, '', 1, 1), (1, 2, '* 2', 0, NULL);
             INSERT INTO Schedule (clientId, establishmentId, checklistId, inspectorId, scheduleCode, scheduleDate, status, vatPercent) VALUES (1, 1, 7, 1, 'S1', '2026-03-02', 'Scheduled', 20); INSERT INTO ChecklistExecution (ID, ID_CH_tblAgendamentor) VALUES (5, 1)")

@@ -4,6 +4,7 @@ Public Class ProInspectorJson4Tests
     Private ReadOnly harness As New Harness()
 
     Public Sub New()
+        harness.Login()
         PI.Data.DataHelper.Execute("INSERT INTO Entity (entityName,email,Mobile) VALUES ('Acme','a@x','+351'); INSERT INTO Establishment (entityId) VALUES (1); INSERT INTO Schedule (clientId,establishmentId,inspectorId,scheduleDate,productId) VALUES (1,1,1,'2026-05-01',1);
         INSERT INTO ChecklistExecution (ID_CH_tblAgendamentor) VALUES (1); INSERT INTO CheckListConfig (ID_PI_Checklist,ParentId) VALUES (1,0); INSERT INTO ChecklistExecutionDetails (ID_PI_ChecklistExecution,ID_PI_ChecklistConfiguration,Scale,UserID) VALUES (1,1,5,1),(1,1,4,1);
         INSERT INTO VersionManagement (DeviceType,Version,IsMandatory) VALUES ('iOS','3.0',1); INSERT INTO Device (DeviceId,IsLoggedIn) VALUES ('D1',1); INSERT INTO Modules (ClientId,ModuleCode) VALUES (1,1);

@@ -8,6 +8,7 @@ Public Class ProInspectorJson5Tests
 
     ''' Object 1 of entity 1; admin's product 3 (Lifts), its checklist 7; inspection 1 of object 1, execution 5.
     Public Sub New()
+        harness.Login()
         DataHelper.Execute("INSERT INTO Establishment (entityId) VALUES (1);
             INSERT INTO PIServiceTypes (PIServiceTypesId, Description) VALUES (3, 'Lifts'); INSERT INTO Checklist (checklistId, checklistName, PIServiceTypeId) VALUES (7, 'Lift', 3);
             INSERT INTO Schedule (establishmentId, checklistId, inspectorId, scheduleCode, scheduleDate) VALUES (1, 7, 1, 'S1', '2026-05-04');

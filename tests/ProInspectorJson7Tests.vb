@@ -10,6 +10,7 @@ Public Class ProInspectorJson7Tests
 
     ''' Entity A1, object 1 inspected (S1) by user 2; attributes Color (objects), Sector (entities, task 5).
     Public Sub New()
+        harness.Login()
         DataHelper.Execute("INSERT INTO Entity (clientId, verticalId, entityCode, entityName) VALUES (1, 1, 'A1', 'Acme'); INSERT INTO Establishment (clientId, verticalId, entityId, establishmentName) VALUES (1, 1, 1, 'Boiler');
             INSERT INTO Users (UserId, UserName, Password, clientId) VALUES (2, 'tech', 'x', 1); INSERT INTO Schedule (clientId, verticalId, establishmentId, checklistId, inspectorId, scheduleCode, scheduleDate) VALUES (1, 1, 1, 7, 2, 'S1', '2026-03-02');
             INSERT INTO DynamicAttributeConfig (ClientId, VerticalId, ObjectTypeId, AttributeName, IsMassUpdate, TaskTypeId) VALUES (1, 1, 2, 'Color', 1, 0), (1, 1, 1, 'Sector', 0, 5)")

@@ -10,6 +10,7 @@ Public Class ProInspectorJson8Tests
     Private errorCode As String
 
     Sub New()
+        harness.Login()
         DataHelper.Execute("INSERT INTO Entity (clientId, ID_PI_BPMDefinition) VALUES (1, 1); INSERT INTO Establishment (clientId, entityId, establishmentName, parentId) VALUES (1, 1, 'Plant', 0), (1, 1, 'Wing', 1);
             INSERT INTO Schedule (clientId, establishmentId, productId, scheduleCode, scheduleDate) VALUES (1, 1, 1, 'I1', date()); INSERT INTO PIServiceTypes (ClientId, Description) VALUES (1, 'Gas'), (1, 'Lift'); INSERT INTO EmployeeServices (EmployeeId, ServiceId) VALUES (1, 1)")
     End Sub

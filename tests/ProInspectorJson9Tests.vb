@@ -10,6 +10,7 @@ Public Class ProInspectorJson9Tests
 
     ''' Entity 1, object 1, sub-object 2, inspection 1 (checklist 7: question 1, answer 2; product 3, execution 5).
     Public Sub New()
+        harness.Login()
         DataHelper.Execute("INSERT INTO Entity (clientId, verticalId, entityName, NIF, TechnicoId) VALUES (1, 1, 'Acme', '501', 1);
             INSERT INTO Establishment (clientId, entityId, parentId) VALUES (1, 1, NULL), (1, 1, 1); INSERT INTO Checklist (checklistId, clientId) VALUES (7, 1);
             INSERT INTO CheckListConfig (ID_PI_Checklist, ParentId) VALUES (7, 0), (7, 1); INSERT INTO Schedule (clientId, establishmentId, checklistId, productId) VALUES (1, 2, 7, 3);

@@ -8,6 +8,7 @@ Public Class ProInspectorJsonTests
 
     ''' Object 1; its inspection 1 (checklist 7, product 3, execution 5) and an earlier one.
     Public Sub New()
+        harness.Login()
         DataHelper.Execute("INSERT INTO Establishment (clientId, verticalId, entityId) VALUES (1, 1, 1); INSERT INTO ChecklistExecution (ID, ID_CH_tblAgendamentor) VALUES (5, 1);
             INSERT INTO Schedule (clientId, establishmentId, checklistId, productId, scheduleDate, InspectionResult) VALUES (1, 1, 7, 3, '2026-01-10', 'A'), (1, 1, 7, 3, '2025-01-10', 'A')")
     End Sub
@@ -26,6 +27,8 @@ Public Class ProInspectorJsonTests
         Assert.Equal({1L, 0L}, {Run(Function(c) c.UpdateNotification(4)), Run(Function(c) c.UpdateNotification(9))})
         Assert.True(Run(Function(c) c.GetBusinessVerticalsByID(1, 1)).QRScanner)
         Assert.Null(Run(Function(c) c.GetBusinessVerticalsByIDFeedbackModule(1, 1)))
+        harness.Token = Nothing
+        Assert.Equal("Authentication Failed", Assert.ThrowsAny(Of FaultException)(Sub() Run(Function(c) c.UpdateNotification(4))).Message)
     End Sub
 
     <Fact>
