@@ -258,8 +258,8 @@ Partial Public Class PropertyInspector
 
   Function DeleteDocumentsDetailsByID(ID As Long) As Long Implements ServiceContract.IPropertyInspector.DeleteDocumentsDetailsByID
     Try
-      Dim objDocumentdetail As New PI.Business.BLChecklistConfigReportTemplate
-      Return objDocumentdetail.DeleteReportsDetailsByID(ID)
+      Dim objDocumentdetail As New PI.Business.BLChecklistConfigDocumentPresent
+      Return objDocumentdetail.DeleteDocumentsDetailsByID(ID)
     Catch ex As WebFaultException(Of CH.Business.ExceptionContainer)
       Throw ex
     Catch ex As Exception

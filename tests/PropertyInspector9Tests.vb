@@ -43,7 +43,7 @@ Public Class PropertyInspector9Tests
             service.SaveReportDetails({report(5)}.ToList())
             service.SaveDocumentDetails({New ChecklistConfigDocumentPresent With {.ID_PI_ChecklistConfiguration = 7, .DocumentPresentId = 2}}.ToList())
             Assert.Equal({5L, 2, 0}, {service.GetReportsDetailsByID(7).Single().ReportTemplateId, service.GetDocumentDetailsByID(7).Single().DocumentPresentId, service.GetReportsDetailsByID(8).Count})
-            Assert.Equal({1L, 0}, {service.DeleteDocumentsDetailsByID(7), service.DeleteReportsDetailsByID(7)})
+            Assert.Equal({1L, 1, 0}, {service.DeleteDocumentsDetailsByID(7), service.DeleteReportsDetailsByID(7), service.GetDocumentDetailsByID(7).Count})
         End Sub)
     End Sub
 
