@@ -248,7 +248,7 @@ Partial Public Class ProInspectorJson
             Throw ExceptionContainer.PIException(ex, "GetSyncTablesListByTableCode")
         End Try
     End Function
-    Public Function GetDocumentDetails(clientId As Integer, filterCondition As String, startIndex As Integer, pageSize As Integer, sorting As String, recordCount As Long) As List(Of Documents) Implements IProInspectorJson.GetDocumentDetails
+    Public Function GetDocumentDetails(clientId As Integer, filterCondition As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long) As List(Of Documents) Implements IProInspectorJson.GetDocumentDetails
         Try
             If IsValidateUserWithToken() Then
                 Return New BLDocuments().GetAllDocumentListwithAccess(clientId, filterCondition, startIndex, pageSize, sorting, recordCount)

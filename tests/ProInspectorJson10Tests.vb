@@ -33,7 +33,8 @@ Public Class ProInspectorJson10Tests
         Run(Sub(c)
             Dim total, unread As Integer
             Assert.Equal({1, 1, 1}, {c.GetAllNotificationListV3(1, 1, 1, "", "", "Unread", 0, 9, total, unread).Count, total, unread})
-            Assert.Equal("A", c.GetDocumentDetails(1, "", 0, 9, Nothing, 0).Single().Description)
+            Assert.Equal("A", c.GetDocumentDetails(1, "", 0, 9, Nothing, count).Single().Description)
+            Assert.Equal(1L, count)
             c.GetAllObjectContacts(1, 1, 1, 1, 1, "", 9, 1, count)
             Assert.Equal(1L, count)
             Dim id = c.SaveProjectdocuments(1, 1, 1, New PI.Entity.ProjectDocuments With {.DocumentName = "P"})

@@ -215,7 +215,7 @@ Namespace TELTATRA.ServiceContract
         <OperationContract()>
         Function GetSyncTablesListByTableCode(clientId As Integer, languageId As Integer, verticalId As Integer, userId As Integer, tableCode As String) As List(Of BLFOSyncTables)
         <OperationContract()>
-        Function GetDocumentDetails(clientId As Integer, filterCondition As String, startIndex As Integer, pageSize As Integer, sorting As String, recordCount As Long) As List(Of Documents)
+        Function GetDocumentDetails(clientId As Integer, filterCondition As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long) As List(Of Documents)
         <OperationContract()>
         Function UpdateofflineInspectionStatus(userId As Integer, scheduleId As Integer, isDownloaded As Integer) As Boolean
         <OperationContract()>
