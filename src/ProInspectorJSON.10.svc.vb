@@ -391,7 +391,7 @@ Partial Public Class ProInspectorJson
 
     Public Function GetProjectDocumentList(projectId As Long, projectObjectId As Long, objectId As Long, EntityId As Long, search As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef RecordCount As Long) As List(Of ProjectDocuments) Implements IProInspectorJson.GetProjectDocumentList
         If IsValidateUserWithToken() Then
-            Return New BLProjectDocuments().GetProjectDocumentList(projectId, projectObjectId, objectId, EntityId, search, jtStartIndex, jtPageSize, RecordCount)
+            Return New BLProjectDocuments().GetProjectDocumentList(projectId, projectObjectId, objectId, EntityId, search, jtStartIndex, jtPageSize, jtSorting, RecordCount)
         Else
             Throw ExceptionContainer.PIException("Authentication Failed", "GetProjectDocumentList")
         End If

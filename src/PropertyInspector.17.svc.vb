@@ -103,7 +103,7 @@ Partial Public Class PropertyInspector
 #Region "Document"
 
     Public Function GetProjectDocumentList(projectId As Long, projectObjectId As Long, objectId As Long, EntityId As Long, search As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef RecordCount As Long) As System.Collections.Generic.List(Of PI.Entity.ProjectDocuments) Implements IPropertyInspector.GetProjectDocumentList
-        Return (New BLProjectDocuments()).GetProjectDocumentList(projectId, projectObjectId, objectId, EntityId, search, jtStartIndex, jtPageSize, RecordCount)
+        Return (New BLProjectDocuments()).GetProjectDocumentList(projectId, projectObjectId, objectId, EntityId, search, jtStartIndex, jtPageSize, jtSorting, RecordCount)
     End Function
     Public Function GetProjectdocuments(id As Long) As PI.Entity.ProjectDocuments Implements IPropertyInspector.GetProjectdocuments
         Dim objbl As New BLProjectDocuments()
@@ -310,7 +310,7 @@ Partial Public Class PropertyInspector
         Try
             Dim objTranslations As PI.TranslationLayer.Translation = New PI.TranslationLayer.Translation()
             Return objTranslations.GetReplaceTranslations(CType(clientId, Long), CType(verticalId, Long), CType(languageId, Long),
-                                                    IsMobile, searchText, jtStartIndex, jtPageSize, RecordCount)
+                                                    IsMobile, searchText, jtStartIndex, jtPageSize, jtSorting, RecordCount)
         Catch wf As WebFaultException(Of ExceptionContainer)
             Throw wf
         Catch ex As Exception
@@ -339,7 +339,7 @@ Partial Public Class PropertyInspector
         Try
             Dim objTranslations As PI.TranslationLayer.Translation = New PI.TranslationLayer.Translation()
             Return objTranslations.ReplaceTranslations(CType(clientId, Long), CType(verticalId, Long), CType(languageId, Long),
-                                                    IsMobile, searchText, replaceText, jtStartIndex, jtPageSize, RecordCount)
+                                                    IsMobile, searchText, replaceText, jtStartIndex, jtPageSize, jtSorting, RecordCount)
         Catch wf As WebFaultException(Of ExceptionContainer)
             Throw wf
         Catch ex As Exception
@@ -363,7 +363,7 @@ Partial Public Class PropertyInspector
     Public Function GetAllTranslation(clientId As Integer, verticalId As Integer, languageId As Integer, IsMobile As Boolean, DeviceType As String, searchText As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef RecordCount As Long) As System.Collections.Generic.List(Of PI.TranslationLayer.Business.Translation) Implements IPropertyInspector.GetAllTranslation
         Try
             Dim objTranslations As PI.TranslationLayer.Translation = New PI.TranslationLayer.Translation()
-            Return objTranslations.GetAllTranslations(clientId, verticalId, languageId, IsMobile, DeviceType, searchText, jtStartIndex, jtPageSize, RecordCount)
+            Return objTranslations.GetAllTranslations(clientId, verticalId, languageId, IsMobile, DeviceType, searchText, jtStartIndex, jtPageSize, jtSorting, RecordCount)
         Catch wf As WebFaultException(Of ExceptionContainer)
             Throw wf
         Catch pe As Exception
@@ -463,7 +463,7 @@ Partial Public Class PropertyInspector
     Public Function GetInspectionMailList(clientId As Integer, projectId As Integer, productId As Integer, agendamentorId As Integer, ByVal fromDate As DateTime?, toDate As DateTime?, objectId As Long, search As String, jtStartIndex As Integer, jtPageSize As Integer, ByVal jtSorting As String, ByRef RecordCount As Long) As System.Collections.Generic.List(Of PI.Entity.InspectionMail) Implements IPropertyInspector.GetInspectionMailList
         Dim objbl As New BLInspectionMails()
 
-        Return objbl.GetInspectionMailList(clientId, projectId, productId, agendamentorId, fromDate, toDate, objectId, search, jtStartIndex, jtPageSize, RecordCount)
+        Return objbl.GetInspectionMailList(clientId, projectId, productId, agendamentorId, fromDate, toDate, objectId, search, jtStartIndex, jtPageSize, jtSorting, RecordCount)
     End Function
 
     Public Function GetMailDetailbyID(MailId As Integer) As PI.Entity.InspectionMail Implements IPropertyInspector.GetMailDetailbyID

@@ -399,7 +399,7 @@ Partial Public Class PropertyInspector
     ''' </summary>
     Public Function GetAllContacts(parentId As Long, type As String, filterCondition As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of PI.Entity.Contacts) Implements IPropertyInspector.GetAllContacts
         Try
-            Return New PI.Business.BLContacts().GetAllContacts(parentId, type, filterCondition, jtStartIndex, jtPageSize, recordCount)
+            Return New PI.Business.BLContacts().GetAllContacts(parentId, type, filterCondition, jtStartIndex, jtPageSize, jtSorting, recordCount)
         Catch ex As Exception
             Throw ExceptionContainer.PIException(ex, "GetAllContacts")
         End Try

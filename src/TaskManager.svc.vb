@@ -632,7 +632,7 @@ Public Class TaskManager : Implements CH.ServiceContract.ITaskManager
                 Dim objBLADOConnection As New BLADOConnection
                 Dim ObjTask As New Global.TaskManager.Task
                 Dim tbl As DataTable
-                tbl = objBLADOConnection.GetSubTaskListsPaging(ClientId, VerticalId, taskId, filterCondition, pageSize, pageIndex, recordCount)
+                tbl = objBLADOConnection.GetSubTaskListsPaging(ClientId, VerticalId, taskId, filterCondition, pageSize, pageIndex, sortingOrder, recordCount)
 
                 Return Newtonsoft.Json.JsonConvert.SerializeObject(tbl)
             Else

@@ -39,6 +39,8 @@ Public Class ProInspectorJson10Tests
             Assert.Equal(1L, count)
             Dim id = c.SaveProjectdocuments(1, 1, 1, New PI.Entity.ProjectDocuments With {.DocumentName = "P"})
             Assert.Equal(id, c.GetProjectDocumentList(0, 0, 0, 0, "", 0, 9, Nothing, count).Single().ProjectDocumentsId)
+            c.SaveProjectdocuments(1, 1, 1, New PI.Entity.ProjectDocuments With {.DocumentName = "Q"})
+            Assert.Equal("Q", c.GetProjectDocumentList(0, 0, 0, 0, "", 0, 1, "DocumentName DESC", count).Single().DocumentName)
             Assert.Equal(1, c.GetProjectdocuments(id).ClientId)
             Assert.Equal({True, False}, {c.DeleteProjectdocuments(id), c.DeleteProjectdocuments(id)})
             Assert.Equal({"A", "B"}, c.GetCascadingDropdownValues(3).Select(Function(value) value.Description))

@@ -19,11 +19,12 @@ Public Class PropertyInspector17Tests
 
     <Fact> Sub ProjectDocuments()
         Check("", {1, 1L, 0L, 1}, Function(service) {service.SaveProjectdocuments(1, 1, 1, New ProjectDocuments), service.UpdateDocumentValidation(1, 1, Today), service.UpdateDocumentValidation(9, 1, Today), service.GetProjectdocuments(1).ValidatedBy})
+        Check("INSERT INTO ProjectDocuments (DocumentName) VALUES ('A'), ('B')", {"B"}, Function(service) {service.GetProjectDocumentList(0, 0, 0, 0, "", 0, 1, "DocumentName DESC", total).Single().DocumentName})
     End Sub
 
     <Fact> Sub InspectionMails()
-        Check("INSERT INTO Schedule (clientId) VALUES (1); INSERT INTO InspectionMails (AgendamentorId, Subject, MailSentDate) VALUES (1, 'R', date())", {"R", Nothing}, Function(service) {
-        service.GetInspectionMailList(1, 0, 0, 0, Today, Nothing, 0, "r", 0, 9, Nothing, total).Single().Subject, service.GetMailDetailbyID(2)})
+        Check("INSERT INTO Schedule (clientId) VALUES (1); INSERT INTO InspectionMails (AgendamentorId, Subject, MailSentDate) VALUES (1, 'R', date()), (1, 'S', date())", {"R", Nothing, "R"}, Function(service) {
+        service.GetInspectionMailList(1, 0, 0, 0, Today, Nothing, 0, "r", 0, 9, Nothing, total).Single().Subject, service.GetMailDetailbyID(3), service.GetInspectionMailList(1, 0, 0, 0, Nothing, Nothing, 0, "", 0, 1, "Subject ASC", total).Single().Subject})
     End Sub
 
     <Fact> Sub DynamicLists()
@@ -56,5 +57,8 @@ Public Class PropertyInspector17Tests
         service.ReplaceTranslations(1, 1, 1, False, "it", "all", 0, 9, Nothing, total), service.GetAllTranslation(1, 1, 1, False, "", "sav", 0, 9, Nothing, total).Single().ResourceValue, service.GetTranslation(2).ClientId,
         service.SaveClientTranslations(1, 1, "Keep", False), service.SaveImportTranslation(1, 1, "d", 1, 1, harness.DataDirectory, "t", "", "t", 1, key, newId), newId,
         service.SaveImportTranslation(1, 1, "d", 1, 1, harness.DataDirectory, "t", "", "t", 1, key, newId), service.SaveImportTranslation(1, 1, "e", 1, 1, harness.DataDirectory, "x", "", "x", 1, key, newId), key, service.GetReplaceTranslations(1, 1, 1, False, "", 0, 9, Nothing, total).Count})
+        Check("INSERT INTO Translation (ClientId, VerticalId, LanguageId, ResourceKey, ResourceValue) VALUES (1, 2, 1, 'a', 'Xa'), (1, 2, 1, 'b', 'Xb')", {"Xb", "Xb", True, "b"}, Function(service) {
+        service.GetAllTranslation(1, 2, 1, False, "", "x", 0, 1, "ResourceKey DESC", total).Single().ResourceValue, service.GetReplaceTranslations(1, 2, 1, False, "X", 0, 1, "ResourceKey DESC", total).Single().ResourceValue,
+        service.ReplaceTranslations(1, 2, 1, False, "X", "Y", 0, 1, "ResourceKey DESC", total), service.GetAllTranslation(1, 2, 1, False, "", "y", 0, 9, Nothing, total).Single().ResourceKey})
     End Sub
 End Class

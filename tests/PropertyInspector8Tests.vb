@@ -54,8 +54,8 @@ Public Class PropertyInspector8Tests
 
     <Fact> Sub ContactsOfAParent()
         Dim main As New Contacts With {.dbParentId = 4, .dbType = "O", .dbContactName = "Ann", .dbIsMainContact = True}
-        Check("", {1L, 0L, 2L, "Ann", 1, 2L, "Ann", False, True}, Function(c) {c.SaveContacts(main), c.SaveContacts(main), c.SaveContacts(New Contacts With {.dbParentId = 4, .dbType = "O", .dbContactName = "Bo"}),
-            c.GetContactbyParentId(4, "O").dbContactName, c.GetAllContacts(4, "O", "", 0, 1, Nothing, total).Count, total, c.GetContactForInspection(0, 4, 0, 0).dbContactName,
+        Check("", {1L, 0L, 2L, "Ann", "Bo", 2L, "Ann", False, True}, Function(c) {c.SaveContacts(main), c.SaveContacts(main), c.SaveContacts(New Contacts With {.dbParentId = 4, .dbType = "O", .dbContactName = "Bo"}),
+            c.GetContactbyParentId(4, "O").dbContactName, c.GetAllContacts(4, "O", "", 0, 1, "dbContactName DESC", total).Single().dbContactName, total, c.GetContactForInspection(0, 4, 0, 0).dbContactName,
             c.DeleteContacts(1, False), c.DeleteContacts(1, True)})
     End Sub
 

@@ -131,6 +131,7 @@ Public Class TaskManagerTests
         NewTask("Buy", parentId) : NewTask("Fit", parentId)
         Assert.Equal("Fit", Run(Function(c) c.GetAllSubTasksListPaging(1, 1, parentId, "fit", 1, 10, Nothing, count)).Single().Title)
         Assert.Equal(2, Listed("Fit", Function(c) c.GetAllSubTasksListPagingFO(1, 1, parentId, "", 2, 1, Nothing, count)))
+        Assert.Equal(2, Listed("Fit", Function(c) c.GetAllSubTasksListPagingFO(1, 1, parentId, "", 1, 1, "Title DESC", count)))
     End Sub
 
     <Fact>

@@ -108,8 +108,8 @@ Namespace PI.Business
                 CInt(PI.Entity.Lookup.LookupTypes.TaskManagerStatus), clientId, languageId, businessVerticalId, scheduleId, userId, DataHelper.Contains(filterCondition)).Select(Function(task) WithAttributes(Global.TaskManager.Task.WithDetails(task), clientId, attFamily)).ToList()
         End Function
 
-        Function GetSubTaskListsPaging(clientId As Integer, verticalId As Long, taskId As Long, filterCondition As String, pageSize As Integer, pageIndex As Integer, ByRef recordCount As Integer) As DataTable
-            Return Global.TaskManager.Task.TablePage("SELECT * FROM TM_TaskView WHERE BusinessVerticalsId = ? AND ParentId = ? AND " & Global.TaskManager.Task.TextFilter & " ORDER BY ID", pageIndex, pageSize, recordCount, Nothing,
+        Function GetSubTaskListsPaging(clientId As Integer, verticalId As Long, taskId As Long, filterCondition As String, pageSize As Integer, pageIndex As Integer, sortingOrder As String, ByRef recordCount As Integer) As DataTable
+            Return Global.TaskManager.Task.TablePage("SELECT * FROM TM_TaskView WHERE BusinessVerticalsId = ? AND ParentId = ? AND " & Global.TaskManager.Task.TextFilter & " ORDER BY ID", pageIndex, pageSize, recordCount, sortingOrder,
                 New TELTATRA.Business.BLBusinessVerticals().GetBusinessVerticalId(clientId, verticalId), taskId, DataHelper.Contains(filterCondition))
         End Function
 

@@ -10,9 +10,9 @@ Namespace PI.Business
             Return DataHelper.Query(Of PI.Entity.Contacts)("SELECT * FROM Contacts WHERE dbParentId = ? AND dbType = ? ORDER BY dbIsMainContact DESC, dbContactName", parentId, contactType)
         End Function
 
-        Function GetAllContacts(parentId As Long, type As String, filterCondition As String, jtStartIndex As Integer, jtPageSize As Integer, ByRef recordCount As Long) As List(Of Contacts)
+        Function GetAllContacts(parentId As Long, type As String, filterCondition As String, jtStartIndex As Integer, jtPageSize As Integer, jtSorting As String, ByRef recordCount As Long) As List(Of Contacts)
             Dim count As Integer
-            GetAllContacts = DataHelper.PageFrom(Of Contacts)("SELECT * FROM Contacts WHERE dbParentId = ? AND dbType = ? AND ifnull(dbContactName, '') LIKE ?", jtStartIndex, jtPageSize, count, "dbContactName", parentId, type, DataHelper.Contains(filterCondition))
+            GetAllContacts = DataHelper.PageFrom(Of Contacts)("SELECT * FROM Contacts WHERE dbParentId = ? AND dbType = ? AND ifnull(dbContactName, '') LIKE ?", jtStartIndex, jtPageSize, count, If(String.IsNullOrEmpty(jtSorting), "dbContactName", jtSorting), parentId, type, DataHelper.Contains(filterCondition))
             recordCount = count
         End Function
 

@@ -12,7 +12,7 @@ Namespace PI.TranslationLayer
 
         Private Shared Function VisibleTexts(clientId As Long, verticalId As Long, languageId As Long, isMobile As Boolean, startIndex As Integer, pageSize As Integer, ByRef recordCount As Integer) As List(Of Translation)
             Dim count As Long
-            Dim texts = VisiblePage(clientId, verticalId, languageId, isMobile, "", startIndex, pageSize, count)
+            Dim texts = VisiblePage(clientId, verticalId, languageId, isMobile, "", startIndex, pageSize, Nothing, count)
             recordCount = CInt(count)
             Return texts.Select(Function(text) New Translation With {.Id = text.Id, .ClientId = text.ClientId, .VerticalId = text.VerticalId, .LanguageId = text.LanguageId, .IsMobile = text.IsMobile, .DeviceType = text.DeviceType, .ResourceKey = text.ResourceKey, .ResourceValue = text.ResourceValue}).ToList()
         End Function
@@ -27,9 +27,9 @@ Namespace PI.TranslationLayer
             Return VisibleTexts(clientId, verticalId, languageId, True, startIndex, pageSize, recordCount)
         End Function
 
-        Private Shared Function VisiblePage(clientId As Long, verticalId As Long, languageId As Long, isMobile As Boolean, condition As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Long, ParamArray values As Object()) As List(Of Business.Translation)
+        Private Shared Function VisiblePage(clientId As Long, verticalId As Long, languageId As Long, isMobile As Boolean, condition As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long, ParamArray values As Object()) As List(Of Business.Translation)
             Return DataHelper.PageFrom(Of Business.Translation)("SELECT * FROM Translation t WHERE ClientId IN (0, ?) AND VerticalId = ? AND LanguageId = ? AND IsMobile = ? AND NOT EXISTS (SELECT 1 FROM Translation c WHERE t.ClientId = 0 AND c.ClientId = ? " &
-                "AND c.VerticalId = t.VerticalId AND c.LanguageId = t.LanguageId AND c.IsMobile = t.IsMobile AND ifnull(c.DeviceType, '') = ifnull(t.DeviceType, '') AND c.ResourceKey = t.ResourceKey)" & condition, startIndex, pageSize, recordCount, "ResourceKey", {CObj(clientId), verticalId, languageId, isMobile, clientId}.Concat(values).ToArray())
+                "AND c.VerticalId = t.VerticalId AND c.LanguageId = t.LanguageId AND c.IsMobile = t.IsMobile AND ifnull(c.DeviceType, '') = ifnull(t.DeviceType, '') AND c.ResourceKey = t.ResourceKey)" & condition, startIndex, pageSize, recordCount, If(String.IsNullOrEmpty(sorting), "ResourceKey", sorting), {CObj(clientId), verticalId, languageId, isMobile, clientId}.Concat(values).ToArray())
         End Function
 
         ''' Saves the text as the client's own of its key; returns its id.
@@ -39,13 +39,13 @@ Namespace PI.TranslationLayer
             Return DataHelper.Save("Translation", translation)
         End Function
 
-        Function GetReplaceTranslations(clientId As Long, verticalId As Long, languageId As Long, isMobile As Boolean, searchText As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Long) As List(Of Business.Translation)
-            Return VisiblePage(clientId, verticalId, languageId, isMobile, " AND ResourceValue LIKE ?", startIndex, pageSize, recordCount, DataHelper.Contains(searchText))
+        Function GetReplaceTranslations(clientId As Long, verticalId As Long, languageId As Long, isMobile As Boolean, searchText As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long) As List(Of Business.Translation)
+            Return VisiblePage(clientId, verticalId, languageId, isMobile, " AND ResourceValue LIKE ?", startIndex, pageSize, sorting, recordCount, DataHelper.Contains(searchText))
         End Function
 
         ''' In the texts of that page, as the client's own.
-        Function ReplaceTranslations(clientId As Long, verticalId As Long, languageId As Long, isMobile As Boolean, searchText As String, replaceText As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Long) As Boolean
-            Dim found = GetReplaceTranslations(clientId, verticalId, languageId, isMobile, searchText, startIndex, pageSize, recordCount)
+        Function ReplaceTranslations(clientId As Long, verticalId As Long, languageId As Long, isMobile As Boolean, searchText As String, replaceText As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long) As Boolean
+            Dim found = GetReplaceTranslations(clientId, verticalId, languageId, isMobile, searchText, startIndex, pageSize, sorting, recordCount)
             For Each translation In found
                 translation.ResourceValue = translation.ResourceValue.Replace(searchText, replaceText)
                 SaveForClient(translation, clientId)
@@ -67,8 +67,8 @@ Namespace PI.TranslationLayer
             Return True
         End Function
 
-        Function GetAllTranslations(clientId As Integer, verticalId As Integer, languageId As Integer, isMobile As Boolean, deviceType As String, searchText As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Long) As List(Of Business.Translation)
-            Return VisiblePage(clientId, verticalId, languageId, isMobile, " AND ifnull(?, '') IN ('', DeviceType) AND ResourceKey || '|' || ResourceValue LIKE ?", startIndex, pageSize, recordCount, deviceType, DataHelper.Contains(searchText))
+        Function GetAllTranslations(clientId As Integer, verticalId As Integer, languageId As Integer, isMobile As Boolean, deviceType As String, searchText As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long) As List(Of Business.Translation)
+            Return VisiblePage(clientId, verticalId, languageId, isMobile, " AND ifnull(?, '') IN ('', DeviceType) AND ResourceKey || '|' || ResourceValue LIKE ?", startIndex, pageSize, sorting, recordCount, deviceType, DataHelper.Contains(searchText))
         End Function
 
         Function SaveClientTranslations(id As Long, clientId As Integer, value As String, isIpad As Boolean) As Long

@@ -28,9 +28,9 @@ Namespace TELTATRA.Business
             Return DataHelper.QueryFirst(Of BLInspectionMails)("SELECT * FROM InspectionMails WHERE InspectionMailsId = ?", id)
         End Function
 
-        Function GetInspectionMailList(clientId As Integer, projectId As Integer, productId As Integer, agendamentorId As Integer, fromDate As DateTime?, toDate As DateTime?, objectId As Long, search As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Long) As List(Of PI.Entity.InspectionMail)
+        Function GetInspectionMailList(clientId As Integer, projectId As Integer, productId As Integer, agendamentorId As Integer, fromDate As DateTime?, toDate As DateTime?, objectId As Long, search As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long) As List(Of PI.Entity.InspectionMail)
             Return DataHelper.PageFrom(Of PI.Entity.InspectionMail)(MailsOfInspections & " WHERE clientId = ? AND ? IN (0, entityId) AND ? IN (0, productId) AND ? IN (0, AgendamentorId) AND ? IN (0, establishmentId) " &
-                "AND ifnull(date(MailSentDate), '') BETWEEN ifnull(date(?), '') AND ifnull(date(?), '9') AND ifnull(Subject, '') || ifnull(MailTo, '') LIKE ?", startIndex, pageSize, recordCount, "InspectionMailsId DESC",
+                "AND ifnull(date(MailSentDate), '') BETWEEN ifnull(date(?), '') AND ifnull(date(?), '9') AND ifnull(Subject, '') || ifnull(MailTo, '') LIKE ?", startIndex, pageSize, recordCount, If(String.IsNullOrEmpty(sorting), "InspectionMailsId DESC", sorting),
                 clientId, projectId, productId, agendamentorId, objectId, fromDate, toDate, DataHelper.Contains(search))
         End Function
 

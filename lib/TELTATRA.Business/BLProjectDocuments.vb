@@ -43,8 +43,8 @@ Namespace TELTATRA.Business
         End Function
 
         ''' The documents of a project, project object, object and entity (each where not 0) whose name contains search.
-        Function GetProjectDocumentList(projectId As Long, projectObjectId As Long, objectId As Long, entityId As Long, search As String, startIndex As Integer, pageSize As Integer, ByRef recordCount As Long) As List(Of PI.Entity.ProjectDocuments)
-            Return DataHelper.PageFrom(Of PI.Entity.ProjectDocuments)("SELECT * FROM ProjectDocuments WHERE ? IN (0, ProjectId) AND ? IN (0, ProjectObjectId) AND ? IN (0, ObjectId) AND ? IN (0, EntityId) AND DocumentName LIKE ?", startIndex, pageSize, recordCount, Nothing, projectId, projectObjectId, objectId, entityId, DataHelper.Contains(search))
+        Function GetProjectDocumentList(projectId As Long, projectObjectId As Long, objectId As Long, entityId As Long, search As String, startIndex As Integer, pageSize As Integer, sorting As String, ByRef recordCount As Long) As List(Of PI.Entity.ProjectDocuments)
+            Return DataHelper.PageFrom(Of PI.Entity.ProjectDocuments)("SELECT * FROM ProjectDocuments WHERE ? IN (0, ProjectId) AND ? IN (0, ProjectObjectId) AND ? IN (0, ObjectId) AND ? IN (0, EntityId) AND DocumentName LIKE ?", startIndex, pageSize, recordCount, sorting, projectId, projectObjectId, objectId, entityId, DataHelper.Contains(search))
         End Function
 
         Function GetProjectdocuments(id As Long) As PI.Entity.ProjectDocuments
