@@ -58,7 +58,6 @@ Public Class ProInspectorJson4Tests
     <Fact>
     Public Sub ChecklistAndAnswers()
         Dim formulaText = ""
-        harness.Login()
         Check(Sub(c)
             Assert.NotNull(c.GetConfiqurationParentSetWithExecutionSet(1, 1, 1).Single().Execution)
             Assert.Equal(1, c.GetChecklistManagementInfo(1).CurrowNo)
